@@ -1,0 +1,54 @@
+Partial Class FScore
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents L_PNOut As System.Windows.Forms.Label
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents L_PBOut As System.Windows.Forms.Label
+    Public WithEvents L_PN2N As System.Windows.Forms.Label
+    Public WithEvents L_PB2N As System.Windows.Forms.Label
+    Public WithEvents L_PN1N As System.Windows.Forms.Label
+    Public WithEvents L_PB1N As System.Windows.Forms.Label
+    Public WithEvents _Vor_0 As System.Windows.Forms.Label
+    Public WithEvents _Strich_0 As System.Windows.Forms.Label
+    Public WithEvents _Netto_0 As System.Windows.Forms.Label
+    Public WithEvents _PN_0 As System.Windows.Forms.Label
+    Public WithEvents _PB_0 As System.Windows.Forms.Label
+    Public WithEvents _Par_0 As System.Windows.Forms.Label
+    Public WithEvents _Label3_14 As System.Windows.Forms.Label
+    Public WithEvents _Label3_13 As System.Windows.Forms.Label
+    Public WithEvents _Label3_12 As System.Windows.Forms.Label
+    Public WithEvents _Label3_16 As System.Windows.Forms.Label
+    Public WithEvents _Label3_15 As System.Windows.Forms.Label
+    Public WithEvents _Label6_1 As System.Windows.Forms.Label
+    Public WithEvents _Label6_0 As System.Windows.Forms.Label
+    Public WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents Command1 As System.Windows.Forms.Button
+    Friend WithEvents Command4 As System.Windows.Forms.Button
+    Public WithEvents NRDQ As System.Windows.Forms.Label
+    Public WithEvents Par1 As System.Windows.Forms.Label
+    Public WithEvents Par2 As System.Windows.Forms.Label
+    Public WithEvents GesBru As System.Windows.Forms.Label
+    Public WithEvents Hcp As System.Windows.Forms.Label
+    Public WithEvents GesNetto As System.Windows.Forms.Label
+    Public WithEvents Label17 As System.Windows.Forms.Label
+    Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Public WithEvents Label4 As System.Windows.Forms.Label
+    Public WithEvents Label18 As System.Windows.Forms.Label
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Public WithEvents Label20 As System.Windows.Forms.Label
+    Public WithEvents Label21 As System.Windows.Forms.Label
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Public WithEvents Label25 As System.Windows.Forms.Label
+    Public WithEvents Label26 As System.Windows.Forms.Label
+    Public WithEvents Label27 As System.Windows.Forms.Label
+    Public WithEvents Label28 As System.Windows.Forms.Label
+    Public WithEvents Label29 As System.Windows.Forms.Label
+    Public WithEvents NA As System.Windows.Forms.PictureBox
+    Public WithEvents DQ As System.Windows.Forms.PictureBox
+    Public WithEvents NR As System.Windows.Forms.PictureBox
+    Public WithEvents Image1 As System.Windows.Forms.PictureBox
+    Public WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Public WithEvents Image2 As System.Windows.Forms.PictureBox
+    Public WithEvents Timer1 As System.Windows.Forms.Timer
+End Class

@@ -1,0 +1,62 @@
+Partial Class FTag
+	Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+	Public WithEvents Command6 As System.Windows.Forms.Button
+	Friend WithEvents DatumP As System.Windows.Forms.DateTimePicker
+	Public WithEvents Frame7 As System.Windows.Forms.GroupBox
+	Public WithEvents Check1 As System.Windows.Forms.CheckBox
+	Public WithEvents _Option4_3 As System.Windows.Forms.RadioButton
+	Public WithEvents _Option4_2 As System.Windows.Forms.RadioButton
+	Public WithEvents _Option4_1 As System.Windows.Forms.RadioButton
+	Public WithEvents _Option4_0 As System.Windows.Forms.RadioButton
+	Public WithEvents Frame4 As System.Windows.Forms.GroupBox
+	Public WithEvents Option1 As System.Windows.Forms.RadioButton
+	Public WithEvents Option2 As System.Windows.Forms.RadioButton
+	Public WithEvents Text1 As System.Windows.Forms.TextBox
+	Public WithEvents Command7 As System.Windows.Forms.Button
+	Public WithEvents _Label6_0 As System.Windows.Forms.Label
+	Public WithEvents _Label4_1 As System.Windows.Forms.Label
+	Public WithEvents _Label4_0 As System.Windows.Forms.Label
+	Public WithEvents Option5 As System.Windows.Forms.RadioButton
+	Public WithEvents Option6 As System.Windows.Forms.RadioButton
+	Public WithEvents _Label3_0 As System.Windows.Forms.Label
+	Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+	Public WithEvents Combo3 As System.Windows.Forms.ComboBox
+	Public WithEvents _Text3_0 As System.Windows.Forms.TextBox
+	Public WithEvents _Text3_1 As System.Windows.Forms.TextBox
+	Public WithEvents Check4 As System.Windows.Forms.CheckBox
+	Public WithEvents _Label2_0 As System.Windows.Forms.Label
+	Public WithEvents _Label3_1 As System.Windows.Forms.Label
+	Public WithEvents Command9 As System.Windows.Forms.Button
+	Public WithEvents _Option3_0 As System.Windows.Forms.RadioButton
+	Public WithEvents _Option3_1 As System.Windows.Forms.RadioButton
+	Public WithEvents _Option3_2 As System.Windows.Forms.RadioButton
+	Public WithEvents Command10 As System.Windows.Forms.Button
+	Friend WithEvents TabStrip1 As System.Windows.Forms.TabControl
+	Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+	Public WithEvents Command3 As System.Windows.Forms.Button
+	Public WithEvents Command1 As System.Windows.Forms.Button
+	Public WithEvents GB_Teilnehmer As System.Windows.Forms.GroupBox
+	Public WithEvents Frame11 As System.Windows.Forms.GroupBox
+	Public WithEvents _Text5_0 As System.Windows.Forms.TextBox
+	Public WithEvents _Text5_1 As System.Windows.Forms.TextBox
+	Public WithEvents _Label2_1 As System.Windows.Forms.Label
+	Public WithEvents Frame8 As System.Windows.Forms.GroupBox
+	Friend WithEvents MBox1_0 As System.Windows.Forms.TextBox
+	Friend WithEvents MBox1_3 As System.Windows.Forms.TextBox
+	Friend WithEvents MBox1_2 As System.Windows.Forms.TextBox
+	Friend WithEvents MBox1_1 As System.Windows.Forms.TextBox
+	Public WithEvents Frame12 As System.Windows.Forms.GroupBox
+	Public WithEvents Frame5 As System.Windows.Forms.GroupBox
+	Public WithEvents Frame3 As System.Windows.Forms.GroupBox
+	Public WithEvents Command8 As System.Windows.Forms.Button
+	Public WithEvents Command2 As System.Windows.Forms.Button
+	Public WithEvents Timer1 As System.Windows.Forms.Timer
+	Public WithEvents List1 As System.Windows.Forms.ListBox
+	Friend WithEvents GB_Mannschaft As System.Windows.Forms.GroupBox
+	Public WithEvents T_Mannschaft As System.Windows.Forms.TextBox
+	Public WithEvents C_Mannschaft As System.Windows.Forms.CheckBox
+	Public WithEvents T_Streich As System.Windows.Forms.TextBox
+#End Region 
+End Class
