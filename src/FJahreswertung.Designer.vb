@@ -1,4 +1,4 @@
-Partial Class FJahreswertung
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FJahreswertung
 	Inherits System.Windows.Forms.Form
 #Region "Windows-Formular-Designer generierter Code "
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -577,4 +577,20 @@ Partial Class FJahreswertung
 
     End Sub
 #End Region 
+	Private components As System.ComponentModel.IContainer
+	Friend WithEvents _LabelS_0 As System.Windows.Forms.Label
+	Friend WithEvents _ListN_0 As System.Windows.Forms.ListBox
+	Friend WithEvents _ListB_0 As System.Windows.Forms.ListBox
+	Friend WithEvents _LabelS_1 As System.Windows.Forms.Label
+	Friend WithEvents _LabelF_0 As System.Windows.Forms.Label
+	Friend WithEvents ToolStripStatusLabel4 As System.Windows.Forms.ToolStripStatusLabel
+	Friend WithEvents ToolStripStatusLabel5 As System.Windows.Forms.ToolStripStatusLabel
+	Friend WithEvents PD_GruppeEinzel As System.Drawing.Printing.PrintDocument
+	Friend WithEvents PD_Gruppe As System.Drawing.Printing.PrintDocument
+	Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+	Friend WithEvents Popup_mnu As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Popup_mnu1 As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents _Mnu_11_3 As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents Mnu_Help As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
 End Class

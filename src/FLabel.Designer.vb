@@ -1,4 +1,4 @@
-Partial Class FLabel
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FLabel
     Inherits System.Windows.Forms.Form
 
 #Region "Vom Windows Form-Designer generierter Code "
@@ -1002,4 +1002,39 @@ Partial Class FLabel
 
     End Sub
 #End Region
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents RB_A5 As System.Windows.Forms.RadioButton
+    Friend WithEvents Command6 As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    Friend WithEvents Command2 As System.Windows.Forms.Button
+    Friend WithEvents Command4 As System.Windows.Forms.Button
+    Friend WithEvents PD_Test As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PD_Eichen As System.Drawing.Printing.PrintDocument
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Command5 As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents _Label1_1 As System.Windows.Forms.Label
+    Friend WithEvents _Label1_0 As System.Windows.Forms.Label
+    Friend WithEvents _Label1_5 As System.Windows.Forms.Label
+    Friend WithEvents _Label1_3 As System.Windows.Forms.Label
+    Friend WithEvents _Label1_4 As System.Windows.Forms.Label
+    Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents TabPage3 As System.Windows.Forms.TabPage
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents RB_ErfassA5 As System.Windows.Forms.RadioButton
+    Friend WithEvents Button5 As System.Windows.Forms.Button
 End Class

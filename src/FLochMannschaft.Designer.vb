@@ -1,4 +1,4 @@
-Partial Class FLochMannschaft
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FLochMannschaft
     Inherits System.Windows.Forms.Form
 #Region "Vom Windows Form-Designer generierter Code"
     <System.Diagnostics.DebuggerStepThrough()> _
@@ -416,4 +416,8 @@ Partial Class FLochMannschaft
   Friend WithEvents GridNamen As System.Windows.Forms.DataGridView
   Friend WithEvents GridStartBeginn As System.Windows.Forms.DataGridView
 #End Region
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Grid1 As System.Windows.Forms.DataGridView
+    Friend WithEvents _GridSKopie_1 As System.Windows.Forms.DataGridView
 End Class

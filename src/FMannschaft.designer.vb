@@ -1,4 +1,4 @@
-Partial Class FMannschaft
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FMannschaft
 	Inherits System.Windows.Forms.Form
 
 #Region "Vom Windows Form-Designer generierter Code "
@@ -586,4 +586,7 @@ Partial Class FMannschaft
 
 	End Sub
 #End Region 
+	Private components As System.ComponentModel.IContainer
+	Friend WithEvents Label1 As System.Windows.Forms.Label
+	Friend WithEvents _GridSKopie_1 As System.Windows.Forms.DataGridView
 End Class

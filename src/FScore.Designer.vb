@@ -1,4 +1,4 @@
-Partial Friend Class FScore
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Friend Class FScore
     Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -802,4 +802,5 @@ Partial Friend Class FScore
 
     End Sub
 #End Region
+    Private components As System.ComponentModel.IContainer
 End Class

@@ -1,4 +1,4 @@
-Partial Class FStartliste
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FStartliste
 	Inherits System.Windows.Forms.Form
 #Region "Vom Windows Form-Designer generierter Code "
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -1105,4 +1105,40 @@ Partial Class FStartliste
 	End Sub
 #End Region
 
+	Private components As System.ComponentModel.IContainer
+	Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+	Friend WithEvents Command3 As System.Windows.Forms.Button
+	Friend WithEvents Command2 As System.Windows.Forms.Button
+	Friend WithEvents Frame3 As System.Windows.Forms.GroupBox
+	Friend WithEvents Frame2 As System.Windows.Forms.GroupBox
+	Friend WithEvents Option7 As System.Windows.Forms.RadioButton
+	Friend WithEvents Option3 As System.Windows.Forms.RadioButton
+	Friend WithEvents _Command5_2 As System.Windows.Forms.Button
+	Friend WithEvents _Label2_0 As System.Windows.Forms.Label
+	Friend WithEvents Label3 As System.Windows.Forms.Label
+	Friend WithEvents Command11 As System.Windows.Forms.Button
+	Friend WithEvents _Label2_5 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_4 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_3 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_2 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_1 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_9 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_8 As System.Windows.Forms.Label
+	Friend WithEvents _Label2_7 As System.Windows.Forms.Label
+	Friend WithEvents _GridSKopie_1 As System.Windows.Forms.DataGridView
+	Friend WithEvents Label4 As System.Windows.Forms.Label
+	Friend WithEvents List1 As System.Windows.Forms.ListBox
+	Friend WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
+	Friend WithEvents Mnu_Bearbeiten As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Mnu_Ordnen As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Mnu_HochMittelTief As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Mnu_Startlistelöschen As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents Mnu_Zurück As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents M_Pin As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Mnu_Wunschliste As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Mnu_Druck As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents Mnu_Hilfe As System.Windows.Forms.ToolStripMenuItem
+	Friend WithEvents _ListN_0 As System.Windows.Forms.ListBox
+	Friend WithEvents Button2 As System.Windows.Forms.Button
 End Class

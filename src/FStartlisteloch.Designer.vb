@@ -1,4 +1,4 @@
-Partial Friend Class FStartlisteLoch
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Friend Class FStartlisteLoch
     Inherits System.Windows.Forms.Form
 #Region "Vom Windows Form-Designer generierter Code "
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -971,4 +971,43 @@ Partial Friend Class FStartlisteLoch
 
     End Sub
 #End Region 
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents Command4 As System.Windows.Forms.Button
+    Friend WithEvents Command3 As System.Windows.Forms.Button
+    Friend WithEvents Command2 As System.Windows.Forms.Button
+    Friend WithEvents Command1 As System.Windows.Forms.Button
+    Friend WithEvents Frame3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Option7 As System.Windows.Forms.RadioButton
+    Friend WithEvents Option5 As System.Windows.Forms.RadioButton
+    Friend WithEvents Option3 As System.Windows.Forms.RadioButton
+    Friend WithEvents _Command5_2 As System.Windows.Forms.Button
+    Friend WithEvents _Command5_1 As System.Windows.Forms.Button
+    Friend WithEvents _Command5_0 As System.Windows.Forms.Button
+    Friend WithEvents _Label2_0 As System.Windows.Forms.Label
+    Friend WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Command11 As System.Windows.Forms.Button
+    Friend WithEvents _Label2_5 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_4 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_3 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_2 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_1 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_6 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_9 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_8 As System.Windows.Forms.Label
+    Friend WithEvents _Label2_7 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents _GridSKopie_0 As System.Windows.Forms.DataGridView
+    Friend WithEvents _GridSKopie_1 As System.Windows.Forms.DataGridView
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents PrintDialog1 As System.Windows.Forms.PrintDialog
+    Friend WithEvents List1 As System.Windows.Forms.ListBox
+    Friend WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents Mnu_Bearbeiten As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Mnu_Startlistelöschen As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Mnu_Zurück As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Mnu_Hilfe As System.Windows.Forms.ToolStripMenuItem
 End Class

@@ -1,4 +1,4 @@
-Partial Class FTag
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FTag
     Inherits System.Windows.Forms.Form
 
 #Region "Vom Windows Form-Designer generierter Code"
@@ -1495,4 +1495,35 @@ Partial Class FTag
 
     End Sub
 #End Region
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents RBStechenSchwer As System.Windows.Forms.RadioButton
+    Friend WithEvents RBStechenOhne As System.Windows.Forms.RadioButton
+    Friend WithEvents GB_Lochwettspiel As System.Windows.Forms.GroupBox
+    Friend WithEvents B_Lwsp_Wertung As System.Windows.Forms.Button
+    Friend WithEvents RB_Lwsp_Netto As System.Windows.Forms.RadioButton
+    Friend WithEvents RB_Lwsp_Brutto As System.Windows.Forms.RadioButton
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents CB_Lochwettspiel As System.Windows.Forms.CheckBox
+    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
+    Friend WithEvents TextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents CheckResults As System.Windows.Forms.CheckBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents OptCRDifferenz As System.Windows.Forms.RadioButton
+    Friend WithEvents OptBruttounterschied As System.Windows.Forms.RadioButton
+    Friend WithEvents OptCR_Automatic As System.Windows.Forms.RadioButton
+    Friend WithEvents CheckCRAusgleich As System.Windows.Forms.CheckBox
+    Friend WithEvents GBLogo As System.Windows.Forms.GroupBox
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents BLogo As System.Windows.Forms.Button
+    Friend WithEvents CheckLogo As System.Windows.Forms.CheckBox
+    Friend WithEvents Button3 As System.Windows.Forms.Button
 End Class

@@ -1,4 +1,4 @@
-Partial Class FVierer
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FVierer
 	Inherits System.Windows.Forms.Form
 #Region "Vom Windows Form Designer generierter Code "
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -738,4 +738,5 @@ Partial Class FVierer
 
 	End Sub
 #End Region 
+	Private components As System.ComponentModel.IContainer
 End Class

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Imports walb = Word
+Imports walb = Microsoft.Office.Interop.Word
 
 Partial Class FWeb
     Inherits System.Windows.Forms.Form

@@ -1,9 +1,6 @@
 Partial Module MODULE1
     Public Const Datum2012 As String = "20120101"
     Public Const Datum2016 As String = "20160101"
-#Region "DLL-Deklarationen"
-    Public Declare Function SHFileOperation Lib "shell32.dll" Alias "SHFileOperationA" (ByRef lpFileOp As SHFILEOPSTRUCT) As Integer
-#End Region
     Public Function PktNettospiel(ByRef SpArt As String, ByRef PPar As Short, ByRef Sp() As Short, ByRef Status As Short, ByRef GesNettostamm As Single, ByRef GesPktNetto As Short, ByRef _9LochTurnier As Boolean) As Short
         Dim LPar As Short
         Dim max_ As Short

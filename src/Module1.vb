@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+﻿Imports System.Data.OleDb
 Partial Module MODULE1
     Public UrPfad As String
     Public TournamentWertArt As String
@@ -144,8 +144,11 @@ Partial Module MODULE1
     Public Const cr_Bruttounterschied As Short = 2
     Public Const cr_Differenz As Short = 3
 
-    Declare Function ClientToScreen Lib "user32" _
-       (ByVal hwnd As Integer, ByRef lpPoint As POINTAPI) As Integer
+    Function ClientToScreen(ByVal hwnd As Integer, ByRef lpPoint As POINTAPI) As Integer
+        Dim P As Point = Control.FromHandle(New IntPtr(hwnd)).PointToScreen(New Point(lpPoint.X, lpPoint.Y))
+        lpPoint.X = P.X : lpPoint.Y = P.Y
+        ClientToScreen = 1
+    End Function
 
     Declare Function SendMessage Lib "user32" Alias _
        "SendMessageA" (ByVal hwnd As Integer, ByVal _
@@ -161,11 +164,25 @@ Partial Module MODULE1
        cx As Integer, ByVal cy As Integer, ByVal wFlags As _
        Integer) As Integer
 
-    Public Declare Function SHFileOperation Lib "shell32.dll" Alias "SHFileOperationA" (ByRef lpFileOp As SHFILEOPSTRUCT) As Integer
+    Public Function SHFileOperation(ByRef lpFileOp As SHFILEOPSTRUCT) As Integer
+        ' Only FO_COPY (2) is used; the lists end with null characters.
+        Try
+            System.IO.File.Copy(lpFileOp.pFrom.TrimEnd(Chr(0)), lpFileOp.pTo.TrimEnd(Chr(0)), True)
+            SHFileOperation = 0
+        Catch
+            SHFileOperation = 1
+        End Try
+    End Function
 
     Public Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Integer, ByVal uParam As Integer, ByRef lpvParam As Long, ByVal fuWinIni As Integer) As Integer
 
-    Public Declare Function SystemParametersInfo Lib "user32" Alias "SystemParametersInfoA" (ByVal uAction As Integer, ByVal uParam As Integer, ByRef lpvParam As RECT, ByVal fuWinIni As Integer) As Integer
+    Public Function SystemParametersInfo(ByVal uAction As Integer, ByVal uParam As Integer, ByRef lpvParam As RECT, ByVal fuWinIni As Integer) As Integer
+        ' 48 is SPI_GETWORKAREA, the only action called.
+        Dim W As Rectangle = Screen.PrimaryScreen.WorkingArea
+        lpvParam.Left_Renamed = W.Left : lpvParam.Top = W.Top
+        lpvParam.Right_Renamed = W.Right : lpvParam.Bottom = W.Bottom
+        SystemParametersInfo = 1
+    End Function
 
 #Region "Einstellungen"
     Public Einstellung As Einstellungtyp

@@ -1,4 +1,4 @@
-Partial Friend Class FKlasse
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Friend Class FKlasse
 	Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -1275,4 +1275,6 @@ Partial Friend Class FKlasse
 
 	End Sub
 #End Region 
+	Private components As System.ComponentModel.IContainer
+	Friend WithEvents Frame4 As System.Windows.Forms.GroupBox
 End Class

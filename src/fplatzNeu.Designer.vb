@@ -1,4 +1,4 @@
-Partial Class fplatzNeu
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class fplatzNeu
 	Inherits System.Windows.Forms.Form
 
 #Region "Vom Windows Form Designer generierter Code"
@@ -609,4 +609,7 @@ Partial Class fplatzNeu
 
 	End Sub
 #End Region 
+	Private components As System.ComponentModel.IContainer
+	Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+	Friend WithEvents Label5 As System.Windows.Forms.Label
 End Class
