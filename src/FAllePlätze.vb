@@ -1,0 +1,4 @@
+Partial Class FAllePlätze
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FAlter
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FCSA
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FLochwertung
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FPLatzzuordnung
+	Inherits System.Windows.Forms.Form
+
+End Class

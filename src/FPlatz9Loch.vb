@@ -1,0 +1,4 @@
+Partial Class FPlatz9Loch
+	Inherits System.Windows.Forms.Form
+
+End Class

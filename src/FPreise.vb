@@ -1,0 +1,4 @@
+Partial Class FPreise
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FRunden
+	Inherits System.Windows.Forms.Form
+
+End Class

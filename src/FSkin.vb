@@ -1,0 +1,4 @@
+Partial Class FSkin
+	Inherits System.Windows.Forms.Form
+
+End Class

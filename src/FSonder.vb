@@ -1,0 +1,4 @@
+Partial Class FSonder
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FTeam
+	Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,4 @@
+Partial Class FTeilnehmerLösch
+	Inherits System.Windows.Forms.Form
+
+End Class

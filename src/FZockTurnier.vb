@@ -1,0 +1,4 @@
+Partial Class FZockTurnier
+	Inherits System.Windows.Forms.Form
+
+End Class
