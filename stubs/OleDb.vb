@@ -253,7 +253,7 @@ Namespace Global.System.Data.OleDb
         ' Jet DDL types: bit is a Yes/No column (never NULL in Jet), char(n) compares without regard to case.
         Private Shared Function Ddl(ByVal Text As String) As String
             Text = Regex.Replace(Text, "\bbit\b", "YESNO NOT NULL DEFAULT 0", RegexOptions.IgnoreCase)
-            Return Regex.Replace(Text, "\b(char|text)\s*\(\s*\d+\s*\)", "$0 COLLATE NOCASE", RegexOptions.IgnoreCase)
+            Return Regex.Replace(Text, "\b(char|text)\s*\(\s*\d+\s*\)(?!\s*COLLATE)", "$0 COLLATE NOCASE", RegexOptions.IgnoreCase)
         End Function
 
         ' Declared type for a column made by SELECT ... INTO.
