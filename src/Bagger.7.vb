@@ -32,7 +32,7 @@ Partial Friend Class Bagger
       Dim Handicap(59) As Integer
       Dim DefKenn As String
       ' Without the master data file, the step ends with Erfolg False and the version unchanged.
-      If My.Computer.FileSystem.FileExists(UrPfad & "Daten\" & DBMaster) = False Then
+      If My.Computer.FileSystem.FileExists(UrPfad & "DATEN\" & DBMaster) = False Then
          Exit Sub
       End If
       ' If the user data cannot be read, the step goes to the handler, so no table is changed and
@@ -152,7 +152,7 @@ ErrorHandler:
       Dim DtMng As New Dateienmanager
       Dim Handicap(59) As Integer
       Dim DefKenn As String
-      If My.Computer.FileSystem.FileExists(UrPfad & "Daten\" & DBMaster) = False Then
+      If My.Computer.FileSystem.FileExists(UrPfad & "DATEN\" & DBMaster) = False Then
          Exit Sub
       End If
       If DtMng.Nutzerdaten(Eigner, Handicap, DefKenn, DemoVers) = False Then

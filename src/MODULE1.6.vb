@@ -232,7 +232,7 @@ L0:     'Verzeichnis nicht vorhanden
         ' The flag is cleared only while the upgrade runs and is restored at Ende on every path.
         lStart_Activated_Stop = FStart_Activated_Stop
         FStart_Activated_Stop = False 'Damit MDI-Form nicht aufgeschaltet wird als Hintergrund
-        My.Computer.FileSystem.CurrentDirectory = UrPfad & "Daten\"
+        My.Computer.FileSystem.CurrentDirectory = UrPfad & "DATEN\"
         command.CommandText = "SELECT Version FROM AnzeigeDat WHERE Version > 0"
         dataReader = command.ExecuteReader
 DatenAuslesen:
