@@ -208,6 +208,7 @@ Friend Class FStart
         Dim DtMng As New Dateienmanager
         Dim Tage As DatumTyp
         Dim Vorher As Short = 0
+        Dim TNr As Integer
         ChDir(TempO)
         command.Parameters.Clear()
         command.CommandText = "SELECT TurnierNr FROM Datum WHERE FileNr = ?"
@@ -221,14 +222,33 @@ Friend Class FStart
 
         DtMng.Kille_TurnierDateien()
         TurnAktuellNr = Vorher + 1
-        ' Plätze und Preise des letzten Tages übernehmen
-        If Vorher > 0 Then DtMng.Hole_Listen_LetztSpiel(Vorher, TurnAktuellNr, False)
-
+        TNr = TurnAktuellNr
         Tage.Initialize()
         Tage.Turnier = ""
+        ' Ein Folgetag übernimmt die Turnierdaten des letzten Tages (Turnierart usw.)
+        If Vorher > 0 And Exists("Datum." & File) Then
+            Dim Alt As DatumTyp, i As Short
+            FileOpen(1, "Datum." & File, OpenMode.Random, , , Len(Alt))
+            For i = 1 To LOF(1) / Len(Alt)
+                FileGet(1, Alt, i)
+                If Alt.TurnierNr = Vorher Then Tage = Alt
+            Next
+            FileClose(1)
+        End If
         Tage.TurnierNr = TurnAktuellNr
         Tage.Datum = Format(Now, DatumRück)
-        Tage.DatumUhrzeit = Today
+        Tage.Gespielt = False
+        ' Altersklassen und Einstellungen des neuen Tages (FTag löscht sie bei Abbruch wieder);
+        ' Plätze und Preise vom letzten Tag, sonst aus den Vorlagen
+        If Vorher > 0 Then
+            DtMng.Hole_Listen_LetztSpiel(Vorher, TurnAktuellNr, False)
+            DtMng.holeEinstellungen(Tage.Datum, Val(File), Vorher, TNr)
+        Else
+            holeAlterklassen(TNr)
+            DtMng.holeEinstellungen(Tage.Datum, -1, 0, TNr)
+        End If
+
+        Tage.DatumUhrzeit = Now
         FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
         FilePut(1, Tage, 1)
         FileClose(1)
