@@ -82,10 +82,8 @@ Friend Class FStart
     End Function
 
     Private Sub FStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        If Not StarteProgramm() Then
-            EndeProgramm()
-            Exit Sub
-        End If
+        ' Ohne gültige Datenbank (RollBack ist gelaufen, die Verbindung zu) endet das Programm
+        If Not StarteProgramm() Then End
         toolstripLabel1.Text = ""
         toolstripLabel1.Tag = ""
         PrintCaption()
