@@ -23,6 +23,12 @@ Partial Friend Class FKlasse
     Private Hcp() As System.Windows.Forms.TextBox
     Private Klasse() As System.Windows.Forms.RadioButton
     Private Geschlecht As Short
+    Private Frame1(5) As System.Windows.Forms.GroupBox
+    Private SpArt(5) As System.Windows.Forms.ComboBox
+    Private KlassenzahlMax As Short
+    Private MDat As String
+    Private Comb1 As Short
+    Private SpeicherSperre As Boolean
 
 
     Private Sub Zehner_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
@@ -41,7 +47,7 @@ Partial Friend Class FKlasse
             n = MaxHcp - (ZahlKlassen(Geschlecht) - i - 1)
 
             k = i
-            If Me.ZEwert(k) > n Then Me.Zehner(k).SelectedIndex = Me.ZWert(n) : Einser(k).SelectedIndex = Me.EWert(n)
+            If Me.ZEwert(k) > n Then Me.Zehner(k).SelectedIndex = ZehnerWert(n) : Einser(k).SelectedIndex = EinerWert(n)
             If Me.ZEwert(k) >= Grenzwert Then Einser(k).SelectedIndex = 0 : Einser(k).Enabled = False
             ' Limits step by whole handicaps at or above Grenzwert and by tenths below it, so a
             ' limit of 12.4 makes the next class start at 12.5.
@@ -52,8 +58,8 @@ Partial Friend Class FKlasse
             For k = i + 1 To ZahlKlassen(Geschlecht) - 1
                 If KiP(Hcp(k).Text, False) > Me.ZEwert(k) Then
                     If KiP(Hcp(k).Text, False) >= Grenzwert Then j = 1.0# Else j = 0.1#
-                    Me.Zehner(k).SelectedIndex = Me.ZWert(KiP(Me.Hcp(k).Text, False))
-                    Me.Einser(k).SelectedIndex = Me.EWert(KiP(Me.Hcp(k).Text, False))
+                    Me.Zehner(k).SelectedIndex = ZehnerWert(KiP(Me.Hcp(k).Text, False))
+                    Me.Einser(k).SelectedIndex = EinerWert(KiP(Me.Hcp(k).Text, False))
                     Me.Hcp(k + 1).Text = Format(Me.Hcp(k).Text + j, "0.0")
                 End If
             Next k
@@ -64,8 +70,8 @@ Partial Friend Class FKlasse
             q = i / 10
             k = i
             If (Me.ZEwert(k)) < q Then
-                Me.Zehner(k).SelectedIndex = Me.ZWert(q)
-                Me.Einser(k).SelectedIndex = Me.EWert(q)
+                Me.Zehner(k).SelectedIndex = ZehnerWert(q)
+                Me.Einser(k).SelectedIndex = EinerWert(q)
             End If
             If (Me.ZEwert(k)) >= Grenzwert Then j = 1.0# Else j = 0.1#
             Me.Hcp(k + 1).Text = Format((Me.ZEwert(k)) + j, "0.0")
@@ -76,8 +82,8 @@ Partial Friend Class FKlasse
                     If Me.ZEwert(k) >= Me.ZEwert(k + 1) Then
                         Me.Hcp(k + 1).Text = Format(Me.ZEwert(k + 1), "0.0")
                         If KiP(Me.Hcp(k + 1).Text, False) <= Grenzwert Then j = 0.1# Else j = 1.0#
-                        Me.Zehner(k).SelectedIndex = Me.ZWert(KiP(Me.Hcp(k + 1).Text, False) - j)
-                        Me.Einser(k).SelectedIndex = Me.EWert(KiP(Me.Hcp(k + 1).Text, False) - j)
+                        Me.Zehner(k).SelectedIndex = ZehnerWert(KiP(Me.Hcp(k + 1).Text, False) - j)
+                        Me.Einser(k).SelectedIndex = EinerWert(KiP(Me.Hcp(k + 1).Text, False) - j)
                     End If
                 Next k
             End If
@@ -222,7 +228,7 @@ Partial Friend Class FKlasse
                 If z <= ZahlKlassen(Geschlecht) - 1 Then
                     ' Stored per gender and per class count, rounded to tenths. Unused slots are
                     ' zeroed.
-                    Klass(Geschlecht, ZahlKlassen(Geschlecht) - 1, z) = ZWert(IO(z + 1)) + EWert(IO(z + 1)) / 10
+                    Klass(Geschlecht, ZahlKlassen(Geschlecht) - 1, z) = ZehnerWert(IO(z + 1)) + EinerWert(IO(z + 1)) / 10
                 Else
                     Klass(Geschlecht, ZahlKlassen(Geschlecht) - 1, z) = 0
                 End If
@@ -385,5 +391,55 @@ Partial Friend Class FKlasse
 
     Private Sub Option2_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Option2.MouseDown
         ZwischenSpeicher()
+    End Sub
+
+    Private Function ZEwert(ByVal k As Short) As Single
+        ' Limit of class k as the two boxes show it: whole part plus tenths.
+        ZEwert = Val(Zehner(k).Text) + Val(Einser(k).Text) / 10
+    End Function
+
+    Private Sub HoleWerte()
+        ' Shows the stored limits of the current group and class count; Sperre keeps the
+        ' SelectedIndexChanged handlers from adjusting while the boxes are set.
+        Dim k As Short, j As Single, AltSperre As Boolean
+        AltSperre = Sperre
+        Sperre = True
+        For k = 0 To ZahlKlassen(Geschlecht) - 1
+            Zehner(k).SelectedIndex = ZehnerWert(Klass(Geschlecht, ZahlKlassen(Geschlecht) - 1, k))
+            Einser(k).SelectedIndex = EinerWert(Klass(Geschlecht, ZahlKlassen(Geschlecht) - 1, k))
+            If k < 5 Then
+                If ZEwert(k) >= Grenzwert Then j = 1.0# Else j = 0.1#
+                Hcp(k + 1).Text = Format(ZEwert(k) + j, "0.0")
+            End If
+        Next k
+        Sperre = AltSperre
+    End Sub
+
+    Private Sub HoleLetzteWerte()
+        Dim k As Short
+        ReDim LetztZehner(5)
+        For k = 0 To 5
+            LetztZehner(k) = Val(Zehner(k).Text)
+        Next k
+    End Sub
+
+    Private Sub ZwischenSpeicher()
+        ' Keeps the shown limits for the current group and class count before the selection changes.
+        Dim k As Short
+        If SpeicherSperre Then Exit Sub
+        For k = 0 To ZahlKlassen(Geschlecht) - 1
+            Klass(Geschlecht, ZahlKlassen(Geschlecht) - 1, k) = ZEwert(k)
+        Next k
+    End Sub
+
+    Private Sub Einser_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+        ' Tenths of limit i changed: the next class starts one step above it.
+        Dim i As Short, j As Single
+        If Sperre Then Exit Sub
+        i = CType(CType(eventSender, System.Windows.Forms.ComboBox).Tag, Short)
+        If ZEwert(i) >= Grenzwert Then j = 1.0# Else j = 0.1#
+        If i < 5 Then Hcp(i + 1).Text = Format(ZEwert(i) + j, "0.0")
+        HoleLetzteWerte()
+        Spielerzahl()
     End Sub
 End Class

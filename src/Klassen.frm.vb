@@ -295,9 +295,9 @@ Partial Friend Class FKlasse
                 For k = 0 To 5
                     If k <= ZahlKlassen(2) - 1 Then
                         ' The stored limit is whole part plus tenths, taken from IO(k + 1).
-                        ' Example: ZWert 18 and EWert 4 give 18.4. The second index of Klass is
+                        ' Example: ZehnerWert 18 and EinerWert 4 give 18.4. The second index of Klass is
                         ' the class count minus one.
-                        Klass(2, ZahlKlassen(2) - 1, k) = ZWert(IO(k + 1)) + EWert(IO(k + 1)) / 10
+                        Klass(2, ZahlKlassen(2) - 1, k) = ZehnerWert(IO(k + 1)) + EinerWert(IO(k + 1)) / 10
 
                     Else
                         ' Slots above the chosen class count are zeroed so no limit from a larger
@@ -312,7 +312,7 @@ Partial Friend Class FKlasse
                 z = ZahlKlassen(0)
                 For k = 0 To 5
                     If k <= ZahlKlassen(0) - 1 Then
-                        Klass(0, ZahlKlassen(0) - 1, k) = ZWert(IO(k + 1)) + EWert(IO(k + 1)) / 10
+                        Klass(0, ZahlKlassen(0) - 1, k) = ZehnerWert(IO(k + 1)) + EinerWert(IO(k + 1)) / 10
 
                     Else
                         Klass(0, ZahlKlassen(0) - 1, k) = 0
@@ -324,7 +324,7 @@ Partial Friend Class FKlasse
                 z = ZahlKlassen(1)
                 For k = 0 To 5
                     If k <= ZahlKlassen(1) - 1 Then
-                        Klass(1, ZahlKlassen(1) - 1, k) = ZWert(IO(k + 1)) + EWert(IO(k + 1)) / 10
+                        Klass(1, ZahlKlassen(1) - 1, k) = ZehnerWert(IO(k + 1)) + EinerWert(IO(k + 1)) / 10
 
                     Else
                         Klass(1, ZahlKlassen(1) - 1, k) = 0
@@ -375,7 +375,7 @@ Partial Friend Class FKlasse
                 z = ZahlKlassen(2)
                 For k = 0 To 5
                     If k <= ZahlKlassen(2) - 1 Then
-                        Klass(2, ZahlKlassen(2) - 1, k) = ZWert(IO(k + 1)) + EWert(IO(k + 1)) / 10
+                        Klass(2, ZahlKlassen(2) - 1, k) = ZehnerWert(IO(k + 1)) + EinerWert(IO(k + 1)) / 10
 
                     Else
                         Klass(2, ZahlKlassen(2) - 1, k) = 0
@@ -388,7 +388,7 @@ Partial Friend Class FKlasse
                 z = ZahlKlassen(0)
                 For k = 0 To 5
                     If k <= ZahlKlassen(0) - 1 Then
-                        Klass(0, ZahlKlassen(0) - 1, k) = ZWert(IO(k + 1)) + EWert(IO(k + 1)) / 10
+                        Klass(0, ZahlKlassen(0) - 1, k) = ZehnerWert(IO(k + 1)) + EinerWert(IO(k + 1)) / 10
 
                     Else
                         Klass(0, ZahlKlassen(0) - 1, k) = 0
@@ -400,7 +400,7 @@ Partial Friend Class FKlasse
                 z = ZahlKlassen(1)
                 For k = 0 To 5
                     If k <= ZahlKlassen(1) - 1 Then
-                        Klass(1, ZahlKlassen(1) - 1, k) = ZWert(IO(k + 1)) + EWert(IO(k + 1)) / 10
+                        Klass(1, ZahlKlassen(1) - 1, k) = ZehnerWert(IO(k + 1)) + EinerWert(IO(k + 1)) / 10
 
                     Else
                         Klass(1, ZahlKlassen(1) - 1, k) = 0
