@@ -269,7 +269,7 @@ Wiederholen:
                     Werte(i) = Rang(TempALauf(i), Rückrechnung)
                 End If
             Next
-            ArraySort(1, EndeTurnier, Werte, TempALauf, 1, 1)
+            MODULE1.Arraysort(1, EndeTurnier, Werte, TempALauf, 1, 1)
 
             For i = 1 To EndeTurnier - 1
                 If Werte(i) < Werte(i + 1) Then GoTo AusWertung
@@ -514,9 +514,9 @@ Wiederholen:
         ' res("188") puts the lowest handicap first, and res("187") the highest.
         Select Case Preistrennung
             Case res("188")
-                Arraysort(1, kmax, HandiWerte, LaufIndex, 1, 1)
+                MODULE1.Arraysort(1, kmax, HandiWerte, LaufIndex, 1, 1)
             Case res("187")
-                Arraysort(1, kmax, HandiWerte, LaufIndex, 1, -1)
+                MODULE1.Arraysort(1, kmax, HandiWerte, LaufIndex, 1, -1)
         End Select
 
         Start = 1

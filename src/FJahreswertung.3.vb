@@ -50,7 +50,7 @@ Partial Friend Class FJahreswertung
                 Next
 
 
-                Arraysort(1, AnzahlStechbewerber, Ergebnisse, Lauf2, 1, bis)
+                MODULE1.Arraysort(1, AnzahlStechbewerber, Ergebnisse, Lauf2, 1, bis)
                 ' Values come out ascending when scaled by bis; j stops at the first strictly
                 ' worse result, or at AnzahlStechbewerber when all are equal.
                 For j = 1 To AnzahlStechbewerber - 1
@@ -157,7 +157,7 @@ Partial Friend Class FJahreswertung
                     End If
                 Next
 
-                Call Arraysort(1, AnzahlStechbewerber, Ergebnisse, Lauf2, 1, bis)
+                Call MODULE1.Arraysort(1, AnzahlStechbewerber, Ergebnisse, Lauf2, 1, bis)
 
                 For j = 1 To AnzahlStechbewerber - 1
                     If Ergebnisse(j) * bis < Ergebnisse(j + 1) * bis Then Exit For

@@ -90,8 +90,8 @@ Partial Friend Class FLabel
 
         If PD_Score.PrinterSettings.SupportsColor And CheckFarbe.CheckState = System.Windows.Forms.CheckState.Checked Then
             If Not ok Then
-                ev.Graphics.FillRectangle(ColorBack_B(c(0)), L_Sc + 36, o_Sc + 9.5, 12, 58.5)   'Hinterlegung Schläger 1-9 mit Farbe des linken Mannes
-                ev.Graphics.FillRectangle(ColorBack_B(c(0)), L_Sc + 36, o_Sc + 75, 12, 58.5)  'Hinterlegung Schläger 10-18 mit Farbe des linken Mannes
+                ev.Graphics.FillRectangle(ColorBack_B(c(0)), L_Sc + 36, o_Sc + 9.5F, 12, 58.5F)   'Hinterlegung Schläger 1-9 mit Farbe des linken Mannes
+                ev.Graphics.FillRectangle(ColorBack_B(c(0)), L_Sc + 36, o_Sc + 75, 12, 58.5F)  'Hinterlegung Schläger 10-18 mit Farbe des linken Mannes
             Else
                 ' With two tees, each hole cell in the 36 to 48 column is split diagonally. The
                 ' upper-left triangle takes colour c(0) and the lower-right takes c(1).

@@ -80,7 +80,7 @@ Partial Friend Class FLabel
         DZeile(ev, 8, o_Sc - 4, Start & "#", "0,", "L", False)
         If PD_Score.PrinterSettings.SupportsColor And MitLänge And CheckFarbe.CheckState = System.Windows.Forms.CheckState.Checked Then
             If b_9_Loch = False Then
-                ev.Graphics.FillRectangle(ColorBack_B(Farbe(0)), L_Sc + 36, o_Sc + 9.5, 13.7, 58.5)
+                ev.Graphics.FillRectangle(ColorBack_B(Farbe(0)), L_Sc + 36, o_Sc + 9.5F, 13.7F, 58.5F)
                 ev.Graphics.FillRectangle(ColorBack_B(Farbe(0)), L_Sc + 36.0!, o_Sc + 75.0!, 13.7!, 58.5!)
             Else
                 ' Each hole cell is split along its diagonal. The upper-left triangle takes

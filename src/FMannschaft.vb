@@ -461,7 +461,7 @@ NaechsteMannschaft:
         If i > 1 Then .Rows.Add()
         ' Hours and minutes form the sort key, e.g. "08:30" becomes "0830". This string sort only
         ' orders times correctly with two-digit hours.
-        .Rows(i - 1).Cells(0).Value = Left(FltFlightOUT.Startzeit, 2) & Right(FltFlightOUT.Startzeit, 2)
+        .Rows(i - 1).Cells(0).Value = VB.Left(FltFlightOUT.Startzeit, 2) & VB.Right(FltFlightOUT.Startzeit, 2)
         ' Keeps the original record number so the sorted rows can be read back from the file.
         .Rows(i - 1).Cells(1).Value = i.ToString
       Next

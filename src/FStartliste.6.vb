@@ -175,7 +175,7 @@ Partial Friend Class FStartliste
 		LO2 = FreeFile
 		' Only the first record is read, and its size comes from Len(D2), so DatumTyp must match
 		' the file's layout.
-		FileOpen(LO2, "Datum.dat", OpenMode.Random, Len:=Len(D2))
+		FileOpen(LO2, "Datum.dat", OpenMode.Random, RecordLength:=Len(D2))
 		FileGet(LO2, D2, 1)
 		FileClose(LO2)
 		
@@ -185,7 +185,7 @@ Partial Friend Class FStartliste
 		InhaltS = InhaltS & Turnierart(D2.Turnierart, Nothing) & " · " & Startlist_Spielart(D2) & " · " & D_vw & VBTrenn & res("415") & ": " & DStartArt & VBTrenn
 		InhaltS = InhaltS & "" & VBTrenn
 		
-		FileOpen(LO2, "PlatzOrd.dat", OpenMode.Random, Len:=Len(SDP))
+		FileOpen(LO2, "PlatzOrd.dat", OpenMode.Random, RecordLength:=Len(SDP))
 		' The record count is the file length over the record size. An empty file gives no course
 		' lines.
 		For Z = 1 To CShort(LOF(LO2) / Len(SDP))

@@ -227,7 +227,7 @@ Partial Friend Class FStartliste
 					If Tage.Mannschaft = True Then
 						öfenen = False
 						Nr1 = FreeFile
-						FileOpen(Nr1, "Mannflight.dat", OpenMode.Random, Len:=Len(Typ))
+						FileOpen(Nr1, "Mannflight.dat", OpenMode.Random, RecordLength:=Len(Typ))
 						' Number of records is file length divided by record length; random-mode
 						' records count from 1.
 						For Nr3 = 1 To LOF(Nr1) / Len(Typ)

@@ -326,7 +326,7 @@ FehlerMeldung:
             ' Short form is day plus abbreviated month from myDTFI, which must be set before the
             ' call.
             montext = myDTFI.GetAbbreviatedMonthName((mon))
-            T = Day(myDate)
+            T = DateAndTime.Day(myDate)
             SchreibDat = T.ToString & " " & montext
         Else
             SchreibDat = myDate.ToString("d", myDTFI)

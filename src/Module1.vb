@@ -109,6 +109,12 @@ Partial Module MODULE1
     Public Const Status_NR As Short = 1
     Public Const Status_DQ As Short = 2
     Public Const Status_NA As Short = 3
+    Public Enum StatusTyp As Short
+        X = Status_NO
+        AG = Status_NR
+        DQ = Status_DQ
+        NT = Status_NA
+    End Enum
 
     Public Const St_schwer_leicht As Short = 0
     Public Const St_letzte As Short = 1
@@ -131,6 +137,25 @@ Partial Module MODULE1
     Public Const T_ProAm As Short = 6
     Public Const T_Scramble As Short = 7
     Public Const T_Australian As Short = 8
+    ' Tage.Turnierart: pair formats (two names per column) and single/team formats
+    Public Enum codeTurnierart02 As Short
+        codeEinzelstd = 0
+        codeMannschaft = 1
+        codeVierer = 2
+        codeEinzelbestform = 3
+        codeMannschaftweiblich = 4
+        codeEinzelweiblich = 5
+        codeKombinierTemp = 7
+    End Enum
+    ' Datum.CSA: CSA category, -4 to 1
+    Public Enum CSAKategorie As Short
+        MSA = -4
+        PSA = -3
+        PSAI = -2
+        JSA_II = -1
+        JSA_I = 0
+        JSA_IV = 1
+    End Enum
 
     Public Const L_Exists As Short = 1
     Public Const L_Speichern As Short = 2

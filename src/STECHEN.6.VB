@@ -1,5 +1,16 @@
 Partial Friend Class Stechen
 
+    Private Enum Turnier As Short
+        Normal = T_Einzel
+    End Enum
+
+    ' Rangtyp.Status, as the Status_* codes
+    Private Enum Spielstatus As Short
+        Verworfen = Status_NR
+        DSQ = Status_DQ
+        DNS = Status_NA
+    End Enum
+
     Friend Sub Gosub_Differenziere2(ByVal a As String, ByRef Anzahl As Short, ByRef Lauf As Long, ByVal SpA As String, ByRef Laufalt() As Short, ByRef Handi() As Single, ByRef Ges() As Single, ByRef crErgebnis() As Single, ByVal Tage As DatumTyp, ByVal Klasse As Short, ByVal PGeschlecht As Short)
 
         ' GOSUB Differenziere2

@@ -319,7 +319,7 @@ Partial Friend Class Stechen
         If Z0 > 0 Then
             ' After the loop Ra holds the last record of Spiel.dat, so Multi uses that record's
             ' SpArt, not necessarily a member's.
-            Call SortiereShort(1, Z0, BruttoSt, Multi(Ra.SpArt))
+            Call MODULE1.SortiereShort(1, Z0, BruttoSt, Multi(Ra.SpArt))
             Call SortiereSingle(1, Z0, NettoStSt, Multi(Ra.SpArt))
             Call SortiereSingle(1, Z0, NettoEx, Multi(Ra.SpArt))
             ' Only the best MannGrösse - MannStreich entries count, e.g. 6 - 2 = 4.
