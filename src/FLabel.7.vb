@@ -11,6 +11,8 @@ Partial Class FLabel
     Private Const Zoll100toMM As Single = 0.254
 #Region " Druck scorekarte 9 Flächig a-d "
     Private ColorBack_B() As Brush
+    Private ColorFore_B() As Brush
+    Private ErstGS As Boolean = True
 
 #End Region
 

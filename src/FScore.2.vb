@@ -26,6 +26,7 @@ Partial Friend Class FScore
 	''' Counts calls to Lade9, so only the first call builds the dynamic controls.
 	''' </summary>
 	Dim aq As Short
+	Dim ap As Short
 #End Region
 
 #Region "Aktionen: Optik und Vorbelegungen etc."

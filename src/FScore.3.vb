@@ -253,6 +253,22 @@ Partial Friend Class FScore
         Score(0).Focus()
         Call FSucheingabe.LoeschEintrag()
     End Sub
+    ''' <summary>
+    ''' Empties the hole fields and the totals of the saved card, ready for the next one.
+    ''' </summary>
+    Sub LeereFScore()
+        Dim i As Short
+        For i = 0 To Zahllöcher
+            Score(i).Text = ""
+            netto(i).Text = ""
+            PB(i).Text = ""
+            PN(i).Text = ""
+            Strich(i).Text = ""
+        Next i
+        For Each l As Label In New Label() {GesBru, GesNetto, Label16, Label19, Label20, Label23, Label24, Label25, Label28, Label29, L_PB1N, L_PB2N, L_PN1N, L_PN2N, L_PBOut, L_PNOut}
+            l.Text = ""
+        Next l
+    End Sub
     Private Sub DQ_MouseDown(ByVal eventSender As Object, ByVal EventArgs As System.Windows.Forms.MouseEventArgs) Handles DQ.MouseDown
         If DQ.Tag = "1" Then
             DQ_Value(True)

@@ -259,6 +259,21 @@ Partial Friend Class FTag
         End If
     End Sub
 
+    Private Function ZahlklassenMannschaft() As Boolean
+        ' A team tournament has one class only (FKlasse offers only class A), so no class limit
+        ' may be set in Datum.dat.
+        Dim DateiNr As Integer, D As DatumTyp, i As Short
+        ZahlklassenMannschaft = True
+        If Not Exists("Datum.dat") Then Exit Function
+        DateiNr = FreeFile()
+        FileOpen(DateiNr, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(DateiNr, D, 1)
+        FileClose(DateiNr)
+        For i = 0 To 5
+            If D.KlHandi_m(i) > 0 Or D.KlHandi_f(i) > 0 Or D.KlHandiE_m(i) > 0 Or D.KlHandiE_f(i) > 0 Then ZahlklassenMannschaft = False
+        Next i
+    End Function
+
     Private Function Rundenzahl() As Short
         Dim Datedatei As Integer, Tag2 As DatumTyp
         Dim SpeicherTag As Short

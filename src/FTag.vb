@@ -7,6 +7,12 @@ Partial Friend Class FTag
 	Dim Tage As DatumTyp
 	Dim Comb As Boolean
 	Dim Text3() As TextBox
+	Const MaxTage As Short = 4 ' rounds of a tournament: Bsp 0 to 2 give 2 to 4
+	Private Alba As Boolean
+	Private Erst As Boolean
+	Private KlMannschaft As Boolean
+	Private KlMannschaftsEinzel As Boolean
+	Private vw_start As Boolean
 	Public WithEvents OptionDezimal As System.Windows.Forms.RadioButton
 	Friend WithEvents LV_List1 As System.Windows.Forms.ListView
 

@@ -31,6 +31,16 @@ Partial Friend Class fplatzNeu
     ''' </summary>
     Dim Action As Integer
     Dim LetzterAbschlag As Short
+    ''' <summary>
+    ''' True while CR/slope values are stored, so the tee options do not start AbschlagClick.
+    ''' </summary>
+    Dim Eingabestop As Boolean
+    Dim Comb As Short
+    Dim LastDS As Short
+    ''' <summary>
+    ''' Column-header labels over the 27 hole columns, created at run time
+    ''' </summary>
+    Dim IndexLOben(26) As Label
 
     ''' <summary>
     ''' TextFeld BGA-Längen
