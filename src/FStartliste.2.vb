@@ -9,6 +9,10 @@ Partial Friend Class FStartliste
 	Dim Hour As String
 	Dim GChange As Boolean
 	Dim Teilnehmer As Short
+	Private Erst As Boolean
+	Private ChangeStart As Boolean
+	Private FGNeu As Boolean
+	Private Command5(2) As System.Windows.Forms.Button
 
 	Public WithEvents Start2Tees As System.Windows.Forms.RadioButton
 	Public WithEvents StartKanone As System.Windows.Forms.RadioButton
@@ -157,6 +161,71 @@ Partial Friend Class FStartliste
 		End If
 	End Function
 	
+	''' <summary>
+	''' Sets the times and tees of all flights anew for the start type now chosen.
+	''' </summary>
+	Sub ÄndereStartart()
+		Dim NeueStartzeit As String
+		If GridStart.RowCount = 0 Then Exit Sub
+		NeueStartzeit = TStartzeit_H.Text & ":" & TStartzeit_M.Text
+		If AMPM Then NeueStartzeit = NeueStartzeit & " " & UpDowmAMPM.SelectedItem
+		ÄndereStartzeit(0, GridStart.RowCount - 1, GridStart.Rows(0).Cells(2).Value, NeueStartzeit)
+		ÄndereTee(0, GridStart.RowCount - 1)
+		GChange = True
+	End Sub
+	
+	''' <summary>
+	''' Writes GridStart to Startlst.dat, one FlightTyp record per flight, and stores it in the
+	''' database (as FStartlisteLoch.speicherStartliste).
+	''' </summary>
+	Public Sub speicherStartliste()
+		Dim i, j, Satz As Short
+		Dim SaveStartlst, NewStartlst As FlightTyp
+		Dim Dateien As New Dateienmanager
+		FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+		FileGet(1, Tage, 1)
+		FileClose(1)
+		Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+		Tod("Startlst.dat")
+		FileOpen(1, "Startlst.dat", OpenMode.Random, , , Len(NewStartlst))
+		For j = 0 To GridStart.RowCount - 1 Step UpDown1.Value
+			For i = 0 To UpDown1.Value - 1
+				If i = 0 Then
+					ReDim SaveStartlst.SpNr(4), SaveStartlst.TeamNr(2), SaveStartlst.StartNr(4), SaveStartlst.Startreihe(4)
+					SaveStartlst.Kanone = WertStartart()
+					SaveStartlst.Abstand = Val(TIntervall.Text)
+					SaveStartlst.NR = GridStart.Rows(j + i).Cells(0).Value
+					SaveStartlst.TurnierNr = Tage.TurnierNr
+					SaveStartlst.Startzeit = FStartlisteLoch.speicherStartzeit(GridStart.Rows(j + i).Cells(2).Value)
+					SaveStartlst.Tee = GridStart.Rows(j + i).Cells(1).Value
+					SaveStartlst.Tee2 = TTee2.Text
+				End If
+				If PrüfString(GridStart.Rows(j + i).Cells(3).Value) <> " " Then
+					If Trim(GridStart.Rows(j + i).Cells(3).Value) <> "---" Then SaveStartlst.SpNr(i + 1) = GridStart.Rows(j + i).Cells(8).Value
+					SaveStartlst.StartNr(i + 1) = GridStart.Rows(j + i).Cells(6).Value.ToString
+					SaveStartlst.Startreihe(i + 1) = (j + i).ToString
+				End If
+			Next i
+			SaveStartlst.Zahl = CShort(UpDown1.Value)
+			SaveStartlst.Geschlecht = StartlisteTeilnehmer
+			Satz = Satz + 1
+			FilePut(1, SaveStartlst, Satz)
+			SaveStartlst = NewStartlst
+		Next j
+		FileClose(1)
+		ChangeStart = True
+		GChange = False
+		Cursor.Current = System.Windows.Forms.Cursors.Default
+		If Not Exists("Startlst.dat") Then
+			Me.Mnu_Druck.Enabled = False
+			Me.Mnu_Labels_Scorekarten.Enabled = False
+		Else
+			If Not DemoVers Then Me.Mnu_Druck.Enabled = True
+			Me.Mnu_Labels_Scorekarten.Enabled = True
+		End If
+		Dateien.Speicher_Startlst()
+	End Sub
+	
 	Sub FügeStartlisteein()
 		Dim gFlight As FlightTyp
 		Dim anz, nr1, ir, zo, fl, l, StartNr1 As Short
@@ -191,10 +260,10 @@ Partial Friend Class FStartliste
 				If Val(TIntervall.Text) = 0 Then TIntervall.Text = "10"
 				' Expects holeStartzeit to give the hours in characters 1-2 and the minutes in
 				' 4-5.
-				TStartzeit_H.Text = VB.Left(holeStartzeit(gFlight.Startzeit), 2)
-				TStartzeit_M.Text = VB.Mid(holeStartzeit(gFlight.Startzeit), 4, 2)
+				TStartzeit_H.Text = VB.Left(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 2)
+				TStartzeit_M.Text = VB.Mid(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 4, 2)
                 If AMPM Then
-                    UpDowmAMPM.SelectedItem = VB.Left(holeStartzeit(gFlight.Startzeit), 2)
+                    UpDowmAMPM.SelectedItem = VB.Left(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 2)
                 End If
 				TTee.Text = gFlight.Tee.ToString
 				TTee2.Text = gFlight.Tee2.ToString
@@ -211,7 +280,7 @@ Partial Friend Class FStartliste
 				' Columns are 0 flight number, 1 tee, 2 start time, and 3 to 11 the nine titel
 				' entries. Column 11 is compared with group numbers below and is rewritten by
 				' BeschrifteLetzteReihe.
-				GridStart.Rows.Add(New Object() {fl, gFlight.Tee, holeStartzeit(gFlight.Startzeit), titel(0), titel(1), titel(2), titel(3), titel(4), titel(5), titel(6), titel(7), titel(8)})
+				GridStart.Rows.Add(New Object() {fl, gFlight.Tee, FStartlisteLoch.holeStartzeit(gFlight.Startzeit), titel(0), titel(1), titel(2), titel(3), titel(4), titel(5), titel(6), titel(7), titel(8)})
 
 				If nr1 = Teilnehmer Then
 					nr1 = 0

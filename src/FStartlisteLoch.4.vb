@@ -1,5 +1,9 @@
 Partial Friend Class FStartlisteLoch
 	Inherits System.Windows.Forms.Form
+	Private Shared IsInitializing As Boolean
+	Dim Hour As String
+	Private FGNeu As Boolean
+	Private Command5(2) As System.Windows.Forms.Button
 
 	Private Sub FStartlisteLoch_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
 		MyDragCursor = New System.Windows.Forms.Cursor(CurDir() & "\3dwarro.cur")
@@ -509,4 +513,146 @@ Partial Friend Class FStartlisteLoch
         End With
     End Sub
 
+	' ÄndereStartzeit, ÄndereIntervall, ÄndereTee, BeschrifteLetzteReihe and FlightStartzeit as in FStartliste
+	Sub ÄndereStartzeit(ByRef FAnfang As Short, ByRef FEnde As Short, ByRef AlteStartzeit As String, ByRef NeueStartzeit As String)
+		Dim Intervall As Long
+		Dim xDateTime As Date
+		Dim rowStart, y As Short
+		Dim Erhöhen As Boolean
+		
+		NeueStartzeit = stringTimeadd(xDateTime, NeueStartzeit)
+		Intervall = Val(TIntervall.Text)
+		rowStart = CShort(GridStart.Rows(FAnfang).Cells(0).Value)
+		' Erhöhen tracks flight parity. After each toggle it is False on odd flight numbers, so
+		' unless StartNormal is checked the time only advances when an odd flight begins, and
+		' flights 1-2 and 3-4 each share a time. With StartKanone the time never changes.
+		If rowStart Mod 2 = 0 Then Erhöhen = True
+		'Erstmal alle gedoubelten Zeiten überschreiben
+		For y = FAnfang To FEnde
+			If Not CDbl(GridStart.Rows(y).Cells(0).Value) = rowStart Then
+				rowStart = CShort(GridStart.Rows(y).Cells(0).Value)
+				Erhöhen = Not (Erhöhen)
+				If (Not Erhöhen Or StartNormal.Checked) And Not StartKanone.Checked Then
+					xDateTime = DateAdd(DateInterval.Minute, Intervall, xDateTime)
+					' RTrim removes the space left by " tt" when myDTFI has no AM/PM designator.
+					NeueStartzeit = xDateTime.ToString(Hour & ":mm", myDTFI) & RTrim(xDateTime.ToString(" tt", myDTFI))
+				End If
+			End If
+			GridStart.Rows(y).Cells(2).Value = NeueStartzeit
+		Next y
+	End Sub
+	Sub ÄndereIntervall(ByRef FAnfang As Short, ByRef FEnde As Short)
+		Dim rowStart, y As Short
+		Dim startzeit As String = GridStart.Rows(FAnfang).Cells(2).Value
+		Dim Erhöhen As Boolean
+		Dim xDateTime As Date
+		'Intervall ändern
+		startzeit = stringTimeadd(xDateTime, startzeit)
+		Dim Intervall As Long = Val(TIntervall.Text)
+		rowStart = CShort(GridStart.Rows(FAnfang).Cells(0).Value)
+		' Same parity rule as ÄndereStartzeit, but applied here whether or not StartKanone is
+		' checked.
+		If rowStart Mod 2 = 0 Then Erhöhen = True
+		For y = FAnfang To FEnde
+			If Not CDbl(GridStart.Rows(y).Cells(0).Value) = rowStart Then
+				rowStart = CShort(GridStart.Rows(y).Cells(0).Value)
+				Erhöhen = Not (Erhöhen)
+				If (Not Erhöhen) Or StartNormal.Checked Then
+					xDateTime = DateAdd(DateInterval.Minute, Intervall, xDateTime)
+					startzeit = xDateTime.ToString(Hour & ":mm", myDTFI) & RTrim(xDateTime.ToString(" tt", myDTFI))
+				End If
+			End If
+			GridStart.Rows(y).Cells(2).Value = startzeit
+		Next y
+	End Sub
+	
+	Sub ÄndereTee(ByRef FAnfang As Short, ByRef FEnde As Short)
+		Dim y As Short
+		Dim rowStart As Short
+		Dim Erhöhen As Boolean
+		Dim Flight_Tee As Short
+		' CShort throws if TTee.Text is not numeric.
+		Dim nTee As Short = CShort(TTee.Text)
+		rowStart = CShort(GridStart.Rows(FAnfang).Cells(0).Value)
+		' Parity as in ÄndereStartzeit. With Start2Tees, Option5 writes nTee only on odd flights
+		' and Option6 writes TTee2 only on even ones; all other rows keep their tee.
+		If rowStart Mod 2 = 0 Then Erhöhen = True
+		Flight_Tee = TTee.SelectedIndex
+		If Flight_Tee = -1 Then Flight_Tee = TTee.Items.Count - 1 'Falls nichts ausgewählt wurde, den letzten Eintrag anwählen
+		Dim Itee As Short = CShort(Val(TTee.Items.Item(Flight_Tee)))
+		
+		For y = FAnfang To FEnde
+			If Not CDbl(GridStart.Rows(y).Cells(0).Value) = rowStart Then
+				rowStart = CShort(GridStart.Rows(y).Cells(0).Value)
+				Erhöhen = Not (Erhöhen)
+				If StartKanone.Checked Then
+					nTee = nTee + 1
+					' With StartKanone each new flight takes the previous entry of the TTee list,
+					' wrapping from the first entry to the last.
+					Flight_Tee = Flight_Tee - 1
+					If Flight_Tee < 0 Then Flight_Tee = TTee.Items.Count - 1 'Erster Eintrag gewählt. Jetzt müssen wir von Vorne aufrechnen ...
+					Itee = CShort(Val(TTee.Items.Item(Flight_Tee)))
+					nTee = Itee
+				End If
+			End If
+			If Start2Tees.Checked Then
+				If Option5.Checked And Not Erhöhen Then
+					GridStart.Rows(y).Cells(1).Value = nTee
+				ElseIf Option6.Checked And Erhöhen Then 
+					GridStart.Rows(y).Cells(1).Value = Val(TTee2.Text)
+				End If
+			Else
+				GridStart.Rows(y).Cells(1).Value = nTee
+			End If
+		Next y
+	End Sub
+	
+	Sub BeschrifteLetzteReihe()
+		Dim flnr, Anzahl, rowStart As Short
+		Dim NächsteStarterGruppe As Short = 1
+		Anzahl = 0
+		flnr = 0
+		For rowStart = 0 To GridStart.RowCount - 1
+			Anzahl = Anzahl + 1
+			' Every Teilnehmer rows form one group. Column 11 is the group number, and column 12
+			' is 2 on the group's last row and 1 elsewhere. With Teilnehmer = 3, rows 0-2 are
+			' group 1 and row 2 gets 2. If Teilnehmer is 0, all rows stay in group 1.
+			GridStart.Rows(rowStart).Cells(11).Value = NächsteStarterGruppe.ToString
+			GridStart.Rows(rowStart).Cells(12).Value = 1
+			If Anzahl = Teilnehmer Then
+				Anzahl = 0
+				GridStart.Rows(rowStart).Cells(12).Value = 2
+				NächsteStarterGruppe = NächsteStarterGruppe + 1
+			End If
+			' Column 13 is 2 on rows that end a flight block, i.e. DividerHeight 1 as set while
+			' loading.
+			GridStart.Rows(rowStart).Cells(13).Value = IIf(GridStart.Rows(rowStart).DividerHeight = 1, 2, 1)
+		Next rowStart
+	End Sub
+	
+	Function FlightStartzeit(ByRef FStartzeit As String, Optional ByVal immer As Boolean = False) As String
+		Dim xtime As Date
+		' With StartKanone the time is returned unchanged unless immer is set; otherwise the
+		' interval is added.
+		If StartKanone.Checked = False Or immer = True Then
+			FlightStartzeit = stringTimeadd(xtime, FStartzeit)
+			xtime = DateAdd(DateInterval.Minute, Val(TIntervall.Text), xtime)
+			FlightStartzeit = xtime.ToString(Hour & ":mm", myDTFI) & RTrim(xtime.ToString(" tt", myDTFI))
+		Else 
+			FlightStartzeit = FStartzeit
+		End If
+	End Function
+	
+	''' <summary>
+	''' Sets the times and tees of all flights anew for the start type now chosen.
+	''' </summary>
+	Sub ÄndereStartart()
+		Dim NeueStartzeit As String
+		If GridStart.RowCount = 0 Then Exit Sub
+		NeueStartzeit = TStartzeit_H.Text & ":" & TStartzeit_M.Text
+		If AMPM Then NeueStartzeit = NeueStartzeit & " " & UpDowmAMPM.SelectedItem
+		ÄndereStartzeit(0, GridStart.RowCount - 1, GridStart.Rows(0).Cells(2).Value, NeueStartzeit)
+		ÄndereTee(0, GridStart.RowCount - 1)
+		GChange = True
+	End Sub
 End Class

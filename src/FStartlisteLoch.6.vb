@@ -386,7 +386,7 @@ Partial Friend Class FStartlisteLoch
 	''' minutes in 4-5. Any "P" adds 12 unless the hour is 12, and any "A" turns 12 into 0. For
 	''' example "01:30 PM" gives "13:30", "12:15 AM" gives "00:15" and "12:00 PM" stays "12:00".
 	''' </summary>
-	Public Function speicherStartzeit(ByVal Zeit As String) As String
+	Public Shared Function speicherStartzeit(ByVal Zeit As String) As String
 		'* Wandelt eine Startzeit mit AM/PM in das 24-Stunden-Format um
 		Dim H, M As Integer
 
@@ -408,7 +408,7 @@ Partial Friend Class FStartlisteLoch
 	''' Shows a stored 24-hour time in the current display format. With AMPM, "00:05" becomes "12:05
 	''' AM" and "13:40" becomes "01:40 PM". Without it the text is returned unchanged.
 	''' </summary>
-	Public Function holeStartzeit(ByVal Zeit As String) As String
+	Public Shared Function holeStartzeit(ByVal Zeit As String) As String
 		'Startzeit Anzeige (zeitP/A) - das aktuelle Format holen
 		Dim M, H As Integer
 		Dim AMPM_Boo As String
