@@ -42,5 +42,118 @@ Partial Friend Class Dateienmanager
 
     End Sub
 
+    ''' <summary>
+    ''' Stores Mannschaft.&lt;File&gt; (all teams of the file) and Mannflight.dat (the team flights
+    ''' of this tournament) in the tables Mannschaft and Mannflights, as Hole_TournamentDateien and
+    ''' Hole_TurnierDateien read them back.
+    ''' </summary>
+    Sub Speicher_Mannschaft()
+        Dim M As MannschaftTyp, MF As MannFlightTyp
+        Dim X As Short
 
+        Call Tod_DBank("Mannschaft")
+        If Exists("Mannschaft." & File) Then
+            FileOpen(1, "Mannschaft." & File, OpenMode.Random, , , Len(M))
+            For X = 1 To LOF(1) / Len(M)
+                FileGet(1, M, X)
+                command.CommandText = "INSERT INTO Mannschaft (FileNr, TurnierNr, MannNr, MannName, GesBrutto, GesNettostamm, crErgebnis) VALUES (?, ?, ?, ?, ?, ?, ?)"
+                command.Parameters.Clear()
+                command.Parameters.AddWithValue("@FileNr", CShort(Val(File)))
+                command.Parameters.AddWithValue("@TurnierNr", M.TurnierNr)
+                command.Parameters.AddWithValue("@MannNr", M.MannNR)
+                command.Parameters.AddWithValue("@MannName", RTrim(If(M.Mannschaftsname, "")))
+                command.Parameters.AddWithValue("@GesBrutto", M.GesBrutto)
+                command.Parameters.AddWithValue("@GesNettostamm", M.GesNettostamm)
+                command.Parameters.AddWithValue("@crErgebnis", M.crErgebnis)
+                command.ExecuteNonQuery()
+            Next X
+            command.Parameters.Clear()
+            FileClose(1)
+        End If
+
+        Call Tod_DBank("Mannflights", False, True)
+        If Exists("Mannflight.dat") Then
+            FileOpen(1, "Mannflight.dat", OpenMode.Random, , , Len(MF))
+            For X = 1 To LOF(1) / Len(MF)
+                FileGet(1, MF, X)
+                command.CommandText = "INSERT INTO Mannflights (FileNr, TurnierNr, MannNr, TeamNr, Lauf) VALUES (?, ?, ?, ?, ?)"
+                command.Parameters.Clear()
+                command.Parameters.AddWithValue("@FileNr", CShort(Val(File)))
+                command.Parameters.AddWithValue("@TurnierNr", MF.TurnierNr)
+                command.Parameters.AddWithValue("@MannNr", MF.MannNR)
+                command.Parameters.AddWithValue("@TeamNr", MF.TeamNr)
+                command.Parameters.AddWithValue("@Lauf", MF.Lauf)
+                command.ExecuteNonQuery()
+            Next X
+            command.Parameters.Clear()
+            FileClose(1)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Stores Lochmannschaft.dat in the table Lochmannschaft, as Hole_TurnierDateien reads it
+    ''' back (SpV and StV ten times larger).
+    ''' </summary>
+    Sub Speicher_LochMannschaft()
+        Dim L As LochMannschaftTyp
+        Dim X As Short
+
+        Call Tod_DBank("Lochmannschaft", False, True)
+        If Exists("Lochmannschaft.dat") Then
+            FileOpen(1, "Lochmannschaft.dat", OpenMode.Random, , , Len(L))
+            For X = 1 To LOF(1) / Len(L)
+                FileGet(1, L, X)
+                command.CommandText = "INSERT INTO Lochmannschaft (FileNr, TurnierNr, LaufNr, MannNr1, MannNr2, Mannschaftsname1, Mannschaftsname2, Ergebnis1, Ergebnis2, MannschaftAB, StartNr, Mannschaftsname, MannNr, Startreihe, StV, SpV, TSpV) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)"
+                command.Parameters.Clear()
+                command.Parameters.AddWithValue("@FileNr", CInt(Val(File)))
+                command.Parameters.AddWithValue("@TurnierNr", L.TurnierNr)
+                command.Parameters.AddWithValue("@LaufNr", L.LaufNr)
+                command.Parameters.AddWithValue("@MannNr1", L.MannNR1)
+                command.Parameters.AddWithValue("@MannNr2", L.MannNR2)
+                command.Parameters.AddWithValue("@Mannschaftsname1", RTrim(If(L.Mannschaftsname1, "")))
+                command.Parameters.AddWithValue("@Mannschaftsname2", RTrim(If(L.Mannschaftsname2, "")))
+                command.Parameters.AddWithValue("@Ergebnis1", RTrim(If(L.Ergebnis1, "")))
+                command.Parameters.AddWithValue("@Ergebnis2", RTrim(If(L.Ergebnis2, "")))
+                command.Parameters.AddWithValue("@MannschaftAB", RTrim(If(L.MannschaftAB, "")))
+                command.Parameters.AddWithValue("@StartNr", L.StartNr)
+                command.Parameters.AddWithValue("@Mannschaftsname", RTrim(If(L.Mannschaftsname, "")))
+                command.Parameters.AddWithValue("@MannNr", L.MannNr)
+                command.Parameters.AddWithValue("@Startreihe", L.Startreihe)
+                command.Parameters.AddWithValue("@StV", CInt(L.StV * 10))
+                command.Parameters.AddWithValue("@SpV", CInt(L.SpV * 10))
+                command.Parameters.AddWithValue("@TSpV", RTrim(If(L.TSpV, "")))
+                command.ExecuteNonQuery()
+            Next X
+            command.Parameters.Clear()
+            FileClose(1)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Rebuilds all working files of the open file and tournament from the database, e.g. after
+    ''' RollBack has put back the saved database.
+    ''' </summary>
+    Public Sub Hole_General_Dateien()
+        Hole_TournamentDateien()
+        Hole_TurnierDateien(TurnAktuellNr)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the owner's name from the table Eigner into Eigner. False when the table cannot be
+    ''' read. Handicap, DefKenn and DemoVers are left as they are.
+    ''' </summary>
+    Public Function Nutzerdaten(ByRef Eigner As String, ByRef Handicap() As Integer, ByRef DefKenn As String, ByRef DemoVers As Boolean) As Boolean
+        Try
+            command.CommandText = "SELECT Eignername FROM Eigner"
+            dataReader = command.ExecuteReader
+            Eigner = ""
+            If dataReader.Read Then
+                If Not DBNull.Value.Equals(dataReader("Eignername")) Then Eigner = RTrim(dataReader("Eignername"))
+            End If
+            dataReader.Close()
+            Nutzerdaten = True
+        Catch
+            If dataReader IsNot Nothing Then dataReader.Close()
+        End Try
+    End Function
 End Class
