@@ -512,4 +512,47 @@ NaechsteMannschaft:
   End Sub
 #End Region
 
+  ''' <summary>
+  ''' Keeps the rows of GridNamen as they stand after loading or saving, so RenoviereNamenliste can
+  ''' put them back when GridStart is rebuilt for another team.
+  ''' </summary>
+  Private NamenlisteGesichert As New List(Of Object())
+
+  Sub SpeicherNamenliste()
+    NamenlisteGesichert.Clear()
+    For Each Reihe As DataGridViewRow In GridNamen.Rows
+      If Not Reihe.IsNewRow Then NamenlisteGesichert.Add((From Zelle As DataGridViewCell In Reihe.Cells Select Zelle.Value).ToArray())
+    Next
+  End Sub
+
+  Sub RenoviereNamenliste()
+    GridNamen.Rows.Clear()
+    For Each Werte As Object() In NamenlisteGesichert
+      GridNamen.Rows.Add(Werte)
+    Next
+  End Sub
+
+  ' as FStartliste.BeschrifteLetzteReihe
+	Sub BeschrifteLetzteReihe()
+		Dim flnr, Anzahl, rowStart As Short
+		Dim NächsteStarterGruppe As Short = 1
+		Anzahl = 0
+		flnr = 0
+		For rowStart = 0 To GridStart.RowCount - 1
+			Anzahl = Anzahl + 1
+			' Every Teilnehmer rows form one group. Column 11 is the group number, and column 12
+			' is 2 on the group's last row and 1 elsewhere. With Teilnehmer = 3, rows 0-2 are
+			' group 1 and row 2 gets 2. If Teilnehmer is 0, all rows stay in group 1.
+			GridStart.Rows(rowStart).Cells(11).Value = NächsteStarterGruppe.ToString
+			GridStart.Rows(rowStart).Cells(12).Value = 1
+			If Anzahl = Teilnehmer Then
+				Anzahl = 0
+				GridStart.Rows(rowStart).Cells(12).Value = 2
+				NächsteStarterGruppe = NächsteStarterGruppe + 1
+			End If
+			' Column 13 is 2 on rows that end a flight block, i.e. DividerHeight 1 as set while
+			' loading.
+			GridStart.Rows(rowStart).Cells(13).Value = IIf(GridStart.Rows(rowStart).DividerHeight = 1, 2, 1)
+		Next rowStart
+	End Sub
 End Class
