@@ -16,6 +16,9 @@ Partial Class FSucheingabe
 	' One entry per participant (or team): NR, Name, Club, Stamm, Geschlecht, XAlter, Pro,
 	' Jahrgang, team member numbers (Short(), Nothing for a player).
 	Dim Liste As New List(Of Object())
+	' Game type (Z/S/P) and playing handicap of the chosen entry, for FResults.
+	Public SpArt As String = ""
+	Public Spielvorgabe As Single
 
 	Private Sub FSucheingabe_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
 		' Loaded on every show: the cards and MFlag change between shows.
@@ -225,8 +228,16 @@ Partial Class FSucheingabe
 			Grid1.Rows.Add(New Object() {Name(i), Club(i), SpNr(i), IIf(ZahlT = 1, V, THcp(i)).ToString, E(0), Stamm(i).ToString, Geschlecht(i), PNr, NK, IIf(ZahlT = 1, AK, 0S)})
 		Next
 		If E(8) Is Nothing Then SpielerDatei(1, Sp)
+		SpArt = SpA
+		Spielvorgabe = V
 
-		FülleFScore(E, V, SpA, PNr)
+		' A results-only day has no hole card (FResults).
+		If Tage.Resultonly Then
+			Dim R As Rangtyp
+			If (MFlag = 2 Or MFlag = 3) AndAlso LeseKarte(E(0), R) Then Check_AK.Checked = (R.AK = 1)
+		Else
+			FülleFScore(E, V, SpA, PNr)
+		End If
 		Return True
 	End Function
 
@@ -239,8 +250,6 @@ Partial Class FSucheingabe
 		Dim R As Rangtyp
 		Dim Hand(17) As Short
 		Dim Ind, GPar As Short
-		Dim n, i As Integer
-		Dim Gefunden As Boolean
 
 		HolePlatzDat(PNr, PlZu)
 		With FScore.Image1
@@ -278,21 +287,7 @@ Partial Class FSucheingabe
 		Next
 
 		If MFlag = 2 Or MFlag = 3 Then
-			ReDim R.TeamNr(3)
-			ReDim R.TeamHandi(3)
-			ReDim R.Brutto(17)
-			ReDim R.Netto(17)
-			n = FreeFile()
-			FileOpen(n, "Spiel.dat", OpenMode.Random, , , Len(R))
-			For i = 1 To LOF(n) / Len(R)
-				FileGet(n, R, i)
-				If R.NR = E(0) Then
-					Gefunden = True
-					Exit For
-				End If
-			Next
-			FileClose(n)
-			If Gefunden Then
+			If LeseKarte(E(0), R) Then
 				Check_AK.Checked = (R.AK = 1)
 				For Ind = 0 To IIf(Tage._9Lochturnier, 8, 17)
 					FScore.Score(Ind).Text = SchreibScore(R.Brutto(Ind), True)
@@ -306,4 +301,26 @@ Partial Class FSucheingabe
 		BerechneSummen(E(0))
 		FScore.Versetze_Handi(SpA)
 	End Sub
+
+	''' <summary>
+	''' The stored card (Spiel.dat) of player or team Nr.
+	''' </summary>
+	Public Function LeseKarte(ByVal Nr As Short, ByRef R As Rangtyp) As Boolean
+		Dim n, i As Integer
+		ReDim R.TeamNr(3)
+		ReDim R.TeamHandi(3)
+		ReDim R.Brutto(17)
+		ReDim R.Netto(17)
+		If Not Exists("Spiel.dat") Then Return False
+		n = FreeFile()
+		FileOpen(n, "Spiel.dat", OpenMode.Random, , , Len(R))
+		For i = 1 To LOF(n) / Len(R)
+			FileGet(n, R, i)
+			If R.NR = Nr Then
+				LeseKarte = True
+				Exit For
+			End If
+		Next
+		FileClose(n)
+	End Function
 End Class
