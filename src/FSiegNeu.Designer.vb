@@ -2,12 +2,48 @@
 	Inherits System.Windows.Forms.Form
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+		Me.Label1 = New System.Windows.Forms.Label
+		Me.Grid1 = New System.Windows.Forms.DataGridView
+		Me.Command1 = New System.Windows.Forms.Button
+		Me.Command3 = New System.Windows.Forms.Button
 		Me.Command2 = New System.Windows.Forms.Button
+		Me.PD_Sieger = New System.Drawing.Printing.PrintDocument
+		CType(Me.Grid1, System.ComponentModel.ISupportInitialize).BeginInit()
 		Me.SuspendLayout()
+		'
+		'Label1
+		'
+		Me.Label1.Location = New System.Drawing.Point(12, 8)
+		Me.Label1.Size = New System.Drawing.Size(776, 48)
+		Me.Label1.Name = "Label1"
+		'
+		'Grid1
+		'
+		Me.Grid1.Location = New System.Drawing.Point(12, 60)
+		Me.Grid1.Size = New System.Drawing.Size(776, 444)
+		Me.Grid1.Name = "Grid1"
+		Me.Grid1.AllowUserToAddRows = False
+		Me.Grid1.AllowUserToDeleteRows = False
+		Me.Grid1.ReadOnly = True
+		Me.Grid1.RowHeadersVisible = False
+		'
+		'Command1
+		'
+		Me.Command1.Location = New System.Drawing.Point(532, 514)
+		Me.Command1.Size = New System.Drawing.Size(80, 26)
+		Me.Command1.Name = "Command1"
+		Me.Command1.Text = "Drucken"
+		'
+		'Command3
+		'
+		Me.Command3.Location = New System.Drawing.Point(620, 514)
+		Me.Command3.Size = New System.Drawing.Size(80, 26)
+		Me.Command3.Name = "Command3"
+		Me.Command3.Text = "HTML"
 		'
 		'Command2
 		'
-		Me.Command2.Location = New System.Drawing.Point(548, 444)
+		Me.Command2.Location = New System.Drawing.Point(708, 514)
 		Me.Command2.Size = New System.Drawing.Size(80, 26)
 		Me.Command2.Name = "Command2"
 		Me.Command2.Text = "Schließen"
@@ -17,8 +53,12 @@
 		'
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-		Me.ClientSize = New System.Drawing.Size(640, 480)
+		Me.ClientSize = New System.Drawing.Size(800, 550)
 		Me.Controls.Add(Me.Command2)
+		Me.Controls.Add(Me.Command3)
+		Me.Controls.Add(Me.Command1)
+		Me.Controls.Add(Me.Grid1)
+		Me.Controls.Add(Me.Label1)
 		Me.CancelButton = Me.Command2
 		Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
 		Me.MaximizeBox = False
@@ -27,10 +67,16 @@
 		Me.ShowInTaskbar = False
 		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
 		Me.Text = "Siegerehrung"
+		CType(Me.Grid1, System.ComponentModel.ISupportInitialize).EndInit()
 		Me.ResumeLayout(False)
 		Me.PerformLayout()
 
 	End Sub
 #End Region 
+	Friend WithEvents Label1 As System.Windows.Forms.Label
+	Friend WithEvents Grid1 As System.Windows.Forms.DataGridView
+	Friend WithEvents Command1 As System.Windows.Forms.Button
+	Friend WithEvents Command3 As System.Windows.Forms.Button
 	Friend WithEvents Command2 As System.Windows.Forms.Button
+	Friend WithEvents PD_Sieger As System.Drawing.Printing.PrintDocument
 End Class
