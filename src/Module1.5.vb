@@ -340,7 +340,7 @@ Partial Module MODULE1
 
         Dim Num, Num2, i, Zeilen As Integer
         Dim Neu As Short
-        Dim Dm As Dateienmanager
+        Dim Dm As New Dateienmanager
 
         Dim Team1 As TeamNeutyp
         Dim nix As Boolean
@@ -376,13 +376,13 @@ Partial Module MODULE1
         FileClose(Num)
         FileClose(Num2)
 
-        Tod("Teamfile.dat")
+        Tod("TeamFile.dat")
 
 
         ' Rename fails if the target exists, so the old team file has to go first. If no team
         ' survives, no team file is left at all.
         If Neu > 0 Then
-            Rename("Kopie.dat", "Teamfile.dat")
+            Rename("Kopie.dat", "TeamFile.dat")
         Else
             Tod("Kopie.dat")
         End If
