@@ -63,6 +63,8 @@ Partial Class FPLatzzuordnung
 
 	Private Sub ZeigeListe()
 		Dim Tee As String
+		Dim War As Boolean = Lädt
+		Lädt = True
 		With Grid1
 			.Rows.Clear()
 			.ColumnCount = 9
@@ -85,6 +87,7 @@ Partial Class FPLatzzuordnung
 				wandlePlatzfolge(Satz.Platzfolge), Tee, String.Format("{0:0.0}", Satz.CR) & " / " & Satz.Slope.ToString, Satz.PPar})
 		Next
 		Grid1.ClearSelection()
+		Lädt = War
 		CmdÄndern.Enabled = False
 		CmdLöschen.Enabled = False
 	End Sub
