@@ -408,13 +408,13 @@ Step7:
     '*****************************
     '*** WebBrowser
     '*****************************
-    Private Sub FWeb_Closed(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub FWeb_Closed(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Closed
         ' This gives up FStart's topmost state and releases the form when the window closes.
         FStart.TopMost = False
         Dispose()
     End Sub
 
-    Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
         '-- ausdrucken
         Dim neues As PrintDialog
 
@@ -479,7 +479,7 @@ Step7:
         End If
     End Function
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim erg As Long
         Dim Caption As String 'V3.5.49
 

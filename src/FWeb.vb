@@ -7,10 +7,11 @@ Partial Friend Class FWeb
 	Dim DocNameDruck As String
     Dim DocName As String
     Dim objWord As Word.Application
-    Dim HTML_Pfad As String
+    Dim HTML_Pfad As String = TempO & "\HTML\"
     Dim Eröffnet As Boolean
     Dim EndeDokument1 As String
     Dim EndeDokument2 As String
+    Private Const vbBlack As Integer = 0
 
     Public WithEvents Command2 As System.Windows.Forms.Button
     Public WithEvents Command1 As System.Windows.Forms.Button
@@ -152,12 +153,12 @@ fin:
 
     End Sub
 
-    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         FStart.TopMost = False
         Me.Dispose()
     End Sub
 
-    Private Sub FWeb_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FWeb_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         Me.Refresh()
         Text = "Dokument: " & DocName
         Command2.Enabled = VB.IIf(DocNameDruck = "", False, True)
@@ -166,7 +167,7 @@ fin:
         Eröffnet = False
     End Sub
 
-    Private Sub FWeb_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub FWeb_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         On Error Resume Next
         My.Computer.FileSystem.DeleteDirectory(HTML_Pfad, FileIO.DeleteDirectoryOption.DeleteAllContents)
         PrüfOrdner(TempO & "\HTML")
@@ -175,7 +176,7 @@ fin:
 
 
 
-    Private Sub FWeb_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FWeb_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Button1.Text = res(574)
         Command2.Text = res(307)
@@ -192,5 +193,10 @@ fin:
             .Width = Me.ClientSize.Width
         End With
     End Sub
+
+    ' Footer line of the winners document: program name and version.
+    Private Function EndeDokument() As String
+        EndeDokument = My.Application.Info.Title & " " & My.Application.Info.Version.ToString()
+    End Function
 
 End Class

@@ -438,6 +438,7 @@ Namespace Global.Microsoft.Office.Interop.Word
 
         ' A paragraph mark (vbCr, or vbCrLf) in the text starts a new paragraph.
         Public Sub InsertBefore(Text As String)
+            If Text Is Nothing Then Text = ""
             Dim Teile() As String = Replace(Text, vbCrLf, vbCr).Split(CChar(vbCr))
             Dim Ziel As Paragraph = Absätze()(0)
             For i As Integer = 0 To Teile.Length - 2
