@@ -1039,9 +1039,10 @@ Namespace Global.Microsoft.Office.Interop.Word
                 If TypeOf O Is Paragraph Then
                     Dim P As Paragraph = DirectCast(O, Paragraph)
                     Dim E As New XElement("p")
-                    If P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter Then E.Add(New XAttribute("style", "text-align: center"))
-                    Dim Text As String = If(P.Text = "", ChrW(160), P.Text)
-                    If P.Fett <> 0 Then E.Add(New XElement("b", Text)) Else E.Add(Text)
+                    Dim Stil As String = If(P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter, "text-align: center; ", "") &
+                                         If(P.Fett <> 0, "font-weight: bold; ", "")
+                    If Stil <> "" Then E.Add(New XAttribute("style", Stil.TrimEnd()))
+                    E.Add(If(P.Text = "", ChrW(160), P.Text))
                     L.Add(E)
                 Else
                     Dim Tab As Table = DirectCast(O, Table)
@@ -1090,8 +1091,9 @@ Namespace Global.Microsoft.Office.Interop.Word
                 If E.Name = "p" Then
                     Dim P As New Paragraph(Behälter)
                     P.Text = If(E.Value = ChrW(160), "", E.Value)
-                    If E.Element("b") IsNot Nothing Then P.Fett = -1
-                    If CStr(E.Attribute("style")) = "text-align: center" Then P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter
+                    Dim Stil As String = CStr(E.Attribute("style"))
+                    If Stil IsNot Nothing AndAlso Stil.Contains("font-weight: bold") Then P.Fett = -1
+                    If Stil IsNot Nothing AndAlso Stil.Contains("text-align: center") Then P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter
                     Behälter.Add(P)
                 ElseIf E.Name = "table" Then
                     Dim Tab As New Table
@@ -1170,6 +1172,17 @@ Namespace Global.Microsoft.Office.Interop.Word
             Next
         End Sub
 
+        ' The fonts live until the printout is done: under Mono the page is drawn out later.
+        Private ReadOnly mSchriften As New Dictionary(Of String, System.Drawing.Font)
+
+        Private Function Schrift(Größe As Single, Fett As Boolean) As System.Drawing.Font
+            Dim Schlüssel As String = Größe & "/" & Fett
+            If Not mSchriften.ContainsKey(Schlüssel) Then
+                mSchriften(Schlüssel) = New System.Drawing.Font("Arial", Größe, If(Fett, System.Drawing.FontStyle.Bold, System.Drawing.FontStyle.Regular))
+            End If
+            Return mSchriften(Schlüssel)
+        End Function
+
         Friend Sub Drucke(Kopien As Short)
             Using Pd As New System.Drawing.Printing.PrintDocument
                 Pd.PrinterSettings.Copies = Kopien
@@ -1177,10 +1190,14 @@ Namespace Global.Microsoft.Office.Interop.Word
                 mNächste = 0
                 Pd.Print()
             End Using
+            For Each F As System.Drawing.Font In mSchriften.Values : F.Dispose() : Next
         End Sub
 
         Private Sub Seite(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
-            Dim Rand As System.Drawing.Rectangle = e.MarginBounds
+            ' Drawn in points: under Mono a printout places text in points whatever the page unit.
+            e.Graphics.PageUnit = System.Drawing.GraphicsUnit.Point
+            Dim M As System.Drawing.Rectangle = e.MarginBounds
+            Dim Rand As New System.Drawing.RectangleF(M.Left * 0.72F, M.Top * 0.72F, M.Width * 0.72F, M.Height * 0.72F)
             Dim Y As Single = Rand.Top
             While mNächste < mZeilen.Count
                 Dim Höhe As Single = Zeichne(e.Graphics, mZeilen(mNächste), Rand.Left, Y, Rand.Width, False)
@@ -1192,27 +1209,39 @@ Namespace Global.Microsoft.Office.Interop.Word
             e.HasMorePages = mNächste < mZeilen.Count AndAlso Not mNurErsteSeite
         End Sub
 
+        ' Line height in points.
+        Private Shared Function Zeilenhöhe(F As System.Drawing.Font) As Single
+            Return F.SizeInPoints * 1.25F
+        End Function
+
+        ' Text is drawn line by line at a point and cut to the width (no StringFormat, no measuring
+        ' with a width: under Mono a printout then draws no more text into rectangles).
+        Private Shared Function Passend(G As System.Drawing.Graphics, Text As String, F As System.Drawing.Font, Breite As Single) As String
+            While Text.Length > 0 AndAlso G.MeasureString(Text, F).Width > Breite
+                Text = Text.Substring(0, Text.Length - 1)
+            End While
+            Return Text
+        End Function
+
         ' Draws one paragraph or table row (only measures it when Malen is False); returns its height.
         Private Function Zeichne(G As System.Drawing.Graphics, O As Object, X As Single, Y As Single, Breite As Single, Malen As Boolean) As Single
             If TypeOf O Is Paragraph Then
                 Dim P As Paragraph = DirectCast(O, Paragraph)
-                Using F As New System.Drawing.Font("Arial", Math.Max(P.FontSize, 4), If(P.Fett <> 0, System.Drawing.FontStyle.Bold, System.Drawing.FontStyle.Regular))
-                    Dim Format As New System.Drawing.StringFormat
-                    If P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter Then Format.Alignment = System.Drawing.StringAlignment.Center
-                    Format.SetTabStops(0, {50.0F})
-                    Dim Text As String = If(P.Text = "", " ", P.Text)
-                    Dim H As Single = G.MeasureString(Text, F, CInt(Breite), Format).Height
-                    If Malen Then G.DrawString(Text, F, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(X, Y, Breite, H), Format)
-                    Return H
-                End Using
+                Dim PF As System.Drawing.Font = Schrift(Math.Max(P.FontSize, 4), P.Fett <> 0)
+                Dim Text As String = Passend(G, P.Text.Replace(vbTab, "    "), PF, Breite)
+                Dim H As Single = Zeilenhöhe(PF)
+                Dim Start As Single = X
+                If P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter Then Start = X + (Breite - G.MeasureString(Text, PF).Width) / 2
+                If Malen Then G.DrawString(Text, PF, System.Drawing.Brushes.Black, Start, Y)
+                Return H
             End If
             Dim Zeile As Row = DirectCast(O, Row)
             Dim Tab As Table = mTabelleVon(Zeile)
-            ' Column widths in points become 1/100 inch; unset widths share what is left.
+            ' Unset column widths share what is left.
             Dim Breiten(Zeile.Zellen.Count - 1) As Single
             Dim Gesetzt As Single = 0, Offen As Integer = 0
             For i As Integer = 0 To Breiten.Length - 1
-                Breiten(i) = If(i < Tab.Breiten.Count, Tab.Breiten(i) * 100 / 72, 0)
+                Breiten(i) = If(i < Tab.Breiten.Count, Tab.Breiten(i), 0)
                 Gesetzt += Breiten(i)
                 If Breiten(i) = 0 Then Offen += 1
             Next
@@ -1220,29 +1249,31 @@ Namespace Global.Microsoft.Office.Interop.Word
                 If Breiten(i) = 0 Then Breiten(i) = Math.Max(Breite - Gesetzt, Breite / 2) / Math.Max(Offen, 1)
             Next
             Dim Höhe As Single = 0
-            Using F As New System.Drawing.Font("Arial", 8)
-                Dim Links As Single = X
-                For i As Integer = 0 To Breiten.Length - 1
-                    Dim Z As Cell = Zeile.Zellen(i)
-                    If Z.VerdecktVon Is Nothing Then
-                        Dim W As Single = Breiten(i)
-                        For k As Integer = i + 1 To Math.Min(i + Z.Spaltenspanne - 1, Breiten.Length - 1) : W += Breiten(k) : Next
-                        Dim Text As String = String.Join(vbLf, Dateien.AbsätzeIn(Z.Inhalt).Select(Function(P) P.Text))
-                        Dim H As Single = G.MeasureString(Text & " ", F, CInt(Math.Max(W - 4, 1))).Height + 2
-                        Höhe = Math.Max(Höhe, H)
-                        If Malen Then G.DrawString(Text, F, System.Drawing.Brushes.Black, New System.Drawing.RectangleF(Links + 2, Y + 1, W - 4, H))
+            Dim F As System.Drawing.Font = Schrift(8, False)
+            Dim Links As Single = X
+            For i As Integer = 0 To Breiten.Length - 1
+                Dim Z As Cell = Zeile.Zellen(i)
+                If Z.VerdecktVon Is Nothing Then
+                    Dim W As Single = Breiten(i)
+                    For k As Integer = i + 1 To Math.Min(i + Z.Spaltenspanne - 1, Breiten.Length - 1) : W += Breiten(k) : Next
+                    Dim Absätze As List(Of Paragraph) = Dateien.AbsätzeIn(Z.Inhalt)
+                    Höhe = Math.Max(Höhe, Zeilenhöhe(F) * Absätze.Count + 2)
+                    If Malen Then
+                        For k As Integer = 0 To Absätze.Count - 1
+                            G.DrawString(Passend(G, Absätze(k).Text.Replace(vbTab, " "), F, W - 4), F, System.Drawing.Brushes.Black, Links + 2, Y + 1 + k * Zeilenhöhe(F))
+                        Next
                     End If
+                End If
+                Links += Breiten(i)
+            Next
+            Höhe = Math.Max(Höhe, Zeile.Height)
+            If Malen Then
+                Links = X
+                For i As Integer = 0 To Breiten.Length - 1
+                    G.DrawRectangle(System.Drawing.Pens.Gray, Links, Y, Breiten(i), Höhe)
                     Links += Breiten(i)
                 Next
-                Höhe = Math.Max(Höhe, Zeile.Height * 100 / 72)
-                If Malen Then
-                    Links = X
-                    For i As Integer = 0 To Breiten.Length - 1
-                        G.DrawRectangle(System.Drawing.Pens.Gray, Links, Y, Breiten(i), Höhe)
-                        Links += Breiten(i)
-                    Next
-                End If
-            End Using
+            End If
             Return Höhe
         End Function
     End Class
