@@ -293,8 +293,8 @@ Namespace Global.Microsoft.Office.Interop.Word
         End Sub
 
         ' A new paragraph takes over the formatting of its neighbour, as a paragraph mark does.
-        Friend Function Kopie() As Paragraph
-            Dim P As New Paragraph(Behälter)
+        Friend Function Kopie(Optional Ziel As List(Of Object) = Nothing) As Paragraph
+            Dim P As New Paragraph(If(Ziel, Behälter))
             P.Alignment = Alignment : P.FontName = FontName : P.FontSize = FontSize : P.FontColor = FontColor
             P.Fett = Fett : P.Unterstrichen = Unterstrichen
             Return P
@@ -634,7 +634,7 @@ Namespace Global.Microsoft.Office.Interop.Word
                         If Dateien.TextVon(Ziel.Inhalt) = "" Then Ziel.Inhalt.Clear()
                         For Each O As Object In Z.Inhalt
                             If TypeOf O Is Paragraph Then
-                                Dim P As Paragraph = DirectCast(O, Paragraph).Kopie()
+                                Dim P As Paragraph = DirectCast(O, Paragraph).Kopie(Ziel.Inhalt)
                                 P.Text = DirectCast(O, Paragraph).Text
                                 Ziel.Inhalt.Add(P)
                             End If
@@ -692,7 +692,7 @@ Namespace Global.Microsoft.Office.Interop.Word
                     Dim Oben As Paragraph = Dateien.AbsätzeIn(Vorige.Zellen(C - 1).Inhalt).FirstOrDefault()
                     If Oben IsNot Nothing Then
                         Z.Inhalt.Clear()
-                        Z.Inhalt.Add(Oben.Kopie())
+                        Z.Inhalt.Add(Oben.Kopie(Z.Inhalt))
                         DirectCast(Z.Inhalt(0), Paragraph).Text = ""
                     End If
                 End If
