@@ -25,7 +25,7 @@ Partial Friend Class FWeb
         Dim ZZeile As Short
 
         Dim bstart As Boolean
-        Dim My As Short
+        Dim MyVersatz As Short
         Dim GesTableHbreite As Single
 
         Dim strTeile(30) As String
@@ -126,11 +126,11 @@ Partial Friend Class FWeb
                 Next
             End With
             Eignerzeile(objWord, t)
-            My = 0
-            ' With four header lines, template paragraph 4 is removed, and My shifts every later
+            MyVersatz = 0
+            ' With four header lines, template paragraph 4 is removed, and MyVersatz shifts every later
             ' paragraph index down by one.
             If LastIn = 4 Then
-                My = 1
+                MyVersatz = 1
                 With .ActiveDocument
                     .Range.Paragraphs(4).Range.Delete()
                 End With
@@ -145,12 +145,12 @@ Partial Friend Class FWeb
             Select Case ZZeile
                 Case 1
                     With .ActiveDocument
-                        .Range.Paragraphs(7 - My).Range.Delete()
+                        .Range.Paragraphs(7 - MyVersatz).Range.Delete()
                     End With
                 Case Is > 2
                     For Z = 3 To ZZeile
                         With .ActiveDocument
-                            .Range.Paragraphs(7 - My).Range.InsertParagraphBefore()
+                            .Range.Paragraphs(7 - MyVersatz).Range.InsertParagraphBefore()
                         End With
                     Next
             End Select
