@@ -23,7 +23,7 @@ Friend Class FStart
         Dim DefKenn As String = ""
 
         ' Programmordner; dort liegen ValteVio.resx, die Hilfe und DATEN\ValteVio.mdb
-        ProgrammPfad = My.Application.Info.DirectoryPath
+        ProgrammPfad = System.IO.Path.GetDirectoryName(GetType(FStart).Assembly.Location)
         AddDirSep(ProgrammPfad)
         UrPfad = ProgrammPfad
 

@@ -4,6 +4,7 @@ Imports ValteVio
 ' The database through the OleDb stand-in (stubs/OleDb.vb). Each test makes its own fresh database:
 ' UrPfad is a new folder, DATEN/ValteVio.mdb in it is made from ValteVio.sql (shipped beside the
 ' program) through the stand-in, and the MODULE1 globals are set as the start sets them.
+<Collection("Programm")>
 Public Class DatenbankTests
     Implements IDisposable
 
@@ -14,6 +15,7 @@ Public Class DatenbankTests
         System.IO.File.WriteAllBytes(UrPfad & "DATEN/" & DBMaster, New Byte() {})
         MODULE1.File = "1"
         Sprache = "D"
+        reader = New System.Resources.ResXResourceSet(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ValteVio.resx"))
         TurnAktuellNr = 1
         ÖffneDB()
         Dim Schema As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ValteVio.sql")

@@ -1,0 +1,61 @@
+Imports System.IO
+Imports Xunit
+
+' Grundlage der Tests, die das Programm so starten, wie FStart es tut: eine frische Datenbank
+' DATEN/ValteVio.mdb aus ValteVio.sql im Programmordner (dem Ausgabeordner der Tests), dann
+' FStart.StarteProgramm. DemoVers bleibt, wie der Start es setzt; ein Test, der die Vollversion
+' braucht, setzt DemoVers = False selbst.
+<Collection("Programm")>
+Public MustInherit Class ProgrammTest
+    Implements IDisposable
+
+    ' Die Standardinstanz, die der Code des Programms als FStart anspricht.
+    Friend Shared ReadOnly Property Programm As FStart
+        Get
+            Return ValteVio.My.MyProject.Forms.FStart
+        End Get
+    End Property
+
+    Protected Shared ReadOnly Programmordner As String = Path.GetDirectoryName(GetType(FStart).Assembly.Location)
+
+    Public Sub New()
+        MacheDatenbank()
+        Assert.True(Programm.StarteProgramm())
+    End Sub
+
+    ' Legt DATEN/ValteVio.mdb neu aus dem Schema an (über den OleDb-Stand-in).
+    Public Shared Sub MacheDatenbank()
+        If connection IsNot Nothing Then connection.Close()
+        ChDir(Programmordner)
+        Dim Db As String = Path.Combine(Programmordner, "DATEN", "ValteVio.mdb")
+        Directory.CreateDirectory(Path.GetDirectoryName(Db))
+        System.IO.File.WriteAllBytes(Db, New Byte() {})
+        UrPfad = Programmordner & "/"
+        ÖffneDB()
+        Dim Zeilen = System.IO.File.ReadAllLines(Path.Combine(Programmordner, "ValteVio.sql")).Where(Function(z) Not z.TrimStart().StartsWith("--"))
+        For Each Anweisung As String In String.Join(vbLf, Zeilen).Split(";"c)
+            If Anweisung.Trim() <> "" Then
+                command.CommandText = Anweisung
+                command.ExecuteNonQuery()
+            End If
+        Next
+        connection.Close()
+    End Sub
+
+    ' Die Werte einer Spalte, alle Zeilen.
+    Protected Shared Function Werte(ByVal Anweisung As String, ByVal Spalte As String) As List(Of Object)
+        Dim Liste As New List(Of Object)
+        command.CommandText = Anweisung
+        Dim R = command.ExecuteReader()
+        While R.Read()
+            Liste.Add(R(Spalte))
+        End While
+        R.Close()
+        Return Liste
+    End Function
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        If connection IsNot Nothing Then connection.Close()
+        ChDir(Programmordner)
+    End Sub
+End Class
