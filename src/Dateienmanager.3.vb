@@ -127,8 +127,8 @@ Partial Friend Class Dateienmanager
         ' suffix.
         Tod_DBank("StartLst", False, True)
         Dfile1 = Val(File)
-        If Exists("StartLst.dat") Then
-            FileOpen(1, "StartLst.dat", OpenMode.Random, , , Len(xx))
+        If Exists("Startlst.dat") Then
+            FileOpen(1, "Startlst.dat", OpenMode.Random, , , Len(xx))
             anzFlights = LOF(1) / Len(xx)
 
             For i = 1 To anzFlights

@@ -130,12 +130,14 @@ Partial Friend Class Dateienmanager
     End Sub
 
     ''' <summary>
-    ''' Rebuilds all working files of the open file and tournament from the database, e.g. after
-    ''' RollBack has put back the saved database.
+    ''' Rebuilds the working files of the open series and day from the database, e.g. after
+    ''' RollBack has put back the saved database. The general tables have no working files (they
+    ''' are read from the database where used), so with nothing open (the start) nothing is done.
     ''' </summary>
     Public Sub Hole_General_Dateien()
+        If File = "" Then Exit Sub
         Hole_TournamentDateien()
-        Hole_TurnierDateien(TurnAktuellNr)
+        If TurnAktuellNr > 0 Then Hole_TurnierDateien(TurnAktuellNr)
     End Sub
 
     ''' <summary>

@@ -84,6 +84,8 @@ Friend Class FStart
     Private Sub FStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Ohne gültige Datenbank (RollBack ist gelaufen, die Verbindung zu) endet das Programm
         If Not StarteProgramm() Then End
+        ' Maximiert; die Größe gilt auch dort, wo kein Fenstermanager maximiert (xvfb)
+        Me.Bounds = Screen.PrimaryScreen.WorkingArea
         toolstripLabel1.Text = ""
         toolstripLabel1.Tag = ""
         PrintCaption()
@@ -420,13 +422,15 @@ Friend Class FStart
     ''' </summary>
     Public Sub Zurückholen()
         Dim DtMng As New Dateienmanager
-        connection.Close()
-        RollBack()
-        ÖffneDB()
+        ' Erst das offene Turnier schließen: die zurückgeholte Datenbank kennt es vielleicht nicht
+        ChDir(TempO)
         DtMng.Kille_TurnierDateien()
         If File <> "" Then DtMng.Kille_TournamentDateien()
         File = ""
         TurnAktuellNr = 0
+        connection.Close()
+        RollBack()
+        ÖffneDB()
         toolstripLabel1.Text = ""
         toolstripLabel1.Tag = ""
         PrintCaption()

@@ -63,7 +63,7 @@ Partial Friend Class FVierer
         ErsterStart = True
         Cursor.Current = Cursors.WaitCursor
         Galleria = False
-        If Exists(UrPfad & "Daten\Galleria.dat") Then Galleria = True
+        If Exists(UrPfad & "DATEN\Galleria.dat") Then Galleria = True
 
         AltKlasse = ""
         NetKlasse = ""

@@ -326,6 +326,8 @@ Ende:
     Public Function RegistryValue(ByVal keyName As String, ByVal Value As String) As String
         Dim rkBase As Microsoft.Win32.RegistryKey
         rkBase = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyName, True)
+        ' Without the key (no Windows shell folders) the caller keeps its own folder
+        If rkBase Is Nothing Then Return ""
         Return rkBase.GetValue(Value)
     End Function
     Public Sub KeyPressEvents(ByVal Textbox As TextBox, ByVal e As System.Windows.Forms.KeyPressEventArgs)
@@ -425,7 +427,7 @@ L0:     KiPQ = "0"
         Dim Endung As String
         NachDatei = DBMaster
         AktVerz = "C:\"
-        VonVerz = UrPfad & "Daten" & "\" & NachDatei
+        VonVerz = UrPfad & "DATEN" & "\" & NachDatei
         Endung = "Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders"
         If Endung <> "" Then
             Eingabe = RegistryValue(Endung, "Desktop")
