@@ -359,9 +359,10 @@ FehlerMeldung:
         Dim Pattern1 As String = IIf(Pattern = Nothing, "*.*", Pattern)
         For Each Datei As String In My.Computer.FileSystem.GetFiles _
         (Pfad, FileIO.SearchOption.SearchTopLevelOnly, Pattern1)
-            ' A file that cannot be deleted is skipped so the others are still removed.
+            ' A file that cannot be deleted is skipped so the others are still removed. (Mono's
+            ' My.Computer.FileSystem.DeleteFile with UIOption takes the file for a folder.)
             Try
-                My.Computer.FileSystem.DeleteFile _
+                FileIO.FileSystem.DeleteFile _
             (Datei, UIOption.OnlyErrorDialogs, RecycleOption.DeletePermanently)
             Catch
             End Try
