@@ -59,7 +59,9 @@ Friend Class FStart
         DtMng.Nutzerdaten(Eigner, Handicap, DefKenn, DemoVers)
         Zocker = (RTrim(Eigner) = Zockeigner)
 
-        ' Aktiviere alle Pfade für die weiteren Dateioperationen
+        ' Aktiviere alle Pfade für die weiteren Dateioperationen; noch ist kein Turnier offen
+        File = ""
+        TurnAktuellNr = 0
         ChDir(TempO)
         DtMng.Hole_General_Dateien()
         DateienZusammensetzen.ExtractDateien(TempO)
@@ -73,8 +75,6 @@ Friend Class FStart
         PrinterName = ""
         strF_M = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         ErstFUmblatt = True
-        File = ""
-        TurnAktuellNr = 0
 
         FTitel.Close()
         DtMng = Nothing
@@ -421,24 +421,21 @@ Friend Class FStart
     ''' RollBack (Kopie aus TempO\backup) und wieder öffnen; danach ist kein Turnier offen.
     ''' </summary>
     Public Sub Zurückholen()
-        Dim DtMng As New Dateienmanager
         ' Erst das offene Turnier schließen: die zurückgeholte Datenbank kennt es vielleicht nicht
-        ChDir(TempO)
-        DtMng.Kille_TurnierDateien()
-        If File <> "" Then DtMng.Kille_TournamentDateien()
-        File = ""
-        TurnAktuellNr = 0
+        SchließeTurnier()
         connection.Close()
         RollBack()
         ÖffneDB()
-        toolstripLabel1.Text = ""
-        toolstripLabel1.Tag = ""
-        PrintCaption()
-        PruefToolbar()
-        DtMng = Nothing
     End Sub
 
     Private Sub MnuKille_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuKille.Click
+        SchließeTurnier()
+    End Sub
+
+    ''' <summary>
+    ''' Löscht die Arbeitsdateien der offenen Serie und des offenen Tages; danach ist nichts offen.
+    ''' </summary>
+    Public Sub SchließeTurnier()
         Dim DtMng As New Dateienmanager
         ChDir(TempO)
         DtMng.Kille_TournamentDateien()

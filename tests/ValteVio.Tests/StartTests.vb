@@ -13,6 +13,85 @@ Public Class StartTests
         Assert.NotNull(Einstellung.Klasse)
         Assert.NotNull(Eigner)
         Assert.True(DemoVers)
+        ' Ohne offenes Turnier legt der Start keine Einstellungen und keine Arbeitsdateien an
+        Assert.Empty(Werte("SELECT TurnierNr FROM Einstellungen WHERE FileNr = 0", "TurnierNr"))
+        Assert.False(System.IO.File.Exists(TempO & "/Datum.dat"))
         Assert.True(System.IO.File.Exists(TempO & "/SiegerNeu.docx"))
     End Sub
+    ' Eine neue Serie und ein neuer Tag wie über das Menü, gespeichert wie FTag speichert
+    ' (Speicher_Datum); geschlossen und wieder geöffnet nennt die Titelzeile beide.
+    <Fact>
+    Public Sub Serie_und_Tag_anlegen_schließen_und_wieder_öffnen()
+        Dim FileNr As Short = Programm.NeueSerie("Clubmeisterschaft")
+        Assert.Equal({CObj("Clubmeisterschaft")}, Werte("SELECT Name FROM TurnierDat WHERE FileNr = " & FileNr, "Name").ToArray())
+        Assert.EndsWith("[Clubmeisterschaft]", Programm.Text)
+
+        Dim TNr As Short = Programm.NeuerTag()
+        Assert.Equal(1, TNr)
+        Assert.True(NeuesTurnier)
+        Dim Tage As DatumTyp
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        Tage.Turnier = "Erster Tag"
+        FilePut(1, Tage, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Datum()
+
+        Programm.SchließeTurnier()
+        Assert.Equal("", MODULE1.File)
+        Assert.False(System.IO.File.Exists(TempO & "/Datum.dat"))
+        Assert.DoesNotContain("[", Programm.Text)
+
+        Programm.ÖffneTurnier(FileNr, TNr)
+        Assert.Equal({"Erster Tag"}, Werte("SELECT Turnier FROM Datum WHERE FileNr = " & FileNr & " AND TurnierNr = 1", "Turnier").Select(Function(t) RTrim(t)).ToArray())
+        Assert.Equal(FileNr, CShort(Val(MODULE1.File)))
+        Assert.Equal(TNr, TurnAktuellNr)
+        Assert.EndsWith("[Clubmeisterschaft - Erster Tag]", Programm.Text)
+    End Sub
+
+    ' Daten sichern (der Dateidialog wird vom Test beantwortet) schreibt eine Kopie; Zurückholen
+    ' bringt den Stand beim Start zurück.
+    <Fact>
+    Public Sub Sichern_schreibt_Kopie_und_Zurückholen_bringt_den_Startstand()
+        Dim Ziel As String = System.IO.Path.Combine(TempO, "Sicherung")
+        System.IO.Directory.CreateDirectory(Ziel)
+        Ziel = System.IO.Path.Combine(Ziel, DBMaster)
+        Programm.NeueSerie("Nach dem Start")
+
+        Dim Antwort As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler Antwort.Tick, Sub() BeantworteDialoge(Ziel)
+        Antwort.Start()
+        DatenSichern(Programm)
+        Antwort.Stop()
+        Assert.True(System.IO.File.Exists(Ziel))
+        Assert.Equal(New System.IO.FileInfo(UrPfad.Replace("\", "/") & "DATEN/" & DBMaster).Length, New System.IO.FileInfo(Ziel).Length)
+
+        Programm.Zurückholen()
+        Assert.Empty(Werte("SELECT Name FROM TurnierDat", "Name"))
+        Assert.Equal("", MODULE1.File)
+    End Sub
+
+    ' Trägt im offenen Speichern-Dialog das Ziel ein und speichert; schließt die Meldung danach.
+    Private Shared Sub BeantworteDialoge(ByVal Ziel As String)
+        For Each F As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+            If F Is Programm Then Continue For
+            Dim Name = Steuerelemente(F).OfType(Of System.Windows.Forms.ComboBox)().FirstOrDefault(Function(c) c.Text = DBMaster)
+            Dim Speichern = Steuerelemente(F).OfType(Of System.Windows.Forms.Button)().FirstOrDefault(Function(b) b.Text = "Save")
+            If Name IsNot Nothing And Speichern IsNot Nothing Then
+                Name.Text = Ziel
+                Speichern.PerformClick()
+            ElseIf F.GetType().Name = "MessageBoxForm" Then
+                F.Close()
+            End If
+        Next
+    End Sub
+
+    Private Shared Function Steuerelemente(ByVal C As System.Windows.Forms.Control) As IEnumerable(Of System.Windows.Forms.Control)
+        Dim Alle As New List(Of System.Windows.Forms.Control)
+        For Each K As System.Windows.Forms.Control In C.Controls
+            Alle.Add(K)
+            Alle.AddRange(Steuerelemente(K))
+        Next
+        Return Alle
+    End Function
 End Class
