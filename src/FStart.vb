@@ -39,6 +39,7 @@ Friend Class FStart
 
         FTitel.Show()
         FTitel.Refresh()
+        Application.DoEvents()
 
         ' Kopie für RollBack, bevor Initialisiere die Datenbank ändert
         Tod(TempO & "\backup\" & DBMaster)
