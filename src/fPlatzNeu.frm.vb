@@ -359,7 +359,7 @@ Partial Friend Class fplatzNeu
 	End Sub
 	
 	
-	Private Sub Combo4_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Combo4_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo4.SelectedIndexChanged
 		'sets the labels
 		Dim Offset As Short
 		Dim nummer As Short

@@ -11,14 +11,14 @@ Partial Class fplatzNeu
     'Arrays für bis zu 3 Abschläge
     Dim PlatznameAlt As String
     'Radiobuttons für 3 Abschläge
-    Dim RB_Tee() As System.Windows.Forms.RadioButton
+    Dim RB_Tee(6) As System.Windows.Forms.RadioButton
     'Textboxen für Abstände
     'Textboxen für Loch-Nummer, Par und Vorgaben
 #End Region
 
     
 #Region "Command2_Click_1"
-    Private Sub Command2_Click_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Command2_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command2.Click
 
         Dim zaehler As Short, Antwort As Long, Text As String, Kopfzeile As String
         Dim Tee As Short, SlopeOK As Boolean, Slope As String, PSI As Single

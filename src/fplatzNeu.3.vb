@@ -74,7 +74,7 @@ Partial Friend Class fplatzNeu
 
     End Sub
 
-    Private Sub Option27_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option27_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option27.CheckedChanged
         If IsInitializing Or Option27.Checked = False Then Exit Sub
 
         Dim i As Short
@@ -127,7 +127,7 @@ Partial Friend Class fplatzNeu
 
     End Sub
 
-    Private Sub Option18_CheckedChanged1(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option18_CheckedChanged1(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option18.CheckedChanged
         If IsInitializing Or Option18.Checked = False Then Exit Sub
 
         ' Both entries are identical and the combo is disabled, so with 18 holes the selection
@@ -189,7 +189,7 @@ Partial Friend Class fplatzNeu
 
     End Sub
 
-    Private Sub Option18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Option18_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Option18.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         ' Character 9 is Tab. It moves focus to Combo4.
         If KeyAscii = 9 Then
@@ -198,7 +198,7 @@ Partial Friend Class fplatzNeu
         End If
 
     End Sub
-    Private Sub Option27_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub Option27_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles Option27.KeyPress
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         If KeyAscii = 9 Then
             Combo4. _
@@ -325,7 +325,7 @@ Partial Friend Class fplatzNeu
         End With
     End Sub
 
-    Private Sub fplatzNeu_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub fplatzNeu_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         'Schliesst ... für TTee
         If MFlag <> 12 Then
             FStart.TopMost = False
@@ -336,16 +336,17 @@ Partial Friend Class fplatzNeu
         End If
     End Sub
 
-    Private Sub fplatzNeu_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub fplatzNeu_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         If KeyCode = System.Windows.Forms.Keys.F1 Then
             WinHelp(Me, HelpContextID)
         End If
     End Sub
-    Private Sub fplatzNeu_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub fplatzNeu_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Leave
     End Sub
 
-    Private Sub fplatzNeu_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub fplatzNeu_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+        FLoad()
         ' Opening the form runs the same handler as the Neu menu entry.
         Mnu_Neu.PerformClick()
     End Sub

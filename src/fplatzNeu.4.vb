@@ -6,11 +6,11 @@ Partial Friend Class fplatzNeu
 	Dim TCR_Aktive As Boolean
 	Dim Platz As PlatzTyp
 	Dim Combo2Text As String
-	Dim CheckP() As System.Windows.Forms.CheckBox
-	Dim LabPar() As System.Windows.Forms.Label
-	Dim LabStrich() As System.Windows.Forms.Label
-	Dim ColorBack_F() As System.Drawing.Color
-	Dim ColorFore_F() As System.Drawing.Color
+	Dim CheckP(2) As System.Windows.Forms.CheckBox
+	Dim LabPar(26) As System.Windows.Forms.Label
+	Dim LabStrich(26) As System.Windows.Forms.Label
+	Dim ColorBack_F() As System.Drawing.Color = {Color.Black, Color.White, Color.Yellow, Color.Blue, Color.Red, Color.Orange, Color.Green}
+	Dim ColorFore_F() As System.Drawing.Color = {Color.White, Color.Black, Color.Black, Color.White, Color.Black, Color.Black, Color.Black}
 	Public WithEvents List1 As System.Windows.Forms.ListBox
 	Public WithEvents Frame2 As System.Windows.Forms.GroupBox
 	

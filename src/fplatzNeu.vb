@@ -8,6 +8,12 @@ Partial Friend Class fplatzNeu
 		''' Shared, so one flag serves every instance of the form.
 		''' </summary>
 		Private Shared IsInitializing As Boolean
+
+	Public Sub New()
+		IsInitializing = True
+		InitializeComponent()
+		IsInitializing = False
+	End Sub
 	
 	
 	
@@ -21,10 +27,10 @@ Partial Friend Class fplatzNeu
 	''' <summary>
 	''' Indexed by PlNr and tee number minus one. -1000 marks a value that is not set.
 	''' </summary>
-	Dim Wert_CR_m(,) As Single
-	Dim Wert_Slope_m(,) As Short
-	Dim Wert_CR_f(,) As Single
-	Dim Wert_Slope_f(,) As Short
+	Dim Wert_CR_m(2, 6) As Single
+	Dim Wert_Slope_m(2, 6) As Short
+	Dim Wert_CR_f(2, 6) As Single
+	Dim Wert_Slope_f(2, 6) As Short
 	
     ''' <summary>
     ''' A value of 3 blocks all typing in the hole fields.
@@ -45,27 +51,27 @@ Partial Friend Class fplatzNeu
     ''' <summary>
     ''' TextFeld BGA-Längen
     ''' </summary>
-    Dim Laenge() As TextBox
+    Dim Laenge(26) As TextBox
 
     '''<summary>
     '''TextFeld Lochnummer
     '''</summary>
-    Dim TLoch() As TextBox
+    Dim TLoch(26) As TextBox
 
     '''<summary>
     '''TextFeld Par
     '''</summary>
-    Dim TPar() As TextBox
+    Dim TPar(26) As TextBox
 
     '''<summary>
     '''TextFeld Vorgabe Zählspielern
     '''</summary>
-    Dim TVor1() As TextBox
+    Dim TVor1(26) As TextBox
 
     '''<summary>
     '''TextFeld Vorgabe Erstspieler
     '''</summary>
-    Dim TVor2() As TextBox
+    Dim TVor2(26) As TextBox
 
 #Region "Windows-Form-Designer"
 	Public WithEvents Command2 As System.Windows.Forms.Button
