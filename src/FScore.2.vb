@@ -6,20 +6,20 @@ Partial Friend Class FScore
 
 #Region "Steuerelemente und Felder"
 	''' <summary>
-	''' These arrays must already be allocated when Lade9 runs, because Lade9 fills slots but never
-	''' sizes them. label7 needs at least 14 slots and label5 at least 10. The per-hole arrays (PB,
-	''' PN, Vor, Par, netto, Strich, label2, Score) need Zahllöcher + 1 = 9.
+	''' Allocated here, because Lade9 and Lade18 fill the slots but never size them. label7 has 14
+	''' slots and label5 18 (Lade18 makes 0 to 17). The per-hole arrays (PB, PN, Vor, Par, netto,
+	''' Strich, label2, Score) have 18, one per hole.
 	''' </summary>
-	Public label7() As System.Windows.Forms.Label
-	Public PB() As System.Windows.Forms.Label
-	Public PN() As System.Windows.Forms.Label
-	Public Vor() As System.Windows.Forms.Label
-	Public Par() As System.Windows.Forms.Label
-	Public netto() As System.Windows.Forms.Label
-	Public Strich() As System.Windows.Forms.Label
-	Public label2() As System.Windows.Forms.Label
-	Public label5() As System.Windows.Forms.Label
-	Public Score() As System.Windows.Forms.TextBox
+	Public label7(13) As System.Windows.Forms.Label
+	Public PB(17) As System.Windows.Forms.Label
+	Public PN(17) As System.Windows.Forms.Label
+	Public Vor(17) As System.Windows.Forms.Label
+	Public Par(17) As System.Windows.Forms.Label
+	Public netto(17) As System.Windows.Forms.Label
+	Public Strich(17) As System.Windows.Forms.Label
+	Public label2(17) As System.Windows.Forms.Label
+	Public label5(17) As System.Windows.Forms.Label
+	Public Score(17) As System.Windows.Forms.TextBox
 	Dim zeichne As Integer
 	Dim Zahllöcher As Integer
 	''' <summary>

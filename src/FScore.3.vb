@@ -268,6 +268,20 @@ Partial Friend Class FScore
         For Each l As Label In New Label() {GesBru, GesNetto, Label16, Label19, Label20, Label23, Label24, Label25, Label28, Label29, L_PB1N, L_PB2N, L_PN1N, L_PN2N, L_PBOut, L_PNOut}
             l.Text = ""
         Next l
+        ' The next card starts without a NR, DQ or NA marker.
+        NR_Value(False)
+        NA_Value(False)
+        DQ_Value(False)
+    End Sub
+    ''' <summary>
+    ''' Zurück: the card is left unsaved and cleared, and ErzeugeFScore's loop shows the search
+    ''' again.
+    ''' </summary>
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+        FStart.TopMost = False
+        Me.Hide()
+        Call LeereFScore()
+        Call FSucheingabe.LoeschEintrag()
     End Sub
     Private Sub DQ_MouseDown(ByVal eventSender As Object, ByVal EventArgs As System.Windows.Forms.MouseEventArgs) Handles DQ.MouseDown
         If DQ.Tag = "1" Then
@@ -276,7 +290,7 @@ Partial Friend Class FScore
             DQ_Value(False)
         End If
     End Sub
-    Private Sub FScore_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FScore_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         On Error Resume Next
         Select Case MFlag
             Case 1, 2

@@ -369,7 +369,7 @@ FehlerMeldung:
     End Sub
     Sub SpielerDatei(ByRef Flag As Short, ByRef XSpAktuell As SpielerTyp)
         Dim SpAktuell As New SpielerTyp
-        Dim M As Long
+        Dim M As Integer
         ' Deleting first leaves the written player as the only record in GVX.dat.
         If Flag <> 0 Then Tod("GVX.dat")
         M = FreeFile()

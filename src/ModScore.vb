@@ -466,6 +466,7 @@ Module ModScore
             Case 1 To 3
                 ' The loop ends only when MFlag is -1 after the search dialog. Otherwise the
                 ' results or score form is shown and the search repeats.
+                DatenChange = False
                 Do
                     FStart.TopMost = False
                     FSucheingabe.ShowDialog()
@@ -477,6 +478,19 @@ Module ModScore
                         FScore.ShowDialog()
                     End If
                 Loop
+                ' On leaving score entry after a card was saved or deleted the ranking is made
+                ' anew (with the day's play-off rule and, on a qualifying day, the handicap
+                ' update) and the round is saved (table Jahr).
+                If DatenChange Then
+                    Dim Rangliste As New ValteVio.Stechen
+                    Dim DtM As New Dateienmanager
+                    Dim Erfolg As Boolean
+                    Dim FZahl As Short
+                    If Team_Einzel(Dr.Turnierart) Then Rangliste.ErstelleRangdat_V(Erfolg, FZahl)
+                    Rangliste.ErstelleRangdat(File, False, False)
+                    DtM.Speicher_Spiel()
+                    If Dr.Mannschaft Then DtM.Speicher_Mannschaft()
+                End If
         End Select
     End Sub
 
