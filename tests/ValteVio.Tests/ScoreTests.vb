@@ -82,7 +82,7 @@ Public Class ScoreTests
         Public Schläge As Integer()
         Public Ergebnis As Integer()
         Public Zurück As Boolean
-        Public NR As Boolean
+        Public Status As Short
     End Class
 
     ' Beantwortet die Dialoge der Scoreeingabe so, wie ein Benutzer sie bedient: je Karte den
@@ -106,11 +106,13 @@ Public Class ScoreTests
                                      If K.Schläge IsNot Nothing Then
                                          For i As Integer = 0 To 17
                                              F.Score(i).Focus()
-                                             F.Score(i).Text = K.Schläge(i).ToString
+                                             F.Score(i).Text = IIf(K.Schläge(i) = 0, "", K.Schläge(i).ToString)
                                          Next
                                          F.Command1.Focus()
                                      End If
-                                     If K.NR Then F.NR_Value(True)
+                                     If K.Status = 1 Then F.NR_Value(True)
+                                     If K.Status = 2 Then F.DQ_Value(True)
+                                     If K.Status = 3 Then F.NA_Value(True)
                                      Nächste += 1
                                      If K.Zurück Then F.Command4.PerformClick() Else F.Command1.PerformClick()
                                  ElseIf Res.Visible Then
@@ -182,5 +184,123 @@ Public Class ScoreTests
         Assert.Equal(17.4!, Stamm("Anton"), 1)
         Assert.Equal(10.0!, Stamm("Bernd"), 1)
         Assert.Equal(4.1!, Stamm("Claus"), 1)
+    End Sub
+
+    <Fact>
+    Public Sub Nur_Ergebnisse_über_FResults()
+        LegeTagAn(0, False, 1, True, "Anton", 18.0!, "Bernd", 10.0!)
+        Eingabe(Programm.MnuScoreNeu,
+                New Karte With {.Name = "Anton", .Ergebnis = {90, 72, 36}},
+                New Karte With {.Name = "Bernd", .Ergebnis = {80, 70, 38}})
+        Dim A = KarteVon("Anton"), B = KarteVon("Bernd")
+        Assert.Equal({90S, 80S}, {A.GesBrutto, B.GesBrutto})
+        Assert.Equal({72.0!, 70.0!}, {A.GesNettostamm, B.GesNettostamm})
+        Assert.Equal({2S, 1S}, {A.RangNettoSpArt, B.RangNettoSpArt})
+        Assert.Equal({2S, 1S}, {A.RangBruttoSpArt, B.RangBruttoSpArt})
+    End Sub
+
+    <Fact>
+    Public Sub Vierer_Karte_eines_Paares()
+        LegeTagAn(3, False, 1, False, "Anton", 18.0!, "Bernd", 10.0!)
+        ' Das Paar, wie FTeam es in TeamFile.dat anlegt
+        Dim T As TeamNeutyp
+        T.Initialize()
+        T.FileNr = Val(MODULE1.File)
+        T.TurnierNr = TurnAktuellNr
+        T.TeamNr = 5001
+        T.SpNr(0) = Werte("SELECT NR FROM Namelist WHERE Name = 'Anton'", "NR").Single()
+        T.SpNr(1) = Werte("SELECT NR FROM Namelist WHERE Name = 'Bernd'", "NR").Single()
+        T.LaufId = 1
+        FileOpen(1, "TeamFile.dat", OpenMode.Random, , , Len(T))
+        FilePut(1, T, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Team()
+
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Anton", .Schläge = Bernd})
+        Dim R = Karten().Single()
+        Assert.Equal(5001S, R.NR)
+        Assert.Equal({T.SpNr(0), T.SpNr(1)}, {R.TeamNr(0), R.TeamNr(1)})
+        Assert.Equal(82S, R.GesBrutto)
+        Assert.Equal(1S, R.RangBruttoSpArt)
+        Assert.Equal(1, Werte("SELECT NR FROM Jahr WHERE NR = 5001", "NR").Count)
+    End Sub
+
+    ' Netto und Stablefordpunkte je Loch, wie FScore sie beim Verlassen des Lochs zeigt.
+    <Fact>
+    Public Sub Netto_und_Punkte_je_Loch()
+        LegeTagAn(0, False, 1, False)
+        Dim F As FScore = ValteVio.My.MyProject.Forms.FScore
+        F.Lade18()
+        F.label5(6).Tag = "S"
+        ' Par 4, ein Schlag vor: 5 ist netto 4, 2 Punkte netto, 1 brutto
+        F.Score(0).Text = "5"
+        F.Rechne(0, 4, 1)
+        Assert.Equal({"4", "2", "1"}, {F.netto(0).Text, F.PN(0).Text, F.PB(0).Text})
+        ' 7 ist netto 6 (Doppelbogey netto): keine Punkte
+        F.Score(1).Text = "7"
+        F.Rechne(1, 4, 1)
+        Assert.Equal({"6", "", ""}, {F.netto(1).Text, F.PN(1).Text, F.PB(1).Text})
+        ' Zwei Schläge vor, 3 auf Par 4: netto 1, 5 Punkte netto, 3 brutto
+        F.Score(2).Text = "3"
+        F.Rechne(2, 4, 2)
+        Assert.Equal({"1", "5", "3"}, {F.netto(2).Text, F.PN(2).Text, F.PB(2).Text})
+        ' Gegen Par: netto besser als Par "+", brutto schlechter "-"
+        F.label5(6).Tag = "P"
+        F.Score(3).Text = "5"
+        F.Rechne(3, 4, 2)
+        Assert.Equal({"+", "-"}, {F.PN(3).Text, F.PB(3).Text})
+    End Sub
+
+    ' NR, DQ und NA stehen hinter allen Ergebnissen: erst NR, dann NA, dann DQ.
+    <Fact>
+    Public Sub Status_NR_DQ_NA()
+        LegeTagAn(0, False, 1, False, "Anton", 18.0!, "Bernd", 10.0!, "Claus", 4.0!, "Dieter", 36.0!)
+        Dim Halb As Integer() = CType(Bernd.Clone(), Integer())
+        Halb(17) = 0
+        Eingabe(Programm.MnuScoreNeu,
+                New Karte With {.Name = "Dieter", .Schläge = Dieter, .Status = 2},
+                New Karte With {.Name = "Claus", .Status = 3},
+                New Karte With {.Name = "Bernd", .Schläge = Halb, .Status = 1},
+                New Karte With {.Name = "Anton", .Schläge = Anton})
+        Dim A = KarteVon("Anton"), B = KarteVon("Bernd"), C = KarteVon("Claus"), D = KarteVon("Dieter")
+        Assert.Equal({0S, 1S, 3S, 2S}, {A.Status, B.Status, C.Status, D.Status})
+        Assert.Equal({1S, 2S, 3S, 4S}, {A.RangBruttoSpArt, B.RangBruttoSpArt, C.RangBruttoSpArt, D.RangBruttoSpArt})
+        Assert.Equal({1S, 2S, 3S, 4S}, {A.RangNettoSpArt, B.RangNettoSpArt, C.RangNettoSpArt, D.RangNettoSpArt})
+    End Sub
+
+    ' Die vier Stechregeln des Tages für Anton und Bernd (beide netto 72).
+    <Fact>
+    Public Sub Stechregeln()
+        LegeTagAn(0, False, 0, False, "Anton", 18.0!, "Bernd", 10.0!)
+        Eingabe(Programm.MnuScoreNeu,
+                New Karte With {.Name = "Anton", .Schläge = Anton},
+                New Karte With {.Name = "Bernd", .Schläge = Bernd})
+        ' 0: Löcher nach Vorgabe 1, 18, 3, 16, 5, 14, 7, 12, 9: Anton 47 - 9, Bernd 39 - 5
+        ' 1: letzte neun Löcher: Anton 45 - 9, Bernd 42 - 5
+        ' 2: kein Stechen, beide Erster
+        ' 3: schwerste neun Löcher (Vorgabe 1 bis 9): Anton 45 - 9, Bernd 40 - 5
+        Dim Erwartet As Short(,) = {{2, 1}, {1, 2}, {1, 1}, {2, 1}}
+        For Regel As Short = 0 To 3
+            Dim D As DatumTyp
+            FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+            FileGet(1, D, 1)
+            D.Stechen_Renamed = Regel
+            FilePut(1, D, 1)
+            FileClose(1)
+            Call New Stechen().ErstelleRangdat(MODULE1.File)
+            Assert.Equal({Erwartet(Regel, 0), Erwartet(Regel, 1)}, {KarteVon("Anton").RangNettoSpArt, KarteVon("Bernd").RangNettoSpArt})
+        Next
+    End Sub
+
+    ' Pufferzone (Vorgabenklasse bis 4.4: 35 bis 36 Punkte): darin bleibt die Vorgabe, darunter
+    ' steigt sie um 0.1, je Punkt darüber sinkt sie um 0.1; NR zählt wie unter der Zone.
+    <Fact>
+    Public Sub Pufferzone()
+        Dim Tag As String = Format(Now, DatumRück)
+        Assert.Equal(4.0!, Stammneu(0, Tag, 4.0!, 0, 36, False, False), 1)
+        Assert.Equal(4.0!, Stammneu(0, Tag, 4.0!, 0, 35, False, False), 1)
+        Assert.Equal(4.1!, Stammneu(0, Tag, 4.0!, 0, 34, False, False), 1)
+        Assert.Equal(3.8!, Stammneu(0, Tag, 4.0!, 0, 38, False, False), 1)
+        Assert.Equal(4.1!, Stammneu(0, Tag, 4.0!, 1, 0, False, False), 1)
     End Sub
 End Class
