@@ -95,11 +95,11 @@ Public Class ScoreTests
         Dim Res As FResults = ValteVio.My.MyProject.Forms.FResults
         AddHandler Uhr.Tick, Sub()
                                  If Such.Visible Then
-                                     If Nächste >= Karten.Length Then
+                                     If Nächste < Karten.Length Then Such.Text1.Text = Karten(Nächste).Name
+                                     If Nächste >= Karten.Length OrElse Such.GridAuswahl.RowCount = 0 Then
                                          Such.CommandAbbrechen.PerformClick()
                                          Return
                                      End If
-                                     Such.Text1.Text = Karten(Nächste).Name
                                      Such.CommandOK.PerformClick()
                                  ElseIf F.Visible Then
                                      Dim K As Karte = Karten(Nächste)
@@ -216,7 +216,8 @@ Public Class ScoreTests
         FileClose(1)
         Call New Dateienmanager().Speicher_Team()
 
-        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Anton", .Schläge = Bernd})
+        ' Gesucht nach der Nummer des Paares
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "5001", .Schläge = Bernd})
         Dim R = Karten().Single()
         Assert.Equal(5001S, R.NR)
         Assert.Equal({T.SpNr(0), T.SpNr(1)}, {R.TeamNr(0), R.TeamNr(1)})
