@@ -359,7 +359,7 @@ Partial Friend Class FVierer
         Erstelle_Listliste()
     End Sub
 
-	Private Sub FVierer_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FVierer_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 		
 		If ErsterStart Then
 			Me.Refresh()
@@ -373,7 +373,7 @@ Partial Friend Class FVierer
 		ComboWertung.BringToFront()
 		
 	End Sub
-	Private Sub FVierer_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub FVierer_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
 		Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 		If KeyAscii = System.Windows.Forms.Keys.Escape Then
 			Me.Close()
@@ -384,7 +384,7 @@ Partial Friend Class FVierer
 		End If
 	End Sub
 	
-	Private Sub FVierer_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FVierer_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		F_Load()
 	End Sub
 End Class

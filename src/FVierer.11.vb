@@ -7,11 +7,11 @@ Partial Friend Class FVierer
     Private GridHeight As Long
 
     Private Galleria As Boolean
-    Private Mnu_11() As System.Windows.Forms.ToolStripMenuItem
-    Private toolStripButton1 As System.Windows.Forms.ToolStripButton
-    Private toolStripButton2 As System.Windows.Forms.ToolStripButton
-    Private toolStripButton3 As System.Windows.Forms.ToolStripButton
-    Private LabelF() As System.Windows.Forms.Label
+    Private Mnu_11(4) As System.Windows.Forms.ToolStripMenuItem
+    Private toolStripButton1 As New System.Windows.Forms.ToolStripButton
+    Private toolStripButton2 As New System.Windows.Forms.ToolStripButton
+    Private toolStripButton3 As New System.Windows.Forms.ToolStripButton
+    Private LabelF(4) As System.Windows.Forms.Label
 
     Public Sub F_Load()
 
@@ -492,7 +492,7 @@ Partial Friend Class FVierer
     ''' Releases FStart's TopMost state, refreshes its toolbar and hides FScore before this form is
     ''' disposed.
     ''' </summary>
-    Private Sub FVierer_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FVierer_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Closed
         With FStart
             .TopMost = False
             .PruefToolbar()

@@ -5,7 +5,7 @@ Partial Friend Class FVierer
 	Inherits System.Windows.Forms.Form
 	
 	
-	Private Tee_F() As System.Drawing.Brush
+	Private Tee_F() As System.Drawing.Brush = {Brushes.Black, Brushes.White, Brushes.Yellow, Brushes.Blue, Brushes.Red, Brushes.Orange, Brushes.Green}
 	Private TeeListe As System.Windows.Forms.ImageList
 	
     ''' <summary>
@@ -516,7 +516,7 @@ Partial Friend Class FVierer
                 Tiefinabschnitt = UBound(Tee_F) + 1
                 Golfplatz = Golfplatz & " " & List.PlatzNr.ToString & ", "
             End If
-            Grid3.Rows(B - 1).Height = List3.GetItemHeight(0)
+            Grid3.Rows(B - 1).Height = List3.ItemHeight
             Grid3(0, B - 1).Value = TeeListe.Images(List.BildNr + Tiefinabschnitt)
             Grid3.Refresh()
         Next

@@ -264,7 +264,7 @@ LinieZ:
     End Sub
 
 
-    Private Sub FVierer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FVierer_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then
             WinHelp(Me, HelpContextID)
         End If

@@ -438,5 +438,9 @@ Partial Class FVierer
 
     End Sub
 
+    Private Sub Popup_mnu1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Popup_mnu1.Click
+        Grid1_CellDoubleClick(sender, Nothing)
+    End Sub
+
 
 End Class

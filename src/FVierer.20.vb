@@ -62,7 +62,7 @@ Partial Friend Class FVierer
 		Dim FileNr As Short
 		Dim TurnierNr As Short
 	End Structure
-	Private Tee_P() As System.Drawing.Color
+	Private Tee_P() As System.Drawing.Color = {Color.White, Color.Black, Color.Black, Color.White, Color.White, Color.Black, Color.White}
 	Private HandiMax As Short
 	
 	Private Sub VorgabeklassenAlle()
@@ -391,7 +391,7 @@ fehler:
 		TeeListe = New ImageList
         With TeeListe
             ' The icons are square and as tall as one List3 item.
-            .ImageSize = New Size(List3.GetItemHeight(0), List3.GetItemHeight(0))
+            .ImageSize = New Size(List3.ItemHeight, List3.ItemHeight)
             .Images.Clear()
         End With
         BildNr = -1
@@ -404,7 +404,7 @@ fehler:
             With bild(i)
                 .Visible = False
                 .BackColor = System.Drawing.SystemColors.HighlightText
-                .Size = New Size(List3.GetItemHeight(0), List3.GetItemHeight(0))
+                .Size = New Size(List3.ItemHeight, List3.ItemHeight)
             End With
 
             Dim BM As Bitmap = New Bitmap(bild(i).Width, bild(i).Height)

@@ -1,7 +1,7 @@
 Partial Friend Class FVierer
 	Inherits System.Windows.Forms.Form
 	Private GesDi As Short
-	Private List3Items() As String
+	Private List3Items(5) As String
 	Private AnzahlD As Short
 	Private SOD As String
 	Private aD As String
@@ -10,7 +10,7 @@ Partial Friend Class FVierer
 	Private LetzterEintrag As Short
 	Private m_CurrentPage As Short
 	Private Gitter As System.Windows.Forms.DataGridView
-	Private LabelS() As System.Windows.Forms.Label
+	Private LabelS(5) As System.Windows.Forms.Label
 
     ''' <summary>
     ''' Fills Gitter with one row per team member, ranked by RangPkt. FlagP 2 appends to the winners

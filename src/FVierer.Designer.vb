@@ -187,7 +187,7 @@
 		Me.List3.Name = "List3"
 		Me.List3.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.List3.Size = New System.Drawing.Size(204, 136)
-		Me.List3.Sorted = True
+		Me.List3.Sorted = False
 		Me.List3.TabIndex = 44
 		'
 		'List2

@@ -1,0 +1,171 @@
+Imports Xunit
+Imports ValteVio
+
+' Ergebnisliste des offenen Tages (FStart → FVierer) und was sie öffnet: Scorekarte (FScore18_9),
+' Siegerehrung (FSiegNeu), CSA/CBA (FCSA), Sonderpreise (FSonder), Skins (FSkin, FZockTurnier).
+' Der Platz: 18 Löcher Par 4, Loch n hat Vorgabe n, CR 72 und Slope 113, so dass die Spielvorgabe
+' die Stammvorgabe ist. Die Karten stehen in Spiel.dat, wie FScore.Command1 sie schreibt; die
+' Rangliste macht Stechen.ErstelleRangdat.
+Public Class ErgebnisTests
+    Inherits ProgrammTest
+
+    ' Name, Geschlecht (0 Herr, 1 Dame), Club, Stammvorgabe, Schläge je Loch
+    Private Shared ReadOnly Spieler As Object(,) = {
+        {"Adler, Anton", 0, "GC Nord", 18.0!, New Short() {4, 4, 4, 4, 9, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5}},
+        {"Berg, Bernd", 0, "GC Süd", 10.0!, New Short() {4, 4, 4, 4, 4, 5, 5, 5, 5, 5, 5, 5, 5, 4, 4, 5, 5, 4}},
+        {"Christ, Clara", 1, "GC Nord", 4.0!, New Short() {4, 4, 4, 4, 4, 4, 4, 4, 5, 4, 4, 5, 4, 5, 4, 5, 5, 5}},
+        {"Dorn, Dora", 1, "GC Süd", 30.0!, New Short() {6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6}}}
+
+    Private Sub LegeTagAn()
+        Dim D As DatumTyp
+        Dim P As PlatzZuordnungsTyp
+        Dim i As Short
+        Programm.NeueSerie("Testserie")
+        Dim TNr As Short = Programm.NeuerTag()
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(1, D, 1)
+        D.Turnier = "Monatspreis"
+        D.Turnierart = 0
+        D.Teilnehmer = 1
+        D.Stechen_Renamed = 1
+        D.CSA = -1000
+        D.SpArt_0 = "Z" : D.SpArt_1 = "Z" : D.SpArt_2 = "Z" : D.SpArt_3 = "Z" : D.SpArt_4 = "Z" : D.SpArt_5 = "Z"
+        D.SpArtE_0 = "Z" : D.SpArtE_1 = "Z" : D.SpArtE_2 = "Z" : D.SpArtE_3 = "Z" : D.SpArtE_4 = "Z" : D.SpArtE_5 = "Z"
+        D.Klasse = 3
+        D.KlasseE = 3
+        FilePut(1, D, 1)
+        FileClose(1)
+
+        P.Initialize()
+        P.TurnierNr = TNr
+        P.Name = "Testplatz"
+        P.PNr = 1
+        P.CR = 72
+        P.Slope = 113
+        P.Farbe = 3
+        P.AbschlagGeschlecht = 0
+        P.Geschlecht = 2
+        P.Platzfolge = "1. Neun·2. Neun"
+        P.Altersklassen = ""
+        P.NettoKlassen = ""
+        For i = 0 To 17
+            P.Par(i) = 4
+            P.Vor(i) = i + 1
+            P.NR(i) = i + 1
+            P.PPar += 4
+        Next
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
+        FilePut(1, P, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Datum()
+        Call New Dateienmanager().Speicher_PlatzOrd()
+        Programm.ÖffneTurnier(CShort(Val(MODULE1.File)), TNr)
+
+        For i = 0 To Spieler.GetUpperBound(0)
+            Dim S As New SpielerTyp With {.Name = Spieler(i, 0), .Geschlecht = Spieler(i, 1), .Club = Spieler(i, 2), .Stamm = Spieler(i, 3), .Alter = 40, .Jahrgang = 1986}
+            Dim Nr As Short = 0
+            AktualisierePoolfile(S, Now, Nr)
+            AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
+            AktualisierePool(S, Now, "")
+            SchreibeKarte(Nr, S, Spieler(i, 4))
+        Next
+        Call New Stechen().ErstelleRangdat(MODULE1.File)
+    End Sub
+
+    ' Wie FScore.Command1 (MFlag 1, Einzel): Brutto und Netto je Loch, Summen, Punkte, Status 0.
+    Private Shared Sub SchreibeKarte(ByVal Nr As Short, ByVal S As SpielerTyp, ByVal Schläge As Short())
+        Dim D As DatumTyp
+        Dim R As Rangtyp
+        Dim cr As Single
+        R.Initialize()
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(1, D, 1)
+        FileClose(1)
+        Dim SV As Short = CShort(S.Stamm)
+        For Loch As Short = 0 To 17
+            R.Brutto(Loch) = Schläge(Loch)
+            R.Netto(Loch) = Schläge(Loch) - (SV \ 18) - IIf(Loch + 1 <= SV Mod 18, 1, 0)
+            R.GesBrutto += R.Brutto(Loch)
+            R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(Loch))
+            R.GesPktNetto += Math.Max(0, 6 - R.Netto(Loch))
+            If Loch < 9 Then R.Neun_1 += R.Netto(Loch) Else R.Neun_2 += R.Netto(Loch)
+        Next
+        R.GesNettostamm = R.Neun_1 + R.Neun_2
+        R.Status = 0
+        R.NR = Nr
+        R.TeamNr(0) = Nr
+        R.TeamHandi(0) = SV
+        R.Stamm = S.Stamm
+        R.Geschlecht = S.Geschlecht
+        R.TurnierNr = D.TurnierNr
+        R.SpArt = "Z"
+        R.PNr = 1
+        R.Farbe = 3
+        R.GewNettoPkt = Stabelford_Pkt(R, D)
+        Berechne_crErgebnis(D._9Lochturnier, D.CrAusgleich, R, cr)
+        R.CrErgebnis = cr
+        FileOpen(1, "Spiel.dat", OpenMode.Random, , , Len(R))
+        FilePut(1, R, CInt(LOF(1) / Len(R)) + 1)
+        FileClose(1)
+    End Sub
+
+    ' Öffnet FVierer aus dem Menü von FStart (modal); Prüfe läuft, sobald die Liste steht, dann
+    ' schließt der Test das Fenster. Ein Fehler in einem Ereignis lässt den Test scheitern.
+    Private Shared Sub ÖffneListe(ByVal Prüfe As Action(Of FVierer))
+        Dim Fehler As Exception = Nothing
+        Dim Fertig As Boolean = False
+        Dim H As System.Threading.ThreadExceptionEventHandler = Sub(o, e) Fehler = e.Exception
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 Dim F As FVierer = ValteVio.My.MyProject.Forms.FVierer
+                                 If Fertig Or Not F.Visible Then Return
+                                 Fertig = True
+                                 Uhr.Stop()
+                                 Try
+                                     ' Unter xvfb ohne Fenstermanager meldet niemand die Aktivierung: der Test löst sie aus
+                                     GetType(System.Windows.Forms.Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {EventArgs.Empty})
+                                     Prüfe(F)
+                                 Catch ex As Exception
+                                     Fehler = ex
+                                 End Try
+                                 F.Close()
+                             End Sub
+        AddHandler System.Windows.Forms.Application.ThreadException, H
+        Uhr.Start()
+        Programm.MnuVierer.PerformClick()
+        Uhr.Stop()
+        RemoveHandler System.Windows.Forms.Application.ThreadException, H
+        If Fehler IsNot Nothing Then Throw New Exception("Fehler", Fehler)
+        Assert.True(Fertig)
+    End Sub
+
+    Private Shared Function Feld(ByVal F As Object, ByVal N As String) As String
+        Dim B = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public
+        Dim Fi = F.GetType().GetField(N, B)
+        If Fi Is Nothing Then Fi = GetType(FStart).Assembly.GetTypes().Select(Function(t) t.GetField(N, B)).First(Function(x) x IsNot Nothing)
+        Return CStr(Fi.GetValue(F))
+    End Function
+
+    Private Shared Function Zeilen(ByVal F As FVierer) As List(Of String)
+        Dim L As New List(Of String)
+        For Each Z As System.Windows.Forms.DataGridViewRow In F.Grid1.Rows
+            L.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value).Trim())))
+        Next
+        Return L
+    End Function
+
+    Public Overrides Sub Dispose()
+        FileClose()
+        If ValteVio.My.MyProject.Forms.FVierer IsNot Nothing AndAlso ValteVio.My.MyProject.Forms.FVierer.Visible Then ValteVio.My.MyProject.Forms.FVierer.Close()
+        FileClose()
+        MyBase.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub Ergebnisliste_Ränge()
+        LegeTagAn()
+        Dim R As Rangtyp
+        System.IO.File.WriteAllText("/tmp/w15/dbg.txt", FileLen("Spiel.dat") / Len(R) & " " & CurDir())
+        ÖffneListe(Sub(F) System.IO.File.WriteAllLines("/tmp/w15/rows.txt", {CStr(F.Grid1.RowCount) & " " & F.Grid1.ColumnCount & " " & F.Grid2.RowCount & " SB:" & F.StatusBar1.Items(0).Text & "|" & Feld(F, "SpArt") & "|" & Feld(F, "NetKlasse") & "|" & Feld(F, "AltKlasse") & "|" & Feld(F, "Golfplatz") & "|" & F.ComboClub.Text & "|" & F.ComboGeschlecht.SelectedIndex & "|" & F.ComboWertung.SelectedIndex & "|" & Feld(F, "Geschlechter_getrennt") & " " & String.Join(";", F.List3.Items.Cast(Of Object).Select(Function(o) CStr(o))) & " " & F.ContainsFocus & " " & System.Windows.Forms.Form.ActiveForm?.Name}.Concat(Zeilen(F))))
+    End Sub
+End Class
