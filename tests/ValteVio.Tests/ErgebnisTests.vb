@@ -81,7 +81,13 @@ Public Class ErgebnisTests
         FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
         FileGet(1, D, 1)
         FileClose(1)
-        Dim SV As Short = CShort(S.Stamm)
+        ' Spielvorgabe, Platz, Netto- und Altersklasse, wie FSucheingabe sie für die Karte holt
+        Dim Erfolg As Boolean, PNr, NK, AK As Short
+        Dim THcp(3) As Single
+        Dim SV As Short = TeamHcp2001(Erfolg, 1, {Nr, 0S, 0S, 0S}, {S.Stamm, 0!, 0!, 0!}, THcp, 0, {S.Geschlecht, 0S, 0S, 0S}, {S.Alter, 0S, 0S, 0S}, "", PNr, NK, AK, False, False, False)
+        Assert.True(Erfolg)
+        R.NettoKlasse = NK
+        R.AlterKlasse = AK
         For Loch As Short = 0 To 17
             R.Brutto(Loch) = Schläge(Loch)
             R.Netto(Loch) = Schläge(Loch) - (SV \ 18) - IIf(Loch + 1 <= SV Mod 18, 1, 0)
@@ -99,7 +105,7 @@ Public Class ErgebnisTests
         R.Geschlecht = S.Geschlecht
         R.TurnierNr = D.TurnierNr
         R.SpArt = "Z"
-        R.PNr = 1
+        R.PNr = PNr
         R.Farbe = 3
         R.GewNettoPkt = Stabelford_Pkt(R, D)
         Berechne_crErgebnis(D._9Lochturnier, D.CrAusgleich, R, cr)
@@ -139,21 +145,6 @@ Public Class ErgebnisTests
         Assert.True(Fertig)
     End Sub
 
-    Private Shared Function Feld(ByVal F As Object, ByVal N As String) As String
-        Dim B = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public
-        Dim Fi = F.GetType().GetField(N, B)
-        If Fi Is Nothing Then Fi = GetType(FStart).Assembly.GetTypes().Select(Function(t) t.GetField(N, B)).First(Function(x) x IsNot Nothing)
-        Return CStr(Fi.GetValue(F))
-    End Function
-
-    Private Shared Function Zeilen(ByVal F As FVierer) As List(Of String)
-        Dim L As New List(Of String)
-        For Each Z As System.Windows.Forms.DataGridViewRow In F.Grid1.Rows
-            L.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value).Trim())))
-        Next
-        Return L
-    End Function
-
     Public Overrides Sub Dispose()
         FileClose()
         If ValteVio.My.MyProject.Forms.FVierer IsNot Nothing AndAlso ValteVio.My.MyProject.Forms.FVierer.Visible Then ValteVio.My.MyProject.Forms.FVierer.Close()
@@ -161,11 +152,55 @@ Public Class ErgebnisTests
         MyBase.Dispose()
     End Sub
 
-    <Fact>
-    Public Sub Ergebnisliste_Ränge()
-        LegeTagAn()
-        Dim R As Rangtyp
-        System.IO.File.WriteAllText("/tmp/w15/dbg.txt", FileLen("Spiel.dat") / Len(R) & " " & CurDir())
-        ÖffneListe(Sub(F) System.IO.File.WriteAllLines("/tmp/w15/rows.txt", {CStr(F.Grid1.RowCount) & " " & F.Grid1.ColumnCount & " " & F.Grid2.RowCount & " SB:" & F.StatusBar1.Items(0).Text & "|" & Feld(F, "SpArt") & "|" & Feld(F, "NetKlasse") & "|" & Feld(F, "AltKlasse") & "|" & Feld(F, "Golfplatz") & "|" & F.ComboClub.Text & "|" & F.ComboGeschlecht.SelectedIndex & "|" & F.ComboWertung.SelectedIndex & "|" & Feld(F, "Geschlechter_getrennt") & " " & String.Join(";", F.List3.Items.Cast(Of Object).Select(Function(o) CStr(o))) & " " & F.ContainsFocus & " " & System.Windows.Forms.Form.ActiveForm?.Name}.Concat(Zeilen(F))))
+    ' Rang und Name je Zeile der Liste
+    Private Shared Function Liste(ByVal F As FVierer) As String()
+        Return F.Grid1.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Select(Function(z) Convert.ToString(z.Cells(0).Value).Trim() & " " & Convert.ToString(z.Cells(1).Value).Trim()).ToArray()
+    End Function
+
+    ' Ein Klick in eine der Klassenlisten: Haken setzen, dann MouseUp wie vom Benutzer.
+    Private Shared Sub Hake(ByVal L As System.Windows.Forms.CheckedListBox, ByVal i As Integer, ByVal An As Boolean)
+        L.SetItemChecked(i, An)
+        GetType(System.Windows.Forms.Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(L, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 1, 1, 0)})
     End Sub
+
+    <Fact>
+    Public Sub Ergebnisliste_mit_jedem_Filter()
+        LegeTagAn()
+        Dim Ergebnis As New List(Of String)
+        ÖffneListe(Sub(F)
+                       ' Brutto (Clara 78, Bernd 82, Anton 90, Dora 108)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       ' Netto: Anton und Bernd 72, gestochen über die letzten neun Löcher; Clara 74, Dora 78
+                       F.ComboKlasse.SelectedIndex = 1
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboKlasse.SelectedIndex = 0
+                       ' Herren, Damen
+                       F.ComboGeschlecht.SelectedIndex = 1
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboGeschlecht.SelectedIndex = 2
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboGeschlecht.SelectedIndex = 0
+                       ' Club, Altersklasse Damen, Nettoklasse B (leer), Nettoklasse A (alle)
+                       F.ComboClub.SelectedIndex = F.ComboClub.Items.IndexOf("GC Nord")
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboClub.SelectedIndex = 0
+                       Hake(F.List2, F.List2.Items.IndexOf("Damen"), True)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       Hake(F.List2, F.List2.Items.IndexOf("Damen"), False)
+                       Hake(F.List3, 1, True)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       Hake(F.List3, 1, False)
+                       Hake(F.List3, 0, True)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                   End Sub)
+        Assert.Equal({"1 Clara Christ;2 Bernd Berg;3 Anton Adler;4 Dora Dorn",
+                      "1 Anton Adler;2 Bernd Berg;3 Clara Christ;4 Dora Dorn",
+                      "1 Bernd Berg;2 Anton Adler",
+                      "1 Clara Christ;2 Dora Dorn",
+                      "1 Clara Christ;2 Anton Adler",
+                      "1 Clara Christ;2 Dora Dorn",
+                      " " & res("511"),
+                      "1 Clara Christ;2 Bernd Berg;3 Anton Adler;4 Dora Dorn"}, Ergebnis.ToArray())
+    End Sub
+
 End Class
