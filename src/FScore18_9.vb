@@ -57,7 +57,8 @@ Partial Class FScore18_9
 		Grid1.Rows.Clear()
 		Grid1.Rows.Add(Brutto.Concat(New Object() {Karte.GesPktBrutto}).ToArray)
 		Grid1.Rows.Add(Netto.Concat(New Object() {Karte.GesPktNetto}).ToArray)
-		If Not Combo2.Visible Then Label1.Text = Combo2.Text & "   " & Label1.Text
+		' Combo2 names the round; a single card shown without it is headed by the player's name.
+		If Not Combo2.Visible Then Label1.Text = Trim(SpielerName(Karte.SpNr, False, False)) & "   " & Label1.Text
 	End Sub
 
 End Class

@@ -442,5 +442,13 @@ Partial Class FVierer
         Grid1_CellDoubleClick(sender, Nothing)
     End Sub
 
+    ' The right mouse button on a row opens the popup menu.
+    Private Sub Grid1_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles Grid1.CellMouseClick
+        If e.Button = MouseButtons.Right And e.RowIndex > -1 Then
+            Grid1.CurrentCell = Grid1(1, e.RowIndex)
+            Popup_mnu.DropDown.Show(Cursor.Position)
+        End If
+    End Sub
+
 
 End Class

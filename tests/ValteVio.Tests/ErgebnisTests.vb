@@ -11,10 +11,10 @@ Public Class ErgebnisTests
 
     ' Name, Geschlecht (0 Herr, 1 Dame), Club, Stammvorgabe, Schläge je Loch
     Private Shared ReadOnly Spieler As Object(,) = {
-        {"Adler, Anton", 0, "GC Nord", 18.0!, New Short() {4, 4, 4, 4, 9, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5}},
-        {"Berg, Bernd", 0, "GC Süd", 10.0!, New Short() {4, 4, 4, 4, 4, 5, 5, 5, 5, 5, 5, 5, 5, 4, 4, 5, 5, 4}},
+        {"Dorn, Dora", 1, "GC Süd", 30.0!, New Short() {6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6}},
         {"Christ, Clara", 1, "GC Nord", 4.0!, New Short() {4, 4, 4, 4, 4, 4, 4, 4, 5, 4, 4, 5, 4, 5, 4, 5, 5, 5}},
-        {"Dorn, Dora", 1, "GC Süd", 30.0!, New Short() {6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6}}}
+        {"Berg, Bernd", 0, "GC Süd", 10.0!, New Short() {4, 4, 4, 4, 4, 5, 5, 5, 5, 5, 5, 5, 5, 4, 4, 5, 5, 4}},
+        {"Adler, Anton", 0, "GC Nord", 18.0!, New Short() {4, 4, 4, 4, 9, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5}}}
 
     Private Sub LegeTagAn()
         Dim D As DatumTyp
@@ -69,7 +69,9 @@ Public Class ErgebnisTests
             AktualisierePool(S, Now, "")
             SchreibeKarte(Nr, S, Spieler(i, 4))
         Next
+        ' Wie nach dem Verlassen der Scoreeingabe: Rangliste neu, die Runde gespeichert (Jahr)
         Call New Stechen().ErstelleRangdat(MODULE1.File)
+        Call New Dateienmanager().Speicher_Spiel()
     End Sub
 
     ' Wie FScore.Command1 (MFlag 1, Einzel): Brutto und Netto je Loch, Summen, Punkte, Status 0.
@@ -117,6 +119,8 @@ Public Class ErgebnisTests
 
     ' Öffnet FVierer aus dem Menü von FStart (modal); Prüfe läuft, sobald die Liste steht, dann
     ' schließt der Test das Fenster. Ein Fehler in einem Ereignis lässt den Test scheitern.
+    Private Shared ReadOnly Meldungen As New List(Of String)
+
     Private Shared Sub ÖffneListe(ByVal Prüfe As Action(Of FVierer))
         Dim Fehler As Exception = Nothing
         Dim Fertig As Boolean = False
@@ -136,10 +140,23 @@ Public Class ErgebnisTests
                                  End Try
                                  F.Close()
                              End Sub
+        ' Meldungen (MsgBox) schließt der Test und merkt sich ihren Text
+        Meldungen.Clear()
+        Dim Melder As New System.Windows.Forms.Timer With {.Interval = 150}
+        AddHandler Melder.Tick, Sub()
+                                    For Each M As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                                        If M.GetType().Name = "MessageBoxForm" Then
+                                            Meldungen.Add(M.Controls.Cast(Of System.Windows.Forms.Control).Select(Function(c) c.Text).FirstOrDefault(Function(t) t.Length > 10) & "")
+                                            M.Close()
+                                        End If
+                                    Next
+                                End Sub
         AddHandler System.Windows.Forms.Application.ThreadException, H
         Uhr.Start()
+        Melder.Start()
         Programm.MnuVierer.PerformClick()
         Uhr.Stop()
+        Melder.Stop()
         RemoveHandler System.Windows.Forms.Application.ThreadException, H
         If Fehler IsNot Nothing Then Throw New Exception("Fehler", Fehler)
         Assert.True(Fertig)
@@ -203,4 +220,38 @@ Public Class ErgebnisTests
                       "1 Clara Christ;2 Bernd Berg;3 Anton Adler;4 Dora Dorn"}, Ergebnis.ToArray())
     End Sub
 
+    ' Beantwortet einen modalen Dialog: Tu läuft, sobald Sichtbar gilt, genau einmal.
+    Private Shared Function Antworte(ByVal Sichtbar As Func(Of Boolean), ByVal Tu As Action) As System.Windows.Forms.Timer
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 If Not Sichtbar() Then Return
+                                 Uhr.Stop()
+                                 Tu()
+                             End Sub
+        Uhr.Start()
+        Return Uhr
+    End Function
+
+    ' Die Karte eines Spielers: Zeile wählen, Toolbar "Scorekarte" (wie Doppelklick und Popup_mnu1 nach rechter Maustaste)
+    <Fact>
+    Public Sub Scorekarte_eines_Spielers()
+        LegeTagAn()
+        Dim Karte As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim K As FScore18_9 = ValteVio.My.MyProject.Forms.FScore18_9
+                       Antworte(Function() K.Visible, Sub()
+                                                          Karte.Add(K.Label1.Text)
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In K.Grid1.Rows
+                                                              Karte.Add(String.Join(" ", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                          Next
+                                                          K.Command2.PerformClick()
+                                                      End Sub)
+                       ' Doppelklick auf Anton (Zeile 3, brutto)
+                       F.Grid1.CurrentCell = F.Grid1(1, 2)
+                       GetType(System.Windows.Forms.DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.Grid1, {New System.Windows.Forms.DataGridViewCellEventArgs(1, 2)})
+                   End Sub)
+        Assert.Equal({"Adler, Anton   Monatspreis   " & Format(Now, "yyyyMMdd") & "   Hcp 18",
+                      "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",
+                      "Netto 3 3 3 3 8 4 4 4 4 4 4 4 4 4 4 4 4 4 72 38"}, Karte.Select(Function(z) System.Text.RegularExpressions.Regex.Replace(z, "Monatspreis +", "Monatspreis   ")).ToArray())
+    End Sub
 End Class
