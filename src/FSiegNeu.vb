@@ -71,10 +71,18 @@ Partial Class FSiegNeu
 			Next
 		End With
 
+		' The prizes are read first: FVierer.Spielauswertung below opens its files under fixed
+		' numbers, so Preise.dat must not stay open meanwhile.
+		Dim Preisliste As New List(Of PreisTyp)
 		DateiHandle1 = FreeFile()
 		FileOpen(DateiHandle1, "Preise.dat", OpenMode.Random, , , Len(Preis))
 		For PreisNr = 1 To LOF(DateiHandle1) / Len(Preis)
 			FileGet(DateiHandle1, Preis, PreisNr)
+			Preisliste.Add(Preis)
+		Next
+		FileClose(DateiHandle1)
+		For PreisNr = 1 To Preisliste.Count
+			Preis = Preisliste(PreisNr - 1)
 			If Preis.Spielgroup <> Spielgruppe Then Continue For
 
 			' The settings of this prize in FVierer, as FWeb.SiegerHTML_Total makes them.
@@ -154,7 +162,7 @@ Partial Class FSiegNeu
 					FileGet(DateiHandle, SiegerHTM, I1)
 					If SiegerHTM.PreisNr = PreisNr Then Exit For
 				Next
-				SchreibZeile(New Object() {RTrim(SiegerHTM.Brutto) & " " & RTrim(SiegerHTM.WertungZeile_0)}, True)
+				SchreibZeile(New Object() {RTrim(Replace(SiegerHTM.Brutto & " " & SiegerHTM.WertungZeile_0, vbNullChar, ""))}, True)
 				SchreibZeile(New Object() {RTrim(SiegerHTM.WertungZeile_2) & " - " & RTrim(SiegerHTM.WertungZeile_3) & " - " & RTrim(SiegerHTM.WertungZeile_4)}, False)
 			End If
 

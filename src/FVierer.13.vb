@@ -51,7 +51,7 @@ Partial Friend Class FVierer
     ''' Writes the prize winners from the list order into SiegHTM.dat. Lauf, SuL and FSieg are
     ''' ByVal, so changes stay local; an empty list writes nothing and leaves ErfolgS unchanged.
     ''' </summary>
-    Private Sub gosubListe(ByVal List As System.Windows.Forms.ListView, ByRef GesDi As Short, ByVal fg As Short, ByVal SiegerHTMUr As SiegerHTMLType, ByVal Preis As PreisTyp, ByVal Lauf As Short, ByVal SuL As Short, ByVal Tage As DatumTyp, ByVal FSieg As Long, ByVal TName As String, ByRef ErfolgS As Boolean, ByVal il As Short)
+    Private Sub gosubListe(ByVal List As System.Windows.Forms.ListView, ByRef GesDi As Short, ByVal fg As Short, ByVal SiegerHTMUr As SiegerHTMLType, ByVal Preis As PreisTyp, ByVal Lauf As Short, ByVal SuL As Short, ByVal Tage As DatumTyp, ByVal FSieg As Integer, ByVal TName As String, ByRef ErfolgS As Boolean, ByVal il As Short)
         Dim Gutschein As GutscheinType
         Dim Stand As String
         Dim SiegH As SiegerHTMLType
@@ -239,7 +239,7 @@ Partial Friend Class FVierer
     ''' Writes every entry whose Sieg is above 0, in list order, regardless of the prize count;
     ''' Gewinner, Stechen, SiegerNr and Zahlsieger keep the values from SiegerHTMUr.
     ''' </summary>
-    Private Sub Siegerliste(ByVal List As System.Windows.Forms.ListView, ByRef GesDi As Short, ByVal fg As Short, ByVal SiegerHTMUr As SiegerHTMLType, ByVal Preis As PreisTyp, ByVal Lauf As Short, ByVal SuL As Short, ByVal Tage As DatumTyp, ByVal FSieg As Long, ByVal TName As String, ByRef ErfolgS As Boolean, ByVal il As Short)
+    Private Sub Siegerliste(ByVal List As System.Windows.Forms.ListView, ByRef GesDi As Short, ByVal fg As Short, ByVal SiegerHTMUr As SiegerHTMLType, ByVal Preis As PreisTyp, ByVal Lauf As Short, ByVal SuL As Short, ByVal Tage As DatumTyp, ByVal FSieg As Integer, ByVal TName As String, ByRef ErfolgS As Boolean, ByVal il As Short)
         '22.08.2005 in Vierer kopiert setzt Vierer-Sieger ohne Punkt
         Dim Gutschein As GutscheinType
         Dim Stand As String

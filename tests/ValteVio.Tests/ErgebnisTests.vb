@@ -254,4 +254,50 @@ Public Class ErgebnisTests
                       "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",
                       "Netto 3 3 3 3 8 4 4 4 4 4 4 4 4 4 4 4 4 4 72 38"}, Karte.Select(Function(z) System.Text.RegularExpressions.Regex.Replace(z, "Monatspreis +", "Monatspreis   ")).ToArray())
     End Sub
+    ' Preise.dat, wie das OK von FPreise es schreibt (Einzelwertung: Spielgroup 1; Klasse 1 brutto,
+    ' 2 netto; Geschlecht 2 alle)
+    Private Shared Sub SchreibePreise(ByVal ParamArray Preise As Short())
+        Dim P As PreisTyp
+        FileOpen(1, "Preise.dat", OpenMode.Random, , , Len(P))
+        For i As Integer = 0 To UBound(Preise) Step 2
+            P.TurnierNr = TurnAktuellNr
+            P.Spielgroup = 1
+            P.Klasse = Preise(i)
+            P.Geschlecht = 2
+            P.NettoKlassen = ""
+            P.Altersklassen = ""
+            P.Anzahl = Preise(i + 1)
+            P.Plazierung = 0
+            P.BruttovorNetto = True
+            FilePut(1, P, i \ 2 + 1)
+        Next
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Preise()
+    End Sub
+
+    ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
+    ' brutto; netto sind Anton und Bernd vorn, Bernd und Clara haben schon gewonnen: Anton, Dora.
+    ' Gedruckt (Vollversion), dann "HTML" (zweiter Lauf über FWeb).
+    <Fact>
+    Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
+        LegeTagAn()
+        SchreibePreise(1, 2, 2, 2)
+        DemoVers = False
+        Dim Liste As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       Antworte(Function() S.Visible, Sub()
+                                                          Liste.Add(S.Label1.Text.Replace(vbCrLf, " / "))
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
+                                                              Liste.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value).Trim())))
+                                                          Next
+                                                          Liste.Add("Drucken " & S.Command1.Enabled)
+                                                          S.Command1.PerformClick()
+                                                          S.Command3.PerformClick()
+                                                      End Sub)
+                       F.Mnu_Sieger.PerformClick()
+                   End Sub)
+        Assert.Equal({"Brutto", "1|1|Clara Christ", "2|2|Bernd Berg", "Netto", "1|1|Anton Adler", "|2|Bernd Berg", "|3|Clara Christ", "2|4|Dora Dorn", "Drucken True"},
+                     Liste.Where(Function(z) z.StartsWith("Brutto") Or z.StartsWith("Netto") Or z.Contains("|GC ") Or z.StartsWith("Drucken")).Select(Function(z) If(z.Contains("|GC "), String.Join("|", z.Split("|"c).Take(3)), z.Split("|"c)(0).Trim())).ToArray())
+    End Sub
 End Class
