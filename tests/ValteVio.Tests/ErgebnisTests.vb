@@ -1,0 +1,303 @@
+Imports Xunit
+Imports ValteVio
+
+' Ergebnisliste des offenen Tages (FStart → FVierer) und was sie öffnet: Scorekarte (FScore18_9),
+' Siegerehrung (FSiegNeu), CSA/CBA (FCSA), Sonderpreise (FSonder), Skins (FSkin, FZockTurnier).
+' Der Platz: 18 Löcher Par 4, Loch n hat Vorgabe n, CR 72 und Slope 113, so dass die Spielvorgabe
+' die Stammvorgabe ist. Die Karten stehen in Spiel.dat, wie FScore.Command1 sie schreibt; die
+' Rangliste macht Stechen.ErstelleRangdat.
+Public Class ErgebnisTests
+    Inherits ProgrammTest
+
+    ' Name, Geschlecht (0 Herr, 1 Dame), Club, Stammvorgabe, Schläge je Loch
+    Private Shared ReadOnly Spieler As Object(,) = {
+        {"Dorn, Dora", 1, "GC Süd", 30.0!, New Short() {6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6, 6}},
+        {"Christ, Clara", 1, "GC Nord", 4.0!, New Short() {4, 4, 4, 4, 4, 4, 4, 4, 5, 4, 4, 5, 4, 5, 4, 5, 5, 5}},
+        {"Berg, Bernd", 0, "GC Süd", 10.0!, New Short() {4, 4, 4, 4, 4, 5, 5, 5, 5, 5, 5, 5, 5, 4, 4, 5, 5, 4}},
+        {"Adler, Anton", 0, "GC Nord", 18.0!, New Short() {4, 4, 4, 4, 9, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5}}}
+
+    Private Sub LegeTagAn()
+        Dim D As DatumTyp
+        Dim P As PlatzZuordnungsTyp
+        Dim i As Short
+        Programm.NeueSerie("Testserie")
+        Dim TNr As Short = Programm.NeuerTag()
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(1, D, 1)
+        D.Turnier = "Monatspreis"
+        D.Turnierart = 0
+        D.Teilnehmer = 1
+        D.Stechen_Renamed = 1
+        D.CSA = -1000
+        D.SpArt_0 = "Z" : D.SpArt_1 = "Z" : D.SpArt_2 = "Z" : D.SpArt_3 = "Z" : D.SpArt_4 = "Z" : D.SpArt_5 = "Z"
+        D.SpArtE_0 = "Z" : D.SpArtE_1 = "Z" : D.SpArtE_2 = "Z" : D.SpArtE_3 = "Z" : D.SpArtE_4 = "Z" : D.SpArtE_5 = "Z"
+        D.Klasse = 3
+        D.KlasseE = 3
+        FilePut(1, D, 1)
+        FileClose(1)
+
+        P.Initialize()
+        P.TurnierNr = TNr
+        P.Name = "Testplatz"
+        P.PNr = 1
+        P.CR = 72
+        P.Slope = 113
+        P.Farbe = 3
+        P.AbschlagGeschlecht = 0
+        P.Geschlecht = 2
+        P.Platzfolge = "1. Neun·2. Neun"
+        P.Altersklassen = ""
+        P.NettoKlassen = ""
+        For i = 0 To 17
+            P.Par(i) = 4
+            P.Vor(i) = i + 1
+            P.NR(i) = i + 1
+            P.PPar += 4
+        Next
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
+        FilePut(1, P, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Datum()
+        Call New Dateienmanager().Speicher_PlatzOrd()
+        Programm.ÖffneTurnier(CShort(Val(MODULE1.File)), TNr)
+
+        For i = 0 To Spieler.GetUpperBound(0)
+            Dim S As New SpielerTyp With {.Name = Spieler(i, 0), .Geschlecht = Spieler(i, 1), .Club = Spieler(i, 2), .Stamm = Spieler(i, 3), .Alter = 40, .Jahrgang = 1986}
+            Dim Nr As Short = 0
+            AktualisierePoolfile(S, Now, Nr)
+            AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
+            AktualisierePool(S, Now, "")
+            SchreibeKarte(Nr, S, Spieler(i, 4))
+        Next
+        ' Wie nach dem Verlassen der Scoreeingabe: Rangliste neu, die Runde gespeichert (Jahr)
+        Call New Stechen().ErstelleRangdat(MODULE1.File)
+        Call New Dateienmanager().Speicher_Spiel()
+    End Sub
+
+    ' Wie FScore.Command1 (MFlag 1, Einzel): Brutto und Netto je Loch, Summen, Punkte, Status 0.
+    Private Shared Sub SchreibeKarte(ByVal Nr As Short, ByVal S As SpielerTyp, ByVal Schläge As Short())
+        Dim D As DatumTyp
+        Dim R As Rangtyp
+        Dim cr As Single
+        R.Initialize()
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(1, D, 1)
+        FileClose(1)
+        ' Spielvorgabe, Platz, Netto- und Altersklasse, wie FSucheingabe sie für die Karte holt
+        Dim Erfolg As Boolean, PNr, NK, AK As Short
+        Dim THcp(3) As Single
+        Dim SV As Short = TeamHcp2001(Erfolg, 1, {Nr, 0S, 0S, 0S}, {S.Stamm, 0!, 0!, 0!}, THcp, 0, {S.Geschlecht, 0S, 0S, 0S}, {S.Alter, 0S, 0S, 0S}, "", PNr, NK, AK, False, False, False)
+        Assert.True(Erfolg)
+        R.NettoKlasse = NK
+        R.AlterKlasse = AK
+        For Loch As Short = 0 To 17
+            R.Brutto(Loch) = Schläge(Loch)
+            R.Netto(Loch) = Schläge(Loch) - (SV \ 18) - IIf(Loch + 1 <= SV Mod 18, 1, 0)
+            R.GesBrutto += R.Brutto(Loch)
+            R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(Loch))
+            R.GesPktNetto += Math.Max(0, 6 - R.Netto(Loch))
+            If Loch < 9 Then R.Neun_1 += R.Netto(Loch) Else R.Neun_2 += R.Netto(Loch)
+        Next
+        R.GesNettostamm = R.Neun_1 + R.Neun_2
+        R.Status = 0
+        R.NR = Nr
+        R.TeamNr(0) = Nr
+        R.TeamHandi(0) = SV
+        R.Stamm = S.Stamm
+        R.Geschlecht = S.Geschlecht
+        R.TurnierNr = D.TurnierNr
+        R.SpArt = "Z"
+        R.PNr = PNr
+        R.Farbe = 3
+        R.GewNettoPkt = Stabelford_Pkt(R, D)
+        Berechne_crErgebnis(D._9Lochturnier, D.CrAusgleich, R, cr)
+        R.CrErgebnis = cr
+        FileOpen(1, "Spiel.dat", OpenMode.Random, , , Len(R))
+        FilePut(1, R, CInt(LOF(1) / Len(R)) + 1)
+        FileClose(1)
+    End Sub
+
+    ' Öffnet FVierer aus dem Menü von FStart (modal); Prüfe läuft, sobald die Liste steht, dann
+    ' schließt der Test das Fenster. Ein Fehler in einem Ereignis lässt den Test scheitern.
+    Private Shared ReadOnly Meldungen As New List(Of String)
+
+    Private Shared Sub ÖffneListe(ByVal Prüfe As Action(Of FVierer))
+        Dim Fehler As Exception = Nothing
+        Dim Fertig As Boolean = False
+        Dim H As System.Threading.ThreadExceptionEventHandler = Sub(o, e) Fehler = e.Exception
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 Dim F As FVierer = ValteVio.My.MyProject.Forms.FVierer
+                                 If Fertig Or Not F.Visible Then Return
+                                 Fertig = True
+                                 Uhr.Stop()
+                                 Try
+                                     ' Unter xvfb ohne Fenstermanager meldet niemand die Aktivierung: der Test löst sie aus
+                                     GetType(System.Windows.Forms.Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {EventArgs.Empty})
+                                     Prüfe(F)
+                                 Catch ex As Exception
+                                     Fehler = ex
+                                 End Try
+                                 F.Close()
+                             End Sub
+        ' Meldungen (MsgBox) schließt der Test und merkt sich ihren Text
+        Meldungen.Clear()
+        Dim Melder As New System.Windows.Forms.Timer With {.Interval = 150}
+        AddHandler Melder.Tick, Sub()
+                                    For Each M As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form)().ToList()
+                                        If M.GetType().Name = "MessageBoxForm" Then
+                                            Meldungen.Add(M.Controls.Cast(Of System.Windows.Forms.Control).Select(Function(c) c.Text).FirstOrDefault(Function(t) t.Length > 10) & "")
+                                            M.Close()
+                                        End If
+                                    Next
+                                End Sub
+        AddHandler System.Windows.Forms.Application.ThreadException, H
+        Uhr.Start()
+        Melder.Start()
+        Programm.MnuVierer.PerformClick()
+        Uhr.Stop()
+        Melder.Stop()
+        RemoveHandler System.Windows.Forms.Application.ThreadException, H
+        If Fehler IsNot Nothing Then Throw New Exception("Fehler", Fehler)
+        Assert.True(Fertig)
+    End Sub
+
+    Public Overrides Sub Dispose()
+        FileClose()
+        If ValteVio.My.MyProject.Forms.FVierer IsNot Nothing AndAlso ValteVio.My.MyProject.Forms.FVierer.Visible Then ValteVio.My.MyProject.Forms.FVierer.Close()
+        FileClose()
+        MyBase.Dispose()
+    End Sub
+
+    ' Rang und Name je Zeile der Liste
+    Private Shared Function Liste(ByVal F As FVierer) As String()
+        Return F.Grid1.Rows.Cast(Of System.Windows.Forms.DataGridViewRow).Select(Function(z) Convert.ToString(z.Cells(0).Value).Trim() & " " & Convert.ToString(z.Cells(1).Value).Trim()).ToArray()
+    End Function
+
+    ' Ein Klick in eine der Klassenlisten: Haken setzen, dann MouseUp wie vom Benutzer.
+    Private Shared Sub Hake(ByVal L As System.Windows.Forms.CheckedListBox, ByVal i As Integer, ByVal An As Boolean)
+        L.SetItemChecked(i, An)
+        GetType(System.Windows.Forms.Control).GetMethod("OnMouseUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(L, {New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 1, 1, 1, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub Ergebnisliste_mit_jedem_Filter()
+        LegeTagAn()
+        Dim Ergebnis As New List(Of String)
+        ÖffneListe(Sub(F)
+                       ' Brutto (Clara 78, Bernd 82, Anton 90, Dora 108)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       ' Netto: Anton und Bernd 72, gestochen über die letzten neun Löcher; Clara 74, Dora 78
+                       F.ComboKlasse.SelectedIndex = 1
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboKlasse.SelectedIndex = 0
+                       ' Herren, Damen
+                       F.ComboGeschlecht.SelectedIndex = 1
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboGeschlecht.SelectedIndex = 2
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboGeschlecht.SelectedIndex = 0
+                       ' Club, Altersklasse Damen, Nettoklasse B (leer), Nettoklasse A (alle)
+                       F.ComboClub.SelectedIndex = F.ComboClub.Items.IndexOf("GC Nord")
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       F.ComboClub.SelectedIndex = 0
+                       Hake(F.List2, F.List2.Items.IndexOf("Damen"), True)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       Hake(F.List2, F.List2.Items.IndexOf("Damen"), False)
+                       Hake(F.List3, 1, True)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                       Hake(F.List3, 1, False)
+                       Hake(F.List3, 0, True)
+                       Ergebnis.Add(String.Join(";", Liste(F)))
+                   End Sub)
+        Assert.Equal({"1 Clara Christ;2 Bernd Berg;3 Anton Adler;4 Dora Dorn",
+                      "1 Anton Adler;2 Bernd Berg;3 Clara Christ;4 Dora Dorn",
+                      "1 Bernd Berg;2 Anton Adler",
+                      "1 Clara Christ;2 Dora Dorn",
+                      "1 Clara Christ;2 Anton Adler",
+                      "1 Clara Christ;2 Dora Dorn",
+                      " " & res("511"),
+                      "1 Clara Christ;2 Bernd Berg;3 Anton Adler;4 Dora Dorn"}, Ergebnis.ToArray())
+    End Sub
+
+    ' Beantwortet einen modalen Dialog: Tu läuft, sobald Sichtbar gilt, genau einmal.
+    Private Shared Function Antworte(ByVal Sichtbar As Func(Of Boolean), ByVal Tu As Action) As System.Windows.Forms.Timer
+        Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 If Not Sichtbar() Then Return
+                                 Uhr.Stop()
+                                 Tu()
+                             End Sub
+        Uhr.Start()
+        Return Uhr
+    End Function
+
+    ' Die Karte eines Spielers: Zeile wählen, Toolbar "Scorekarte" (wie Doppelklick und Popup_mnu1 nach rechter Maustaste)
+    <Fact>
+    Public Sub Scorekarte_eines_Spielers()
+        LegeTagAn()
+        Dim Karte As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim K As FScore18_9 = ValteVio.My.MyProject.Forms.FScore18_9
+                       Antworte(Function() K.Visible, Sub()
+                                                          Karte.Add(K.Label1.Text)
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In K.Grid1.Rows
+                                                              Karte.Add(String.Join(" ", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                          Next
+                                                          K.Command2.PerformClick()
+                                                      End Sub)
+                       ' Doppelklick auf Anton (Zeile 3, brutto)
+                       F.Grid1.CurrentCell = F.Grid1(1, 2)
+                       GetType(System.Windows.Forms.DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.Grid1, {New System.Windows.Forms.DataGridViewCellEventArgs(1, 2)})
+                   End Sub)
+        Assert.Equal({"Adler, Anton   Monatspreis   " & Format(Now, "yyyyMMdd") & "   Hcp 18",
+                      "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",
+                      "Netto 3 3 3 3 8 4 4 4 4 4 4 4 4 4 4 4 4 4 72 38"}, Karte.Select(Function(z) System.Text.RegularExpressions.Regex.Replace(z, "Monatspreis +", "Monatspreis   ")).ToArray())
+    End Sub
+    ' Preise.dat, wie das OK von FPreise es schreibt (Einzelwertung: Spielgroup 1; Klasse 1 brutto,
+    ' 2 netto; Geschlecht 2 alle)
+    Private Shared Sub SchreibePreise(ByVal ParamArray Preise As Short())
+        Dim P As PreisTyp
+        FileOpen(1, "Preise.dat", OpenMode.Random, , , Len(P))
+        For i As Integer = 0 To UBound(Preise) Step 2
+            P.TurnierNr = TurnAktuellNr
+            P.Spielgroup = 1
+            P.Klasse = Preise(i)
+            P.Geschlecht = 2
+            P.NettoKlassen = ""
+            P.Altersklassen = ""
+            P.Anzahl = Preise(i + 1)
+            P.Plazierung = 0
+            P.BruttovorNetto = True
+            FilePut(1, P, i \ 2 + 1)
+        Next
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Preise()
+    End Sub
+
+    ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
+    ' brutto; netto sind Anton und Bernd vorn, Bernd und Clara haben schon gewonnen: Anton, Dora.
+    ' Gedruckt (Vollversion), dann "HTML" (zweiter Lauf über FWeb).
+    <Fact>
+    Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
+        LegeTagAn()
+        SchreibePreise(1, 2, 2, 2)
+        DemoVers = False
+        Dim Liste As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       Antworte(Function() S.Visible, Sub()
+                                                          Liste.Add(S.Label1.Text.Replace(vbCrLf, " / "))
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
+                                                              Liste.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value).Trim())))
+                                                          Next
+                                                          Liste.Add("Drucken " & S.Command1.Enabled)
+                                                          S.Command1.PerformClick()
+                                                          S.Command3.PerformClick()
+                                                      End Sub)
+                       F.Mnu_Sieger.PerformClick()
+                   End Sub)
+        Assert.Equal({"Brutto", "1|1|Clara Christ", "2|2|Bernd Berg", "Netto", "1|1|Anton Adler", "|2|Bernd Berg", "|3|Clara Christ", "2|4|Dora Dorn", "Drucken True"},
+                     Liste.Where(Function(z) z.StartsWith("Brutto") Or z.StartsWith("Netto") Or z.Contains("|GC ") Or z.StartsWith("Drucken")).Select(Function(z) If(z.Contains("|GC "), String.Join("|", z.Split("|"c).Take(3)), z.Split("|"c)(0).Trim())).ToArray())
+    End Sub
+End Class
