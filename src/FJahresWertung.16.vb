@@ -4,7 +4,7 @@ Partial Friend Class FJahreswertung
     Public WithEvents Mnu_10 As System.Windows.Forms.ToolStripMenuItem
     Dim Erst As Boolean
     Dim ListClick As Boolean
-    Dim Mnu_11() As ToolStripMenuItem
+    Dim Mnu_11(4) As ToolStripMenuItem
     Private Sub Sortiere_SingleME(ByRef Ende As Short, ByRef Rang() As E_MannschaftB, ByVal Kor As Short)
         Dim zL As Short
 
@@ -37,7 +37,7 @@ Partial Friend Class FJahreswertung
             Sind(zL) = Rang(zL).Ergebnis
         Next zL
     End Sub
-    Private Sub FJahreswertung_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FJahreswertung_Closed(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.FormClosed
         Tod("KopyDat." & File)
         Tod("KopyJahr." & File)
         FStart.TopMost = False
@@ -92,7 +92,7 @@ Partial Friend Class FJahreswertung
             Wertung = Strings.Left(Wertung, Len(Wertung) - 2)
         End If
     End Function
-    Private Sub List3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub List3_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles List3.MouseUp
         Dim ZE, Fem As Short
         Dim AltK As String
         List3.Refresh()
@@ -109,7 +109,7 @@ Partial Friend Class FJahreswertung
         End If
         AktiviereButton()
     End Sub
-    Private Sub List2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub List2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles List2.MouseUp
         Dim ZE As Short
         Dim AltK As String
         List2.Refresh()
@@ -155,7 +155,7 @@ Partial Friend Class FJahreswertung
             Jahreswertung("")
         End If
     End Sub
-    Private Sub PD_Woche_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Woche_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Woche.PrintPage
         Dim Z, HTMH, Zae, ZeilenW, Sp, TFaktor As Short
         Dim TZ, HTMI, HTML, MaxH, Byl, PRM As Single
         Dim KorH As Short
@@ -292,7 +292,7 @@ Partial Friend Class FJahreswertung
         End With
         B = Nothing
     End Sub
-    Private Sub PD_Woche_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Woche_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Woche.QueryPageSettings
         Dim I As Short
         Dim Schrift As System.Drawing.Font
         Dim Max As Single

@@ -170,7 +170,7 @@ Partial Friend Class FJahreswertung
 	End Function
 	
 	
-	Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Combo1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Combo1.SelectedIndexChanged
 		Dim i As Integer
 		' Index 0 is the team ranking. Player checks are cleared and gender is fixed at index 0,
 		' because a team ranking is not split that way.
@@ -201,11 +201,11 @@ Partial Friend Class FJahreswertung
 		If Not Comb Then Call AktiviereButton()
 	End Sub
 	
-	Private Sub ComboGeschlecht_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub ComboGeschlecht_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ComboGeschlecht.SelectedIndexChanged
 		If Not Comb Then AktiviereButton()
 	End Sub
 	
-	Private Sub ComboKlasse_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub ComboKlasse_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ComboKlasse.SelectedIndexChanged
 		If Not Comb Then
             ' Converts the 0-based index to 1-based. With no selection (-1) this passes 0.
             Call Reinige_Menü(CShort(ComboKlasse.SelectedIndex + 1))
@@ -213,7 +213,7 @@ Partial Friend Class FJahreswertung
 		End If
 	End Sub
 	
-	Private Sub FJahreswertung_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FJahreswertung_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 		' Timer1 only starts when Comb is set.
 		If Comb Then
 			With Timer1
@@ -224,7 +224,7 @@ Partial Friend Class FJahreswertung
 	End Sub
 	
 	
-	Private Sub FJahreswertung_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+	Private Sub FJahreswertung_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 		Dim KeyCode As System.Windows.Forms.Keys = e.KeyCode
 		Select Case KeyCode
 			Case System.Windows.Forms.Keys.F1 'Hilfe

@@ -31,11 +31,11 @@ Partial Friend Class FJahreswertung
 	Private ComboListIndex As Short
 	
 	Private GridHeight As Long
-	Private toolStripButton1 As ToolStripButton
-	Private toolStripButton2 As ToolStripButton
-	Private LabelF() As System.Windows.Forms.Label
+	Private toolStripButton1 As New ToolStripButton
+	Private toolStripButton2 As New ToolStripButton
+	Private LabelF(4) As System.Windows.Forms.Label
 	
-	Private Sub FJahreswertung_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FJahreswertung_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim T As Integer
 		Dim Stich As String
 		Dim tD As DatumTyp

@@ -6,7 +6,7 @@ Partial Friend Class FJahreswertung
 
 #End Region
 #Region "Drucken Eclectic"
-    Private Sub PD_Eclectic_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Eclectic_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Eclectic.PrintPage
         Const Breite As Single = 93.0!
         Dim Bag As New Bagger
         Const Größe As Single = 10
@@ -176,7 +176,7 @@ Partial Friend Class FJahreswertung
         ErsteZeile += 2.8
     End Sub
 
-    Private Sub PD_Eclectic_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Eclectic_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Eclectic.QueryPageSettings
         Const Breite As Single = 93.0!
         Dim j As Short, BreiteA4 As Single
         ' TxtL is set here because QueryPageSettings runs before each PrintPage that uses it.
@@ -211,7 +211,7 @@ Partial Friend Class FJahreswertung
         End If
     End Function
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         Mnu_10.Enabled = True : Mnu_20.Enabled = True : Mnu_30.Enabled = True
         Toolbar1.Items(0).Enabled = True : Toolbar1.Items(1).Enabled = True
         ' Both statements after Then are conditional, so a demo version disables the menu item and
@@ -220,7 +220,7 @@ Partial Friend Class FJahreswertung
         Jahreswertung("") : Focus()
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The timer fires once: it is stopped first so a new Tick cannot start while Jahreswertung
         ' runs.
         Timer1.Stop() : StatusBar1.Refresh() : Cursor.Current = Cursors.WaitCursor : Reinige_Menü(2) : Jahreswertung("") : Gitter.Focus()
@@ -247,7 +247,7 @@ Partial Friend Class FJahreswertung
         End With
     End Sub
 
-    Private Sub Mnu_21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Mnu_21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_21.Click
         ' For Turnierart 6 this item shows a message only, while Mnu_22 always opens the single
         ' scores.
         If Tage.Turnierart = 6 Then
@@ -257,24 +257,24 @@ Partial Friend Class FJahreswertung
         End If
     End Sub
 
-    Private Sub Mnu_22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Mnu_22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_22.Click, Popup_mnu1.Click
         Einzelscores()
     End Sub
 
-    Private Sub Mnu_30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Mnu_30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_30.Click
         FragDrucke()
     End Sub
 
-    Private Sub Mnu_Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Mnu_Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Help.Click
         WinHelp(Me, HelpContextID)
     End Sub
 
-    Private Sub Grid1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub Grid1_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid1.CellClick
         ' RowIndex -1 is the header row and is ignored.
         If e.RowIndex > -1 Then Grid1.Rows.Item(e.RowIndex).Selected = True
     End Sub
 
-    Private Sub Grid1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub Grid1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid1.CellDoubleClick
         ' Team events open single scores only when Einzelwertung is set.
         If Not MannschaftTeam(Tage.Mannschaft) Or Einzelwertung Then Einzelscores() : Grid1.Focus()
     End Sub

@@ -43,7 +43,7 @@ Partial Friend Class FJahreswertung
 	End Sub
 	
 	
-	Private Sub PD_Mannschaft_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+	Private Sub PD_Mannschaft_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Mannschaft.PrintPage
 		
 		Dim PosY As Single
 		Dim TxtBB As Single = 10
@@ -233,7 +233,7 @@ Partial Friend Class FJahreswertung
 		Bagger1 = Nothing
 	End Sub
 
-	Private Sub PD_Mannschaft_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+	Private Sub PD_Mannschaft_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Mannschaft.QueryPageSettings
 		
 		Dim DrBreite As Single = 90
 		TxtL = 2

@@ -125,7 +125,7 @@ Partial Friend Class FJahreswertung
         If Mannschaftja = True And TageMannschaft = True Then MannschaftTeam = True
     End Function
 
-    Private Sub ComboClub_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub ComboClub_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ComboClub.SelectedIndexChanged
         ' While Comb is True, selection changes do not trigger AktiviereButton.
         If Comb = False Then AktiviereButton()
     End Sub
@@ -135,18 +135,18 @@ Partial Friend Class FJahreswertung
     ''' <summary>
     ''' The two display menu items are mutually exclusive, so checking one unchecks the other.
     ''' </summary>
-    Private Sub Mnu_DVollständig_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Mnu_DVollständig_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Mnu_DVollständig.Click
         Mnu_DVollständig.Checked = True
         Mnu_DVerkürzt.Checked = False
         If Comb = False Then AktiviereButton()
     End Sub
-    Private Sub Mnu_DVerkürzt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Mnu_DVerkürzt_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Mnu_DVerkürzt.Click
         Mnu_DVollständig.Checked = False
         Mnu_DVerkürzt.Checked = True
         If Comb = False Then AktiviereButton()
     End Sub
 
-    Private Sub Toolbar1_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub Toolbar1_ItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles Toolbar1.ItemClicked
         Dim Index As Object
 
         Toolbar1.Refresh()
@@ -163,7 +163,7 @@ Partial Friend Class FJahreswertung
         ' Focus goes back to the toolbar after the action.
         Toolbar1.Focus()
     End Sub
-    Private Sub PD_Mannschaftshort_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Mannschaftshort_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Mannschaftshort.PrintPage
         Dim f_size_d3 As Single = 10
 
         Dim TextFont As System.Drawing.Font = New System.Drawing.Font("Arial", f_size_d3)
@@ -343,7 +343,7 @@ Partial Friend Class FJahreswertung
         'keine WeitereSeite
         Bagger = Nothing
     End Sub
-    Private Sub PD_Mannschaftshort_QueryPageSettings(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Mannschaftshort_QueryPageSettings(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Mannschaftshort.QueryPageSettings
 
         Dim Druckbreite As Single = 93
         Dim RB As Single

@@ -29,7 +29,7 @@ Partial Friend Class FJahreswertung
     Dim LetzterEintrag As Short
     Dim Tage As MODULE1.DatumTyp
     Dim m_CurrentPage As Short
-    Dim LabelS() As System.Windows.Forms.Label
+    Dim LabelS(5) As System.Windows.Forms.Label
     Dim d As String
     Dim f As String
 

@@ -4,7 +4,8 @@ Partial Class FRunden
 	' Options of the season ranking. FJahreswertung reads these controls for its whole life, so
 	' this form only hides itself (FJahreswertung_Load hides it) and is never closed here.
 	' Sets AuswahlTurniere (number of chosen days, 0 = all), MFlag (best rounds counted,
-	' 0 = all) and SpinRundenMin.Tag (minimum rounds), then opens FJahreswertung.
+	' 0 = all), SpinRundenMin.Tag (minimum rounds) and the globals of the counted days, then
+	' closes with OK, and FStart opens FJahreswertung.
 
 	Private Sub FRunden_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
@@ -50,7 +51,9 @@ Partial Class FRunden
 	End Sub
 
 	Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
-		Dim T As Integer
+		Dim T, Nr, Kopie, Satz As Integer
+		Dim Tage As DatumTyp
+		Dim Erster As Boolean = True
 		If Option2.Checked Then
 			If GridTurnier.SelectedRows.Count = 0 Then Exit Sub
 			AuswahlTurniere = GridTurnier.SelectedRows.Count
@@ -59,16 +62,57 @@ Partial Class FRunden
 		End If
 		MFlag = CShort(SpinRunden.Value)
 		SpinRundenMin.Tag = CShort(SpinRundenMin.Value)
-		' Eclectic over 9 holes when the counted days are 9-hole days.
+		' Over the counted days (with Option2 the chosen ones, copied to KopyDat, which
+		' FJahreswertung reads instead of the Datum file): Eclectic over 9 holes when the first is a
+		' 9-hole day; a team ranking (TageMannschaft) only when all are team days, else the team days
+		' count singly under the type of the first other day (TurnierartM).
 		Eclectic9Loch = False
-		For T = 0 To GridTurnier.RowCount - 1
-			If Option1.Checked Or GridTurnier.Rows(T).Selected Then
-				Eclectic9Loch = CStr(GridTurnier.Rows(T).Cells(2).Value) = "x"
-				Exit For
+		TageMannschaft = True
+		TurnierartM = 0
+		Tod("KopyDat." & File)
+		Nr = FreeFile()
+		FileOpen(Nr, "Datum." & File, OpenMode.Random, , , Len(Tage))
+		If Option2.Checked Then
+			Kopie = FreeFile()
+			FileOpen(Kopie, "KopyDat." & File, OpenMode.Random, , , Len(Tage))
+		End If
+		For T = 1 To LOF(Nr) / Len(Tage)
+			FileGet(Nr, Tage, T)
+			If Tage.Datum = "00.00.00" Then Continue For
+			If Option2.Checked Then
+				If Not TagGewaehlt(Tage.TurnierNr) Then Continue For
+				Satz += 1
+				FilePut(Kopie, Tage, Satz)
 			End If
+			If Erster Then
+				Eclectic9Loch = Tage._9Lochturnier
+				TurnierartM = Tage.Turnierart
+				' The play type the best rounds are sorted by (Kopiere): rank points ("W") for the
+				' qualification, strokes or points for the Eclectic, else the day's play type.
+				If Check1.Checked Then
+					TournamentWertArt = "W"
+				ElseIf CheckEclectic.Checked Then
+					TournamentWertArt = IIf(Option3.Checked, "Z", "S")
+				Else
+					TournamentWertArt = Tage.SpArt_0
+				End If
+			End If
+			If Not Tage.Mannschaft And TageMannschaft Then TurnierartM = Tage.Turnierart
+			TageMannschaft = TageMannschaft And Tage.Mannschaft
+			Erster = False
 		Next T
-		FJahreswertung.Show()
+		FileClose(Nr)
+		If Option2.Checked Then FileClose(Kopie)
+		' FStart opens FJahreswertung; this form stays (hidden) for it to read.
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 	End Sub
+
+	Private Function TagGewaehlt(ByVal TurnierNr As Short) As Boolean
+		Dim T As Integer
+		For T = 0 To GridTurnier.RowCount - 1
+			If GridTurnier.Rows(T).Selected And CShort(GridTurnier.Rows(T).Cells(4).Value) = TurnierNr Then Return True
+		Next T
+	End Function
 
 	Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
 		Me.Hide()
