@@ -1,0 +1,177 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' Jahreswertung einer Serie mit drei Tagen: Serie und Tage wie über FStarts Menü (NeueSerie,
+' NeuerTag, Speicher_Datum), Teilnehmer wie FNaListe sie einträgt, die Karten in Spiel.dat, wie
+' FScore.Command1 sie schreibt, und nach Tabelle Jahr durch Speicher_Spiel. Dann FStarts Menü
+' Jahreswertung: FRunden wird bedient, FJahreswertung rechnet, der Test liest das Gitter.
+Public Class JahreswertungTests
+    Inherits ProgrammTest
+
+    ' Vorgabe 18 (ein Schlag je Loch), Par 4 je Loch. Je Spieler und Tag die Schläge der 18 Löcher;
+    ' "" = keine Karte.
+    Private Shared ReadOnly Spieler As String() = {"Anton", "Berta", "Carl"}
+    Private Shared ReadOnly Karten As String(,) = {
+        {"454545454545454545", "555555555555555555", "444444444444444453"},
+        {"445445445445445445", "444444444544444445", "554554554554554554"},
+        {"344444444444444444", "", "445544554455445544"}}
+
+    Private Shared Function Brutto(ByVal Sp As Integer, ByVal Tag As Integer, ByVal Loch As Integer) As Short
+        Return CShort(Karten(Sp, Tag).Substring(Loch, 1))
+    End Function
+
+    Private Shared Function Summe(ByVal Sp As Integer, ByVal Tag As Integer) As Short
+        Dim S As Short
+        For L As Integer = 0 To 17 : S += Brutto(Sp, Tag, L) : Next
+        Return S
+    End Function
+
+    Private FileNr As Short
+
+    Public Sub New()
+        FileNr = Programm.NeueSerie("Saison")
+        Dim Platz As PlatzTyp
+        Platz.Initialize()
+        Platz.Name = "Am See" : Platz.Bahnen = 1 : Platz.BahnenName = 1 : Platz.PPar = 72
+        For L As Integer = 0 To 17
+            Platz.Par(L) = 4 : Platz.Vor1(L) = L + 1 : Platz.NR(L) = L + 1
+        Next
+        Speicher_Platz(Platz, "")
+        For Tag As Integer = 0 To 2
+            LegeTagAn(Tag)
+        Next
+        Programm.ÖffneSerie(FileNr)
+    End Sub
+
+    Private Sub LegeTagAn(ByVal Tag As Integer)
+        Dim TNr As Short = Programm.NeuerTag()
+        Dim Tage As DatumTyp
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        Tage.Turnier = "Tag " & (Tag + 1)
+        Tage.Datum = Format(New Date(2024, 5, 1 + 7 * Tag), "dd.MM.yy")
+        Tage.Turnierart = 0
+        Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.Gespielt = True
+        FilePut(1, Tage, 1)
+        FileClose(1)
+
+        ' Platzzuordnung des Tages, wie FPLatzzuordnung sie in PlatzOrd.dat schreibt
+        Dim PO As PlatzZuordnungsTyp
+        PO.Initialize()
+        PO.Name = "Am See" : PO.Platzfolge = "1" : PO.Altersklassen = "" : PO.NettoKlassen = "" : PO.PNr = 1 : PO.TurnierNr = TNr : PO.PPar = 72 : PO.CR = 72 : PO.Slope = 113 : PO.Farbe = 3
+        For L As Integer = 0 To 17
+            PO.Par(L) = 4 : PO.Vor(L) = L + 1 : PO.NR(L) = L + 1
+        Next
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(PO))
+        FilePut(1, PO, 1)
+        FileClose(1)
+
+        Dim DtMng As New Dateienmanager()
+        DtMng.Speicher_Datum()
+        DtMng.Speicher_PlatzOrd()
+
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        FileClose(1)
+        For Sp As Integer = 0 To 2
+            Dim S As SpielerTyp
+            S.Name = Spieler(Sp) : S.Club = "GC" : S.Stamm = 18 : S.Geschlecht = 0 : S.Alter = 40 : S.Jahrgang = 1984
+            Dim Nr As Short = 0
+            Spielernummern()
+            AktualisierePoolfile(S, Now, Nr)
+            AktualisiereNamelist(S, TNr, Nr, True)
+            If Karten(Sp, Tag) = "" Then Continue For
+            ' Die Karte, wie FScore.Command1 sie schreibt (MFlag 1, Einzel)
+            Dim R As Rangtyp
+            R.Initialize()
+            For L As Integer = 0 To 17
+                R.Brutto(L) = Brutto(Sp, Tag, L)
+                R.Netto(L) = R.Brutto(L) - 1
+            Next
+            R.Status = 0
+            R.GesBrutto = Summe(Sp, Tag)
+            R.GesNettostamm = R.GesBrutto - 18
+            R.Geschlecht = 0 : R.TurnierNr = TNr : R.SpArt = "Z" : R.PNr = 1 : R.Farbe = 3
+            R.NR = Nr : R.TeamNr(0) = Nr : R.TeamHandi(0) = 18 : R.Stamm = 18
+            Dim Cr As Single
+            Berechne_crErgebnis(Tage._9Lochturnier, Tage.CrAusgleich, R, Cr)
+            R.CrErgebnis = Cr
+            FileOpen(1, "Spiel.dat", OpenMode.Random, , , Len(R))
+            FilePut(1, R, CInt(LOF(1) / Len(R) + 1))
+            FileClose(1)
+        Next
+        DtMng.Speicher_Spiel()
+    End Sub
+
+    ' Öffnet über FStarts Menü FRunden, stellt es mit Stellen ein, bestätigt, und prüft mit Prüfen das
+    ' geöffnete FJahreswertung; schließt es danach.
+    Private Sub Jahreswertung(ByVal Stellen As Action(Of FRunden), ByVal Prüfen As Action(Of FJahreswertung))
+        Dim Fehler As Exception = Nothing
+        Dim T As New Timer With {.Interval = 50}
+        Dim Gestellt As Boolean
+        AddHandler T.Tick, Sub()
+                               Try
+                                   Dim R = ValteVio.My.MyProject.Forms.FRunden
+                                   If Not Gestellt AndAlso R.Visible Then
+                                       Gestellt = True
+                                       Stellen(R)
+                                       R.Command1.PerformClick()
+                                       Exit Sub
+                                   End If
+                                   If Not Gestellt Then Exit Sub
+                                   Dim J = ValteVio.My.MyProject.Forms.FJahreswertung
+                                   If Not J.Visible Then Exit Sub
+                                   T.Stop()
+                                   Prüfen(J)
+                                   J.Close()
+                               Catch ex As Exception
+                                   Fehler = ex
+                                   T.Stop()
+                                   For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                       If F IsNot Programm Then F.Close()
+                                   Next
+                               End Try
+                           End Sub
+        T.Start()
+        Programm.MnuJahr.PerformClick()
+        T.Dispose()
+        If Fehler IsNot Nothing Then Throw New Exception("Jahreswertung", Fehler)
+    End Sub
+
+    ' Zwei von drei Tagen gewählt, die besten zwei Runden: FRunden setzt die Globalen und schreibt
+    ' die gewählten Tage nach KopyDat, FJahreswertung öffnet darauf; beim Schließen ist KopyDat fort.
+    <Fact>
+    Public Sub Runden_gewählte_Tage_öffnen_die_Jahreswertung()
+        Dim Kopie As String = "KopyDat." & MODULE1.File
+        Dim Tage As DatumTyp
+        Jahreswertung(Sub(R)
+                          R.Option2.Checked = True
+                          R.GridTurnier.ClearSelection()
+                          R.GridTurnier.Rows(0).Selected = True
+                          R.GridTurnier.Rows(2).Selected = True
+                          R.SpinRunden.Value = 2
+                          R.SpinRundenMin.Value = 2
+                      End Sub,
+                      Sub(J)
+                          Assert.Equal(2, AuswahlTurniere)
+                          Assert.Equal(2, MFlag)
+                          Assert.Equal(2, CInt(ValteVio.My.MyProject.Forms.FRunden.SpinRundenMin.Tag))
+                          Assert.False(TageMannschaft)
+                          Assert.Equal(0, TurnierartM)
+                          Assert.Equal("Z", TournamentWertArt)
+                          Assert.False(Eclectic9Loch)
+                          Assert.False(ValteVio.My.MyProject.Forms.FRunden.Visible)
+                          FileOpen(1, Kopie, OpenMode.Random, , , Len(Tage))
+                          Dim Nrn As New List(Of Short)
+                          For i As Integer = 1 To CInt(LOF(1) / Len(Tage))
+                              FileGet(1, Tage, i)
+                              Nrn.Add(Tage.TurnierNr)
+                          Next
+                          FileClose(1)
+                          Assert.Equal({1S, 3S}, Nrn.ToArray())
+                          Assert.Contains("Saison", J.Text)
+                      End Sub)
+        Assert.False(System.IO.File.Exists(Kopie))
+    End Sub
+End Class
