@@ -443,6 +443,7 @@ Partial Friend Class FLochMannschaft
 
         'Drucken distanz in Pixel
         Dim SeitenBreite As Single
+        Druckbereich(e.PageSettings)
         With e.PageSettings
             ' PrintableArea is in hundredths of an inch, and × 0.254 gives mm. Example: 827 gives
             ' about 210 mm.

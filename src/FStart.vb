@@ -69,7 +69,7 @@ Friend Class FStart
         DtMng.holeEinstellungen(Format(Now, DatumRück), -1, 0, -1)
         If Einstellung.Klasse Is Nothing Then DtMng.holeEinstellungen(Format(Now, DatumRück), -1, 0, -1)
 
-        PrinterTrue = False
+        PrinterTrue = True
         PrinterName = ""
         strF_M = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         ErstFUmblatt = True

@@ -292,6 +292,15 @@ Partial Module MODULE1
     End Function
 
 
+    ' Unter Mono bleibt PageSettings.PrintableArea leer (0 × 0): dann ist es das ganze Blatt im gewählten
+    ' Format und in der gewählten Lage, in 1/100 Zoll wie dort. Aufruf in QueryPageSettings nach der Papierwahl.
+    Public Sub Druckbereich(ByVal Seite As System.Drawing.Printing.PageSettings)
+        If Not Seite.PrintableArea.IsEmpty Then Exit Sub
+        Dim B As System.Drawing.Printing.PaperSize = Seite.PaperSize
+        Dim Bereich As New System.Drawing.RectangleF(0, 0, IIf(Seite.Landscape, B.Height, B.Width), IIf(Seite.Landscape, B.Width, B.Height))
+        GetType(System.Drawing.Printing.PageSettings).GetField("printableArea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Seite, Bereich)
+    End Sub
+
     Public Sub Aktiviere_FWarteHTML(ByRef Gerade As Short, ByRef Alle As Short)
 
         On Error Resume Next

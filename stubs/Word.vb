@@ -178,6 +178,7 @@ Namespace Global.Microsoft.Office.Interop.Word
                     Dim Name As String = Dateien.Pfad(CStr(Index))
                     For Each Doc As Document In Liste
                         If String.Equals(Doc.FullName, Path.GetFullPath(Name), StringComparison.OrdinalIgnoreCase) _
+                            OrElse String.Equals(Doc.Geöffnet, Path.GetFullPath(Name), StringComparison.OrdinalIgnoreCase) _
                             OrElse String.Equals(Doc.Name, Name, StringComparison.OrdinalIgnoreCase) Then Return Doc
                     Next
                     Throw New ArgumentException("The document is not open: " & Name)
@@ -190,6 +191,7 @@ Namespace Global.Microsoft.Office.Interop.Word
     Public Class Document
         Private ReadOnly mApp As Application
         Friend FullName As String
+        Friend ReadOnly Geöffnet As String              ' the path it was opened from; callers find it by that after SaveAs
         Friend ReadOnly Inhalt As New List(Of Object)   ' Paragraph and Table, in document order
         Friend ReadOnly ShapeListe As New List(Of Shape)
         Private ReadOnly mPageSetup As New PageSetup
@@ -197,6 +199,7 @@ Namespace Global.Microsoft.Office.Interop.Word
         Friend Sub New(App As Application, Datei As String)
             mApp = App
             FullName = Path.GetFullPath(Datei)
+            Geöffnet = FullName
         End Sub
 
         Public ReadOnly Property Name As String
@@ -439,7 +442,7 @@ Namespace Global.Microsoft.Office.Interop.Word
         ' A paragraph mark (vbCr, or vbCrLf) in the text starts a new paragraph.
         Public Sub InsertBefore(Text As String)
             If Text Is Nothing Then Text = ""
-            Dim Teile() As String = Replace(Text, vbCrLf, vbCr).Split(CChar(vbCr))
+            Dim Teile() As String = Text.Replace(vbCrLf, vbCr).Split(CChar(vbCr))
             Dim Ziel As Paragraph = Absätze()(0)
             For i As Integer = 0 To Teile.Length - 2
                 Dim P As Paragraph = Ziel.Kopie()
