@@ -181,14 +181,15 @@ Partial Friend Class FWeb
 		Font = New System.Drawing.Font("Arial", Size, FontStyle)
 		TxtINFO = New System.Drawing.SizeF
 		Graphic = CreateGraphics
-		' Here Laenge and the measured width are both in millimetres.
-		Graphic.PageUnit = System.Drawing.GraphicsUnit.Millimeter
+		' Measured in pixels and turned into millimetres by the screen resolution (Mono measures in
+		' pixels whatever the PageUnit).
+		Graphic.PageUnit = System.Drawing.GraphicsUnit.Pixel
 		
 		Laenge = Laenge - 2
 		
 		Do 
 			TxtINFO = Graphic.MeasureString(Txt, Font)
-			If TxtINFO.Width <= Laenge Then
+			If TxtINFO.Width * 25.4 / Graphic.DpiX <= Laenge Then
 				MaxTextmm = Txt
 				Exit Function
 			Else
