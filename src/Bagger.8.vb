@@ -116,7 +116,7 @@ Fehler:
                 LogoDatei(3, bildDateiPfad)
                 ' Image.FromFile throws if the path does not name a readable image.
                 Bild = Image.FromFile(bildDateiPfad)
-                TxtGr = ev.Graphics.MeasureString("B", FontF)
+                TxtGr = DruckMass(ev.Graphics, "B", FontF)
                 Y1 = TxtGr.Height + X1
                 ' The width is scaled to keep the aspect ratio. Example: a 300x100 image at height
                 ' 30 gets width 90.
@@ -125,22 +125,22 @@ Fehler:
                 ev.Graphics.DrawImage(Bild, brect)
                 ' Y1 is reused here as the 2-unit gap between logo and name.
                 Y1 = 2
-                ev.Graphics.DrawString(Eigner, FontF, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + Y1, Y2))
+                DruckText(ev.Graphics, Eigner, FontF, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + Y1, Y2))
             Else
-                ev.Graphics.DrawString(Eigner, FontSetz, Brushes.Black, New PointF(ev.MarginBounds.Left, ev.MarginBounds.Top))
+                DruckText(ev.Graphics, Eigner, FontSetz, Brushes.Black, New PointF(ev.MarginBounds.Left, ev.MarginBounds.Top))
             End If
         End If
 
-        ev.Graphics.DrawString(z, FontSetz, Brushes.Black, New PointF(ev.MarginBounds.Left, ev.MarginBounds.Top + FontSetz.GetHeight(ev.Graphics) * 1))
+        DruckText(ev.Graphics, z, FontSetz, Brushes.Black, New PointF(ev.MarginBounds.Left, ev.MarginBounds.Top + FontSetz.GetHeight(ev.Graphics) * 1))
 
         'Tee ggf. mit ausgeben
         If Tee > 0 Then
             vorvorZeile = "Tee " & Tee.ToString
-            TxtGr = ev.Graphics.MeasureString(vorvorZeile, FontSetz)
+            TxtGr = DruckMass(ev.Graphics, vorvorZeile, FontSetz)
 
             ' The right edge of the tee text sits at Buchstabenzahl letter widths, beside the
             ' title on the same font line.
-            ev.Graphics.DrawString(vorvorZeile, FontSetz, Brushes.Black, New PointF(ev.MarginBounds.Left + Buchstabenzahl * TxtL - TxtGr.Width, ev.MarginBounds.Top + FontSetz.GetHeight(ev.Graphics) * 1.4))
+            DruckText(ev.Graphics, vorvorZeile, FontSetz, Brushes.Black, New PointF(ev.MarginBounds.Left + Buchstabenzahl * TxtL - TxtGr.Width, ev.MarginBounds.Top + FontSetz.GetHeight(ev.Graphics) * 1.4))
         End If
         Position = 1
         Do
@@ -218,7 +218,7 @@ Fehler:
         If Bildja Then
             LogoDatei(3, bildDateiPfad)
             Bild = Image.FromFile(bildDateiPfad)
-            TxtGr = ev.Graphics.MeasureString("B", FontZag)
+            TxtGr = DruckMass(ev.Graphics, "B", FontZag)
             Y1 = TxtGr.Height + X1
             bbreit = Bild.Size.Width * Y1 / Bild.Size.Height
             Dim brect As New RectangleF(ev.MarginBounds.Left + 0.5 * TxtL, Y2 - X1 - 1, bbreit, Y1)
@@ -236,7 +236,7 @@ Fehler:
             ' Bildda is never set, so the name is always drawn. It is shifted right by bbreit +
             ' LogoAbstand only when a logo was placed; otherwise both stay 0.
             If Not (Bildja And Bildda) Then
-                ev.Graphics.DrawString(Vorzeile, FontZag, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + LogoAbstand, Y2))
+                DruckText(ev.Graphics, Vorzeile, FontZag, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + LogoAbstand, Y2))
             End If
         End If
         Buchstabenzahl1 = 1
@@ -266,7 +266,7 @@ Fehler:
                     End If
                     FontU = FontP
             End Select
-            ev.Graphics.DrawString(Fels(j), FontU, Brushes.Black, New PointF(ev.MarginBounds.Left, Y1))
+            DruckText(ev.Graphics, Fels(j), FontU, Brushes.Black, New PointF(ev.MarginBounds.Left, Y1))
             ' Y1 grows only between rows, so afterwards it is the top of the last row, not below
             ' it.
             If j < i Then Y1 = Y1 + FontU.GetHeight(ev.Graphics)
@@ -313,7 +313,7 @@ Fehler:
         If Bildja Then
             LogoDatei(3, bildDateiPfad)
             Bild = Image.FromFile(bildDateiPfad)
-            TxtGr = ev.Graphics.MeasureString("B", FontT)
+            TxtGr = DruckMass(ev.Graphics, "B", FontT)
             Y1 = TxtGr.Height + X1
             bbreit = Bild.Size.Width * Y1 / Bild.Size.Height
             Dim brect As New RectangleF(ev.MarginBounds.Left + 0.5 * TxtL, Y2 - X1 - 1, bbreit, Y1)
@@ -329,7 +329,7 @@ Fehler:
             End If
             ' Formatja is never set, so this condition always holds.
             If Not (Bildja And Formatja) Then
-                ev.Graphics.DrawString(Vorzeile, FontT, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + LogoAbstand, Y2))
+                DruckText(ev.Graphics, Vorzeile, FontT, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + LogoAbstand, Y2))
             End If
         End If
         ' The rows start one 16pt line plus 2 below the margin top.
@@ -380,7 +380,7 @@ Fehler:
             End If
             If ErsterDurchlaufAbBlank = True Then
                 If Zeile <> "" Then
-                    ev.Graphics.DrawString(Zeile, FontU, Brushes.Black, New PointF(ev.MarginBounds.Left, AbstandX))
+                    DruckText(ev.Graphics, Zeile, FontU, Brushes.Black, New PointF(ev.MarginBounds.Left, AbstandX))
                     AbstandX = AbstandX + FontU.GetHeight(ev.Graphics) + Fsize
                 Else
                     ' An empty fifth line still takes a 9pt line of space. Other empty lines take
@@ -391,7 +391,7 @@ Fehler:
         Loop
 
         FileClose(Daf)
-        TxtGr = ev.Graphics.MeasureString("Ü", FontP)
+        TxtGr = DruckMass(ev.Graphics, "Ü", FontP)
         ' Converted to rows of the 10pt font, measured on "Ü".
         ErsteZeile = AbstandX / TxtGr.Height
 
@@ -412,7 +412,7 @@ Fehler:
         If Txt <> "" Then
             ' Laenge * TxtL must not be negative. Otherwise even the empty string stays too wide,
             ' and Left fails on length -1. Example: Laenge 20, TxtL 5 allows 100 units.
-            Do While ev.Graphics.MeasureString(Txt, UFont).Width > (Laenge * TxtL)
+            Do While DruckMass(ev.Graphics, Txt, UFont).Width > (Laenge * TxtL)
                 Txt = Left(Txt, Len(Txt) - 1)
             Loop
         End If
@@ -491,22 +491,22 @@ Fehler:
             Case "Mitte"
                 For i = 1 To Posit1
                     Positiin = Positiin + (PositiX(i) * TxtL)
-                    TxtGr = ev.Graphics.MeasureString(Fels(i), FontF)
+                    TxtGr = DruckMass(ev.Graphics, Fels(i), FontF)
                     Position3 = TxtGr.Width / 2
-                    ev.Graphics.DrawString(Fels(i), FontF, Synchron, New PointF(ev.MarginBounds.Left + Positiin - Position3, ev.MarginBounds.Top + PosiW))
+                    DruckText(ev.Graphics, Fels(i), FontF, Synchron, New PointF(ev.MarginBounds.Left + Positiin - Position3, ev.MarginBounds.Top + PosiW))
                 Next i
 
             Case "Links"
                 For i = 1 To Posit1
                     Positiin = Positiin + PositiX(i) * TxtL
-                    ev.Graphics.DrawString(Fels(i), FontF, Synchron, New PointF(ev.MarginBounds.Left + Positiin, ev.MarginBounds.Top + PosiW))
+                    DruckText(ev.Graphics, Fels(i), FontF, Synchron, New PointF(ev.MarginBounds.Left + Positiin, ev.MarginBounds.Top + PosiW))
                 Next i
 
             Case "Rechts"
                 For i = 1 To Posit1
                     Positiin = Positiin + PositiX(i) * TxtL
-                    TxtGr = ev.Graphics.MeasureString(Fels(i), FontF)
-                    ev.Graphics.DrawString(Fels(i), FontF, Synchron, New PointF(ev.MarginBounds.Left + Positiin - TxtGr.Width, ev.MarginBounds.Top + PosiW))
+                    TxtGr = DruckMass(ev.Graphics, Fels(i), FontF)
+                    DruckText(ev.Graphics, Fels(i), FontF, Synchron, New PointF(ev.MarginBounds.Left + Positiin - TxtGr.Width, ev.MarginBounds.Top + PosiW))
                 Next i
         End Select
 9:

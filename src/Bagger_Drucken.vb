@@ -60,23 +60,23 @@ Partial Friend Class Bagger
 					' Offsets add up. With Posi "5,10," and TxtL 6, the columns fall at 30 and 90.
 					Pos = Pos + Posis(j) * TxtL
 					'Breite der einzelnen Teilstrings errechnen
-					Groesse = ev.Graphics.MeasureString(Text(j), F)
+					Groesse = DruckMass(ev.Graphics, Text(j), F)
 					Hilf = Groesse.Width / 2
 					' The text is centred on the column position.
-					ev.Graphics.DrawString(Text(j), F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + Pos - Hilf, ev.MarginBounds.Top + Zehntel))
+					DruckText(ev.Graphics, Text(j), F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + Pos - Hilf, ev.MarginBounds.Top + Zehntel))
 				Next j
 			Case "Links"
 				For j = 1 To i
 					Pos = Pos + Posis(j) * TxtL
-					ev.Graphics.DrawString(Text(j), F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + Pos, ev.MarginBounds.Top + Zehntel))
+					DruckText(ev.Graphics, Text(j), F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + Pos, ev.MarginBounds.Top + Zehntel))
 				Next j
 			Case "Rechts"
 				For j = 1 To i
 					Pos = Pos + Posis(j) * TxtL
 					'Breite der einzelnen Teilstrings errechnen
-					Groesse = ev.Graphics.MeasureString(Text(j), F)
+					Groesse = DruckMass(ev.Graphics, Text(j), F)
 					' The text ends at the column position.
-					ev.Graphics.DrawString(Text(j), F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + Pos - Groesse.Width, ev.MarginBounds.Top + Zehntel))
+					DruckText(ev.Graphics, Text(j), F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + Pos - Groesse.Width, ev.MarginBounds.Top + Zehntel))
 				Next j
 		End Select
 	End Sub
@@ -152,7 +152,7 @@ Partial Friend Class Bagger
             Dim x As Single
             Select Case Ausrichtung(j)
                 Case "M"
-                    Groesse = ev.Graphics.MeasureString(TextString, F)
+                    Groesse = DruckMass(ev.Graphics, TextString, F)
                     ' With a width of 10 and TxtL 6, a 30-wide string starts at Pos + (60 - 30) /
                     ' 2 + 3, which is Pos + 18.
                     Hilf = (Posis(j + 1) * TxtL - Groesse.Width) / 2 + TxtL / 2
@@ -160,10 +160,10 @@ Partial Friend Class Bagger
                 Case "L"
                     x = Pos + TxtL * 1.5
                 Case "R"
-                    Groesse = ev.Graphics.MeasureString(TextString, F)
+                    Groesse = DruckMass(ev.Graphics, TextString, F)
                     x = Pos + Posis(j + 1) * TxtL - Groesse.Width
             End Select
-            ev.Graphics.DrawString(TextString, F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + u))
+            DruckText(ev.Graphics, TextString, F, System.Drawing.Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + u))
         Next j
 	End Sub
 	
@@ -350,16 +350,16 @@ Partial Friend Class Bagger
 				Select Case crAusgleich
 					Case 1
 						y = (LetzteZeile + 1) * TxtB
-                        ev.Graphics.DrawString(res("187") & ": " & vbTab & res("962"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
+                        DruckText(ev.Graphics, res("187") & ": " & vbTab & res("962"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
 						
 						y = (LetzteZeile + 2) * TxtB
-                        ev.Graphics.DrawString(vbTab & res("963"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
+                        DruckText(ev.Graphics, vbTab & res("963"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
 					Case 2
 						y = (LetzteZeile + 1) * TxtB
-                        ev.Graphics.DrawString(res("187") & ": " & vbTab & res("964"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
+                        DruckText(ev.Graphics, res("187") & ": " & vbTab & res("964"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
 
 						y = (LetzteZeile + 2) * TxtB
-                        ev.Graphics.DrawString(vbTab & res("965") & " " & String.Format("{0:0.0}", CRneu) & res("966"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
+                        DruckText(ev.Graphics, vbTab & res("965") & " " & String.Format("{0:0.0}", CRneu) & res("966"), Fb, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
 				End Select
 				
 				' With Breite 20, the horizontal line spans 0.5 to 19.5 cells. The vertical lines
@@ -377,13 +377,13 @@ Partial Friend Class Bagger
 		y = (LetzteZeile + Zeile) * TxtB
         str = IIf(Kurzform, "", " · www.vereinsdruck.example")
         str = "Master of Tournaments " & VersNr() & " · Copyright© 1994-2019 Dr.Max Mustermann" & str
-        ev.Graphics.DrawString(str, F, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
+        DruckText(ev.Graphics, str, F, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
 		
 		x = TxtL / 2
 		' The second footer line sits one 8 pt line height below the first.
 		y = (LetzteZeile + Zeile) * TxtB + w
         str = res("330") & " " & Eigner
-        ev.Graphics.DrawString(str, F, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
+        DruckText(ev.Graphics, str, F, Brushes.Black, New PointF(ev.MarginBounds.Left + x, ev.MarginBounds.Top + y))
 		
 	End Sub
 	

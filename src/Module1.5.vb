@@ -301,6 +301,65 @@ Partial Module MODULE1
         GetType(System.Drawing.Printing.PageSettings).GetField("printableArea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Seite, Bereich)
     End Sub
 
+    ' Text auf einer Druckseite. Unter Mono (libgdiplus) setzt DrawString den Text in Geräteeinheiten, gleich welche
+    ' PageUnit (Linien folgen ihr), und zeichnet die Schrift in Pixeln zu 96 dpi; beim Drucker ist die Geräteeinheit
+    ' der Punkt (1/72 Zoll), die Schrift also 4/3 zu groß. Die Welttransformation gilt auch für den Text: sie setzt
+    ' ihn hier an die Stelle, an der die PageUnit ihn haben will, in richtiger Größe.
+    Private ReadOnly UnterMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+
+    ' Geräteeinheiten je Zoll: beim Drucker (libgdiplus kennt dort keine Fläche) Punkte, sonst Pixel.
+    Private Function GeräteJeZoll(ByVal G As Graphics) As Single
+        Return IIf(G.VisibleClipBounds.IsEmpty, 72, G.DpiX)
+    End Function
+
+    ' Einheiten der PageUnit je Zoll.
+    Private Function EinheitenJeZoll(ByVal G As Graphics) As Single
+        Select Case G.PageUnit
+            Case GraphicsUnit.Millimeter : Return 25.4
+            Case GraphicsUnit.Inch : Return 1
+            Case GraphicsUnit.Point : Return 72
+            Case GraphicsUnit.Document : Return 300
+            Case GraphicsUnit.Display : Return IIf(G.VisibleClipBounds.IsEmpty, 100, G.DpiX)
+            Case Else : Return G.DpiX
+        End Select
+    End Function
+
+    Public Sub DruckText(ByVal G As Graphics, ByVal Txt As String, ByVal F As Font, ByVal B As Brush, ByVal X As Single, ByVal Y As Single, Optional ByVal Format As StringFormat = Nothing)
+        DruckText(G, Txt, F, B, New RectangleF(X, Y, 0, 0), Format)
+    End Sub
+
+    Public Sub DruckText(ByVal G As Graphics, ByVal Txt As String, ByVal F As Font, ByVal B As Brush, ByVal P As PointF, Optional ByVal Format As StringFormat = Nothing)
+        DruckText(G, Txt, F, B, New RectangleF(P.X, P.Y, 0, 0), Format)
+    End Sub
+
+    ' Ein Rahmen der Breite/Höhe 0 heißt: ohne Rahmen, ab der Ecke.
+    Public Sub DruckText(ByVal G As Graphics, ByVal Txt As String, ByVal F As Font, ByVal B As Brush, ByVal Rahmen As RectangleF, Optional ByVal Format As StringFormat = Nothing)
+        If Not UnterMono Then
+            If Rahmen.Size.IsEmpty Then G.DrawString(Txt, F, B, Rahmen.Location, Format) Else G.DrawString(Txt, F, B, Rahmen, Format)
+            Exit Sub
+        End If
+        Dim Faktor As Single = GeräteJeZoll(G) / EinheitenJeZoll(G)     'Geräteeinheiten je Einheit
+        Dim Schrift As Single = GeräteJeZoll(G) / 96                    'Schriftmaß
+        Dim Welt As Drawing2D.Matrix = G.Transform
+        Dim Ecke() As PointF = {Rahmen.Location}
+        Welt.TransformPoints(Ecke)
+        Dim M() As Single = Welt.Elements
+        Dim Zustand As Drawing2D.GraphicsState = G.Save()
+        G.Transform = New Drawing2D.Matrix(M(0) * Schrift, M(1) * Schrift, M(2) * Schrift, M(3) * Schrift, Ecke(0).X, Ecke(0).Y)
+        If Rahmen.Size.IsEmpty Then
+            G.DrawString(Txt, F, B, 0, 0, Format)
+        Else
+            G.DrawString(Txt, F, B, New RectangleF(0, 0, Rahmen.Width * Faktor / Schrift, Rahmen.Height * Faktor / Schrift), Format)
+        End If
+        G.Restore(Zustand)
+    End Sub
+
+    ' MeasureString in der PageUnit: Mono misst in Pixeln zu 96 dpi, gleich welche PageUnit.
+    Public Function DruckMass(ByVal G As Graphics, ByVal Txt As String, ByVal F As Font) As SizeF
+        DruckMass = G.MeasureString(Txt, F)
+        If UnterMono Then DruckMass = New SizeF(DruckMass.Width * EinheitenJeZoll(G) / 96, DruckMass.Height * EinheitenJeZoll(G) / 96)
+    End Function
+
     Public Sub Aktiviere_FWarteHTML(ByRef Gerade As Short, ByRef Alle As Short)
 
         On Error Resume Next
