@@ -254,12 +254,12 @@ Partial Class FSiegNeu
 		Faktor = IIf(Gesamt > ev.MarginBounds.Width, ev.MarginBounds.Width / Gesamt, 1)
 
 		If DruckZeile = 0 Then
-			ev.Graphics.DrawString(Label1.Text, New Font("Arial", 12, FontStyle.Bold), Brushes.Black, ev.MarginBounds.Left, Yp)
-			Yp += ev.Graphics.MeasureString(Label1.Text, New Font("Arial", 12, FontStyle.Bold)).Height + 10
+			DruckText(ev.Graphics, Label1.Text, New Font("Arial", 12, FontStyle.Bold), Brushes.Black, ev.MarginBounds.Left, Yp)
+			Yp += DruckMass(ev.Graphics, Label1.Text, New Font("Arial", 12, FontStyle.Bold)).Height + 10
 		End If
 		Xp = ev.MarginBounds.Left
 		For Each Spalte As DataGridViewColumn In Grid1.Columns
-			ev.Graphics.DrawString(Spalte.HeaderText, Fett, Brushes.Black, New RectangleF(Xp, Yp, Spalte.Width * Faktor, Fett.Height))
+			DruckText(ev.Graphics, Spalte.HeaderText, Fett, Brushes.Black, New RectangleF(Xp, Yp, Spalte.Width * Faktor, Fett.Height))
 			Xp += Spalte.Width * Faktor
 		Next
 		Yp += Fett.Height + 4
@@ -273,11 +273,11 @@ Partial Class FSiegNeu
 			End If
 			Xp = ev.MarginBounds.Left
 			If Reihe.Cells.Count > 1 AndAlso (Reihe.Cells(1).Value Is Nothing) Then
-				ev.Graphics.DrawString(CStr(Reihe.Cells(0).Value & ""), F, Brushes.Black, Xp, Yp)
+				DruckText(ev.Graphics, CStr(Reihe.Cells(0).Value & ""), F, Brushes.Black, Xp, Yp)
 			Else
 				For Each Zelle As DataGridViewCell In Reihe.Cells
 					Text = CStr(Zelle.Value & "")
-					ev.Graphics.DrawString(Text, F, Brushes.Black, New RectangleF(Xp, Yp, Grid1.Columns(Zelle.ColumnIndex).Width * Faktor, F.Height))
+					DruckText(ev.Graphics, Text, F, Brushes.Black, New RectangleF(Xp, Yp, Grid1.Columns(Zelle.ColumnIndex).Width * Faktor, F.Height))
 					Xp += Grid1.Columns(Zelle.ColumnIndex).Width * Faktor
 				Next
 			End If
