@@ -313,6 +313,7 @@ Partial Friend Class FJahreswertung
             End If
         Next I
         ' PrintableArea is in hundredths of an inch, and 0.254 converts it to millimetres.
+        Druckbereich(e.PageSettings)
         Sek = e.PageSettings.PrintableArea.Width * 0.254F
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
 

@@ -188,6 +188,7 @@ Partial Friend Class FJahreswertung
                 Exit For             'Schleifennummer j bleibt somit in PrinterSettings.PaperSizes(j) erhalten
             End If
         Next j
+        Druckbereich(e.PageSettings)
         BreiteA4 = e.PageSettings.PrintableArea.Width * 0.254!         '~A4-Breite in mm
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254!        'A4-Höhe in mm
         With e.PageSettings.Margins    'PrintableArea richten

@@ -247,6 +247,7 @@ Partial Friend Class FJahreswertung
 				Exit For
 			End If
 		Next i
+		Druckbereich(e.PageSettings)
 		Dim DReal As Single = e.PageSettings.PrintableArea.Width * CSng(0.254)
 		Din4Höhe = e.PageSettings.PrintableArea.Height * CSng(0.254)
 		With e.PageSettings.Margins

@@ -365,6 +365,7 @@ Partial Friend Class FJahreswertung
 j1:
         With e.PageSettings
             ' PrintableArea is in hundredths of an inch, and 0.254 converts it to mm.
+            Druckbereich(e.PageSettings)
             RB = .PrintableArea.Width * 0.254F
             Din4Höhe = .PrintableArea.Height * 0.254F
         End With

@@ -341,6 +341,7 @@ do_loopend:
         Next
         ' PrintableArea is in hundredths of an inch; 0.254 turns it into the millimetres used as
         ' PageUnit, so 1100 gives 279.4 mm. The fields hold this for A5 as well.
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * Zoll100toMM
         DinA4Höhe = RechteckL.Height * Zoll100toMM

@@ -439,6 +439,7 @@ Ende:
             End If
         Next
 
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         With RechteckL
             ' PrintableArea is in hundredths of an inch; e.g. 827 × 0.254 = 210.06 mm.

@@ -200,6 +200,7 @@ Err_Print:
         Next
         ' PrintableArea is in hundredths of an inch. For example, 827 × 0.254 gives about 210 mm,
         ' which matches the millimetre page unit used when drawing.
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * Zoll100toMM
         DinA4Höhe = RechteckL.Height * Zoll100toMM
@@ -234,6 +235,7 @@ Err_Print:
                 Exit For
             End If
         Next
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * Zoll100toMM
         DinA4Höhe = RechteckL.Height * Zoll100toMM

@@ -336,6 +336,7 @@ Partial Friend Class FMannschaft
             End If
         Next
 
+        Druckbereich(e.PageSettings)
         With e.PageSettings.PrintableArea
             ' PrintableArea is in hundredths of an inch, and 0.254 turns that into millimetres,
             ' e.g. 800 gives 203.2.

@@ -155,6 +155,7 @@ Partial Friend Class FStartliste
       Next Ri
       ' PrintableArea is in hundredths of an inch, and times 0.254 gives millimetres, e.g. 800
       ' gives 203.2.
+      Druckbereich(e.PageSettings)
       Size = .PrintableArea.Width * 0.254 'Din4-Breite cm
       Din4Höhe = .PrintableArea.Height * 0.254
       ' This centres a text block Zeile * TxtL wide. For example, (203.2 - 184) / 2 = 9.6, which

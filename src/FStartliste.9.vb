@@ -142,6 +142,7 @@ Schluss:
             End If
         Next
         ' PrintableArea is in hundredths of an inch; 0.254 turns it into millimetres.
+        Druckbereich(e.PageSettings)
         G_Breite = e.PageSettings.PrintableArea.Width * 0.254F
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
         With e.PageSettings

@@ -498,6 +498,7 @@ Partial Friend Class FStartlisteLoch
             End If
         Next i
 
+        Druckbereich(e.PageSettings)
         With e.PageSettings.PrintableArea
             ' PrintableArea is in hundredths of an inch, and 0.254 converts to millimetres.
             ' Example: 827 gives 210 mm.

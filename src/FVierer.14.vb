@@ -48,6 +48,7 @@ Partial Class FVierer
         Next
         ' PrintableArea is in hundredths of an inch, and 0.254 gives millimetres, so 827 becomes
         ' 210 mm.
+        Druckbereich(e.PageSettings)
         Dim Breite As Single = e.PageSettings.PrintableArea.Width * 0.254F
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
         With e.PageSettings.Margins

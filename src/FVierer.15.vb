@@ -178,6 +178,7 @@ LinieZ:
             End If
         Next
 
+        Druckbereich(e.PageSettings)
         SeitenBreit = e.PageSettings.PrintableArea.Width * 0.254F
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
         With e.PageSettings.Margins

@@ -210,6 +210,7 @@ Partial Friend Class FVierer
             End If
         Next
 
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         ' PrintableArea is in hundredths of an inch; 0.254 turns it into millimetres.
         DinA4Breite = RechteckL.Width * 0.254F

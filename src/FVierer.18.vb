@@ -246,6 +246,7 @@ Partial Friend Class FVierer
 
         Next
 
+        Druckbereich(e.PageSettings)
         BreiteDin4 = e.PageSettings.PrintableArea.Width * 0.254F '100 Hundertstel Inch = 2,54cm
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
         ' Centers a block of RightMar * TxtL; a printable width of 800 gives 203.2, minus 194,

@@ -237,6 +237,7 @@ Partial Friend Class FVierer
         Dim Rand As Printing.Margins
         ' PrintableArea is in hundredths of an inch, and 0.254 converts it to millimetres. For
         ' example, 827 becomes 210.
+        Druckbereich(e.PageSettings)
         TxtS = e.PageSettings.PrintableArea.Width * 0.254F
         Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
         Rand = e.PageSettings.Margins

@@ -179,6 +179,7 @@ Partial Friend Class FWeb
         Next Index
         ' The printable area is stored here for the next PrintPage, which converts it to
         ' millimetres.
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * 0.254!
         DinA4Höhe = RechteckL.Height * 0.254!

@@ -353,6 +353,7 @@ Partial Friend Class FWeb
             PS = PD_SpielerprofilSW.PrinterSettings.PaperSizes(I)
             If PS.Kind = PaperKind.A4 Then e.PageSettings.PaperSize = PD_SpielerprofilSW.PrinterSettings.PaperSizes(I) : Exit For
         Next
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * 0.254F
         DinA4Höhe = RechteckL.Height * 0.254F

@@ -287,6 +287,7 @@ Partial Friend Class FWeb
         Next
         ' This is read after the paper size is chosen, so the area belongs to the selected A4
         ' sheet.
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * 0.254F
         DinA4Höhe = RechteckL.Height * 0.254F

@@ -288,6 +288,7 @@ Partial Friend Class FWeb
                 Exit For
             End If
         Next I
+        Druckbereich(e.PageSettings)
         RechteckL = e.PageSettings.PrintableArea
         DinA4Breite = RechteckL.Width * 0.254F
         DinA4Höhe = RechteckL.Height * 0.254F
