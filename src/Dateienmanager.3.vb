@@ -123,12 +123,12 @@ Partial Friend Class Dateienmanager
         Dim anzFlights As Short
         Dim Dfile1 As Short
         Dim i As Short
-        ' Unlike PlatzOrd, the start list is read from StartLst.dat without the file number
+        ' Unlike PlatzOrd, the start list is read from Startlst.dat without the file number
         ' suffix.
         Tod_DBank("StartLst", False, True)
         Dfile1 = Val(File)
-        If Exists("StartLst.dat") Then
-            FileOpen(1, "StartLst.dat", OpenMode.Random, , , Len(xx))
+        If Exists("Startlst.dat") Then
+            FileOpen(1, "Startlst.dat", OpenMode.Random, , , Len(xx))
             anzFlights = LOF(1) / Len(xx)
 
             For i = 1 To anzFlights

@@ -171,11 +171,11 @@ Partial Friend Class Dateienmanager
         '*** STARTLISTE
         command.CommandText = "SELECT * FROM StartLst WHERE FileNr = " & Val(File) & " and TurnierNr = " & CStr(TurnierNr) & " ORDER BY NR ASC;"
         CurrentRecNumber = 0
-        dummy1 = "StartLst.dat" : Tod(dummy1)
+        dummy1 = "Startlst.dat" : Tod(dummy1)
         ' Only indexes 1 to 4 and 1 to 2 are filled below; index 0 stays unused.
         ReDim StartLstRecord.SpNr(4), StartLstRecord.TeamNr(2)
         ReDim StartLstRecord.StartNr(4), StartLstRecord.Startreihe(4)
-        FileOpen(1, "StartLst.dat", OpenMode.Random, , , Len(StartLstRecord))
+        FileOpen(1, "Startlst.dat", OpenMode.Random, , , Len(StartLstRecord))
         dataReader = command.ExecuteReader
         While dataReader.Read
 
@@ -210,7 +210,7 @@ Partial Friend Class Dateienmanager
         dataReader.Close()
         FileClose(1)
 
-        If CurrentRecNumber = 0 Then Kill("StartLst.dat")
+        If CurrentRecNumber = 0 Then Kill("Startlst.dat")
         '*** PLATZORD FILE
         ct = 0
         ' Without a source file, PlatzOrd.dat is left alone. With a source file, it is created
@@ -298,7 +298,7 @@ Partial Friend Class Dateienmanager
         Tod("XSpiel.dat")
         Tod("PlatzOrd.dat")
         Tod("Preise.dat")
-        Tod("StartLst.dat")
+        Tod("Startlst.dat")
         Tod("Datum.dat")
         Tod("TeamFile.dat")
         Tod("Mannflight.dat")

@@ -1,7 +1,7 @@
 Partial Class FStartliste
     Inherits System.Windows.Forms.Form
 
-    Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command8_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command8.Click
 		
         Dim i, j, Gr As Short
         Dim k, o As Integer
@@ -187,7 +187,7 @@ Partial Class FStartliste
         End If
     End Sub
 	
-    Private Sub FStartliste_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FStartliste_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         ' Erst is set in F_Load, so only the first activation after a load selects row 0 and
         ' clears GChange.
@@ -200,7 +200,7 @@ Partial Class FStartliste
         End If
     End Sub
 
-    Private Sub FStartliste_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub FStartliste_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         ' Cursor files are looked up in the current directory.
         Dim GCursorHelp As String = CurDir() & "\3dwarro.cur"
@@ -288,6 +288,7 @@ Partial Class FStartliste
         Command5(1) = _Command5_1
         Command5(2) = _Command5_2
 
+        ReDim ListN(0)
         ListN(0) = New System.Windows.Forms.ListBox 'verwendet in Form Load und im Modul Funktion Besetzt
 
         Dim b, NrDat As Int64

@@ -67,7 +67,7 @@ Partial Friend Class FStartliste
       .ColumnCount = 10
     End With
   End Sub
-  Private Sub FStartliste_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)
+  Private Sub FStartliste_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
     Dim Cancel As Short = eventArgs.Cancel
     ' A close that did not come from a command, once ITErfolg is set, is cancelled and sent
     ' through Command10 instead.
@@ -76,7 +76,7 @@ Partial Friend Class FStartliste
       Command10.PerformClick()
     End If
   End Sub
-  Private Sub Option3_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub Option3_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option3.CheckedChanged
     ' This skips enabling while the designer sets Checked values during setup.
     If IsInitializing Then Exit Sub
     If eventSender.Checked Then
@@ -84,7 +84,7 @@ Partial Friend Class FStartliste
       _Command5_1.Enabled = False
     End If
   End Sub
-  Private Sub Option4_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub Option4_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option4.CheckedChanged
     If IsInitializing Then Exit Sub
     If eventSender.Checked Then
       If Option4.Checked Then
@@ -93,21 +93,21 @@ Partial Friend Class FStartliste
       End If
     End If
   End Sub
-  Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option5.CheckedChanged
     If IsInitializing Then Exit Sub
     If eventSender.Checked Then
       _Command5_1.Enabled = True
       _Command5_0.Enabled = True
     End If
   End Sub
-  Private Sub Option6_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub Option6_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option6.CheckedChanged
     If IsInitializing Then Exit Sub
     If eventSender.Checked Then
       _Command5_0.Enabled = True
       _Command5_1.Enabled = True
     End If
   End Sub
-  Private Sub Option7_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+  Private Sub Option7_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option7.CheckedChanged
     If IsInitializing Then Exit Sub
     If eventSender.Checked Then
       _Command5_0.Enabled = True
@@ -117,25 +117,25 @@ Partial Friend Class FStartliste
   ''' <summary>
   ''' MouseDown always comes before MouseUp for one press, so HoleStartzuvor runs before IniStart.
   ''' </summary>
-  Private Sub Start2Tees_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+  Private Sub Start2Tees_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Start2Tees.MouseDown
     HoleStartzuvor()
   End Sub
-  Private Sub Start2Tees_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+  Private Sub Start2Tees_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Start2Tees.MouseUp
     IniStart(3)
   End Sub
-  Private Sub StartKanone_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+  Private Sub StartKanone_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartKanone.MouseDown
     HoleStartzuvor()
   End Sub
-  Private Sub StartKanone_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+  Private Sub StartKanone_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartKanone.MouseUp
     IniStart(2)
   End Sub
-  Private Sub StartNormal_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+  Private Sub StartNormal_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartNormal.MouseDown
     HoleStartzuvor()
   End Sub
-  Private Sub StartNormal_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+  Private Sub StartNormal_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartNormal.MouseUp
     IniStart(1)
   End Sub
-  Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+  Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Druck.QueryPageSettings
     Const Zeile As Single = 92
     Dim Size As Single
     Dim Ri As Short

@@ -15,7 +15,7 @@ Partial Friend Class FStartliste
     Dim au, aw As String
 
 #Region "Drucken"
-    Private Sub PD_Druck_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Druck_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Druck.PrintPage
         Dim s1, s2, s3, zeile, ypos As Single
         Dim Überschrift2, TabLinks, ST, STT As String
         Dim PlatzWahl As Boolean
@@ -167,38 +167,38 @@ Partial Friend Class FStartliste
     End Sub
 #End Region
 #Region "Drag Drop"
-    Private Sub FStartliste_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FStartliste_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.F1 Then WinHelp(Me, HelpContextID)
     End Sub
 
     ''' <summary>
     ''' Any change of the start mode marks the list as changed.
     ''' </summary>
-    Private Sub StartNormal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartNormal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartNormal.CheckedChanged
         GChange = True
     End Sub
-    Private Sub StartKanone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub StartKanone_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartKanone.CheckedChanged
         GChange = True
     End Sub
-    Private Sub Start2Tees_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Start2Tees_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Start2Tees.CheckedChanged
         GChange = True
     End Sub
 
-    Private Sub TFlightzahl_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TFlightzahl_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TFlightzahl.Enter
         TFlightzahl.SelectionStart = Len(TFlightzahl.Text)
     End Sub
-    Private Sub TIntervall_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TIntervall_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TIntervall.Enter
         TIntervall.SelectionStart = Len(TIntervall.Text)
         TIntervall.Tag = TIntervall.Text
     End Sub
-    Private Sub TIntervall_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TIntervall_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TIntervall.KeyPress
         KeyPressEvents(TIntervall, e)
     End Sub
-    Private Sub TTee_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TTee_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTee.Leave
         ' An empty or zero tee falls back to the first start row's tee.
         If Val(TTee.Text) = 0 Then TTee.Text = GridStart.Rows(0).Cells(1).Value
     End Sub
-    Private Sub TTee2_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TTee2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTee2.Leave
         ' For two tees with more than one flight, the second tee is taken from the first row whose
         ' number is 2. Otherwise it defaults to "10".
         If Val(TTee2.Text) = 0 Then
@@ -217,14 +217,14 @@ Partial Friend Class FStartliste
             End If
         End If
     End Sub
-    Private Sub TTee_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TTee_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TTee.TextChanged
         GChange = True
     End Sub
-    Private Sub TIntervall_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TIntervall_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TIntervall.TextChanged
         GChange = True
     End Sub
 
-    Private Sub GridNamen_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridNamen_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseMove
         If e.Button = MouseButtons.Left Then
             ' A drag begins only after the pointer leaves the box around the mouse-down point.
             ' Rectangle.Empty means no press is pending.
@@ -244,7 +244,7 @@ Partial Friend Class FStartliste
             End If
         End If
     End Sub
-    Private Sub GridNamen_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridNamen_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseUp
         ' The current cursor is the only signal that the pointer ended over a valid drop area.
         If Cursor.Current.Equals(MyDropCursor) Then
             ' Converts the point to GridStart coordinates for HitTest.
@@ -269,11 +269,11 @@ Partial Friend Class FStartliste
         NDrag = False
         SDrag = False
     End Sub
-    Private Sub GridNamen_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GridNamen_SelectionChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GridNamen.SelectionChanged
         LetzteNamenreihe = RowSelected(GridNamen)
     End Sub
 
-    Private Sub GridStart_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridStart_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseMove
         If (e.Button = MouseButtons.Left) Then
             If dragBoxFromMouseDown <> Rectangle.Empty And Not dragBoxFromMouseDown.Contains(e.X, e.Y) Then
                 If ((e.X > 0 And e.X < (GridStart.Width - 6) And e.Y > 0 And e.Y < GridStart.Height) Or (e.X > (GridNamen.Left - 6) And e.X < (GridNamen.Left + GridNamen.Width - 12) And e.Y > (GridNamen.Top - GridStart.Top) And e.Y < (GridNamen.Height))) Then
@@ -292,7 +292,7 @@ Partial Friend Class FStartliste
             NDrag = False
         End If
     End Sub
-    Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseUp
         ' A plain click without a drag does nothing here.
         If NDrag = False And SDrag = False Then Exit Sub
         Dim hti As DataGridView.HitTestInfo

@@ -17,7 +17,7 @@ Partial Friend Class FStartliste
     Public WithEvents Command8 As System.Windows.Forms.Button
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         'Neue Flights als Leergrid anfügen
         Dim wzeile As String, wtyp As String, wcaption As String
         Dim rtn As Long
@@ -200,13 +200,13 @@ Partial Friend Class FStartliste
     End Function
 
 
-    Private Sub TStartzeit_H_Enter(sender As System.Object, e As System.EventArgs)
+    Private Sub TStartzeit_H_Enter(sender As System.Object, e As System.EventArgs) Handles TStartzeit_H.Enter
 
         TStartzeit_H.SelectAll()
 
     End Sub
 
-    Private Sub TStartzeit_H_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TStartzeit_H_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TStartzeit_H.KeyPress
 
         Dim KeyCode As Short = Asc(e.KeyChar)
 
@@ -227,7 +227,7 @@ Partial Friend Class FStartliste
 
         If KeyCode = 0 Then e.Handled = True
     End Sub
-    Private Sub TStartzeit_H_Leave(sender As System.Object, e As System.EventArgs)
+    Private Sub TStartzeit_H_Leave(sender As System.Object, e As System.EventArgs) Handles TStartzeit_H.Leave
 
         prüfStartzeit()
 
@@ -260,21 +260,21 @@ Partial Friend Class FStartliste
         End With
     End Sub
 
-    Private Sub TStartzeit_H_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub TStartzeit_H_TextChanged(sender As System.Object, e As System.EventArgs) Handles TStartzeit_H.TextChanged
         ' Two typed hour digits move the focus on to the minutes.
         If Len(TStartzeit_H.Text) = 2 Then
             TStartzeit_M.Focus()
         End If
     End Sub
 
-    Private Sub TStartzeit_M_Enter(sender As System.Object, e As System.EventArgs)
+    Private Sub TStartzeit_M_Enter(sender As System.Object, e As System.EventArgs) Handles TStartzeit_M.Enter
 
         TStartzeit_M.SelectAll()
 
 
     End Sub
 
-    Private Sub TStartzeit_M_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TStartzeit_M_KeyPress(sender As System.Object, e As System.Windows.Forms.KeyPressEventArgs) Handles TStartzeit_M.KeyPress
 
 
         Dim KeyCode As Short = Asc(e.KeyChar)
@@ -292,29 +292,29 @@ Partial Friend Class FStartliste
         If KeyCode = 0 Then e.Handled = True
     End Sub
 
-    Private Sub TStartzeit_M_Leave(sender As System.Object, e As System.EventArgs)
+    Private Sub TStartzeit_M_Leave(sender As System.Object, e As System.EventArgs) Handles TStartzeit_M.Leave
 
         prüfStartzeit()
 
     End Sub
 
-    Private Sub ComboSortiere_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ComboSortiere_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboSortiere.SelectedIndexChanged
         SortiereNamen()
     End Sub
 
-    Private Sub PrintPreviewDialog1_Activated(sender As Object, e As System.EventArgs)
+    Private Sub PrintPreviewDialog1_Activated(sender As Object, e As System.EventArgs) Handles PrintPreviewDialog1.Activated
         ' Each time the preview is activated, page counting starts again from the first page.
         m_CurrentPage = 0
     End Sub
 
-    Private Sub PrintPreviewDialog1_Load(sender As Object, e As System.EventArgs)
+    Private Sub PrintPreviewDialog1_Load(sender As Object, e As System.EventArgs) Handles PrintPreviewDialog1.Load
 
         'Moved Move up as close to 0 as Possible
         PrintPreviewDialog1.Top = 0
 
     End Sub
 
-    Private Sub Mnu_Druck_Click(sender As Object, e As System.EventArgs)
+    Private Sub Mnu_Druck_Click(sender As Object, e As System.EventArgs) Handles Mnu_Druck.Click
 
         Dim Start, TStart As Short, i, j As Integer, fnr, zähler As Long
         Dim wzeile, wtyp, wcaption As String
@@ -447,7 +447,7 @@ L0:
         zähler = MsgBox(wzeile, CInt(wtyp), wcaption)
     End Sub
 
-    Private Sub Mnu_Startlistelöschen_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Mnu_Startlistelöschen_Click(sender As System.Object, e As System.EventArgs) Handles Mnu_Startlistelöschen.Click
         Dim DA As New Dateienmanager
         Dim zähler As Long
 
@@ -463,29 +463,29 @@ L0:
 
     End Sub
 
-    Private Sub Mnu_Labels_Scorekarten_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Mnu_Labels_Scorekarten_Click(sender As System.Object, e As System.EventArgs) Handles Mnu_Labels_Scorekarten.Click
         ' The flag is set before Command10 is clicked, so it is already True when that handler
         ' runs.
         Druck_Scorekarte = True
         Command10.PerformClick() 'Beenden
     End Sub
-    Private Sub Mnu_Hilfe_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Mnu_Hilfe_Click(sender As System.Object, e As System.EventArgs) Handles Mnu_Hilfe.Click
 
         WinHelp(Me, HelpContextID)
 
     End Sub
 
 
-    Private Sub ZurückToolStripMenuItem_Click(sender As Object, e As System.EventArgs)
+    Private Sub ZurückToolStripMenuItem_Click(sender As Object, e As System.EventArgs) Handles Mnu_Zurück.Click
         Command10.PerformClick()
     End Sub
 
 
-    Private Sub Mnu_HochMittelTief_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub Mnu_HochMittelTief_Click(sender As System.Object, e As System.EventArgs) Handles Mnu_HochMittelTief.Click
         Command8.PerformClick()
     End Sub
 
-    Private Sub StatlisteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub StatlisteToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles Mnu_Ordnen.Click
         Command7.PerformClick()
     End Sub
 End Class

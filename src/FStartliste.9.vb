@@ -10,7 +10,7 @@ Partial Class FStartliste
     Private ListN() As ListBox                 'Listbox Namensliste
     Private Teilnehmerzahl As Integer
 
-    Private Sub PD_DruckWunsch_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_DruckWunsch_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_DruckWunsch.PrintPage
 
         Dim N_Zeile, I As Int16
         Dim Pos, ZName, ZRechts As Single
@@ -125,7 +125,7 @@ Schluss:
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub PD_DruckWunsch_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_DruckWunsch_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_DruckWunsch.QueryPageSettings
         Dim G_Breite, Ueb_Width As Single
         Dim Pap As PaperSize
 
@@ -151,7 +151,7 @@ Schluss:
             .Margins.Top = 10
         End With
     End Sub
-    Private Sub WunschlisteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub WunschlisteToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Wunschliste.Click
         Dim I As Int16
         Dim va1, va2 As String
 
@@ -207,13 +207,13 @@ Fehler:
         MsgBox(res("322"), 16, "Master of Tournaments©")
     End Sub
 
-    Private Sub M_Pin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub M_Pin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles M_Pin.Click
         ' The flag has to be set before the click so that Command10 runs with it.
         Druck_Pin = True            'Pin Liste Drucken Name und Startzeit ohne Einstiegnummer und Start2
         Command10.PerformClick()
     End Sub
 
-    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim Gruppen As Integer
         Dim Flight As Int16
         Dim dual As Boolean

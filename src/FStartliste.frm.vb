@@ -508,7 +508,7 @@ nextDR:
 		End Select
 	End Function
 	
-	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 		Dim Reihe, ReiheG As Short
 		
 		' A transfer happens only when column 2 of the first name row holds text.
@@ -523,7 +523,7 @@ nextDR:
 			GChange = True
 		End If
 	End Sub
-	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
 		
 		UnloadperCommand = True
 		' The list is saved only when it was changed and not deleted.
@@ -531,4 +531,164 @@ nextDR:
 		FStart.TopMost = False
 		Me.Hide()
 	End Sub
+    Private Sub Command11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.Click
+        Dim Antwort As String
+        ' Deleting the only flight is refused.
+        If Val(TFlightzahl.Text) = 1 Then
+            Antwort = MsgBox(res("437"), 64, "Master of Tournaments©")
+            Exit Sub
+        End If
+        ' 292 asks Yes/No with a question icon and No as the default button.
+        Antwort = MsgBox(res("438"), 292, "Master of Tournaments©")
+
+        If Antwort = vbNo Then Exit Sub
+        ' Yes means the following flights take over the deleted flight's time and tee.
+        Antwort = MsgBox(res("439"), 36, "Master of Tournaments©")
+        Dim copyStart As Boolean
+        If Antwort = vbYes Then
+            copyStart = True
+        End If
+        Dim StartReihe, EndeReihe As Short
+        Dim countFlight, reihe As Short
+        Dim FlightNr As Short
+        FlightNr = Val(TNr.Text)
+        StartReihe = GridNrAnfang(FlightNr)
+        ' Despite its name, this is the number of rows in the flight; rows 8 to 11 give 4.
+        EndeReihe = GridNrEnde(FlightNr) - StartReihe + 1
+        Dim AlteZeit As String
+        Dim AlteZeitU As String
+        Dim AlteTee As Short
+        AlteTee = GridStart.Rows(StartReihe).Cells(1).Value
+        ' Only when a later flight exists: AlteZeit is its first row's time and AlteZeitU the
+        ' deleted flight's time.
+        If FlightNr < Val(TFlightzahl.Text) Then
+            AlteZeit = GridStart.Rows(StartReihe + EndeReihe).Cells(2).Value
+            AlteZeitU = GridStart.Rows(StartReihe).Cells(2).Value
+        End If
+        For reihe = 1 To EndeReihe
+            ' Rows holding a player number are moved back to the name list before removal.
+            If GridStart.Rows(StartReihe).Cells(8).Value <> "" Then
+                Transfer_StartName(StartReihe)
+            End If
+
+            ' Removal always uses the same index because the rows below move up.
+            GridStart.Rows.RemoveAt(StartReihe) 'Sammelbehälter leer
+        Next reihe
+        'Startnummer neu zuordnen
+        For reihe = StartReihe To GridStart.RowCount - 1
+            ' Later flights are renumbered down by one to close the gap.
+            GridStart.Rows(reihe).Cells(0).Value = (CDbl(GridStart.Rows(reihe).Cells(0).Value) - 1.0#).ToString
+        Next reihe
+        If copyStart And FlightNr < Val(TFlightzahl.Text) Then
+            ÄndereStartzeit(StartReihe, GridStart.RowCount - 1, AlteZeit, AlteZeitU)
+            TTee.Text = CStr(AlteTee)
+            ÄndereTee(StartReihe, GridStart.RowCount - 1)
+        End If
+
+        ' If the last flight was deleted, the selection falls back to the new last row.
+        StartReihe = IIf(StartReihe = GridStart.RowCount, GridStart.RowCount - 1, StartReihe)
+
+        BeschrifteNeueReihe(StartReihe)
+        ' With one flight left in two-tee mode, every row goes back to tee 1.
+        If Val(TFlightzahl.Text) = 1 And Start2Tees.Checked Then
+            For countFlight = 0 To GridStart.RowCount - 1
+                GridStart.Rows(countFlight).Cells(1).Value = "1"
+            Next countFlight
+            BeschrifteNeueReihe(StartReihe)
+        End If
+        BeschrifteLetzteReihe()
+    End Sub
+
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+
+        Dim AktuelleReihe, EndeReihe As Short
+        AktuelleReihe = RowSelected(GridStart)
+        Call Transfer_StartName(AktuelleReihe)
+        ' Searches forward, wrapping to row 0, for the next row holding a player; if none holds
+        ' one, row 0 is selected.
+        Do
+            If AktuelleReihe + 1 < GridStart.RowCount Then
+                AktuelleReihe = AktuelleReihe + 1
+            Else
+                AktuelleReihe = 0
+            End If
+            If GridStart.Rows(AktuelleReihe).Cells(8).Value <> "" Then
+                Exit Do
+            Else
+                EndeReihe = EndeReihe + 1
+                If EndeReihe = GridStart.RowCount Then
+                    AktuelleReihe = 0
+                    Exit Do
+                End If
+            End If
+        Loop
+        BeschrifteNeueReihe(AktuelleReihe)
+        Call WoistTop()
+        GChange = True
+    End Sub
+
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
+        GChange = True
+
+        Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        Dim l, ReiheNamen As Short
+        ' Fills only the first row of each team, each time with the top name of the name list.
+        ' Teilnehmer must be at least 1, or the loop never advances.
+        For l = 0 To GridStart.RowCount - 1 Step Teilnehmer
+
+            If GridNamen.Rows(0).Cells(2).Value = "" Then
+                Exit For
+            End If
+            GridNamen.Rows(0).Selected = True
+            ReiheNamen = RowSelected(GridNamen)
+            If ReiheNamen = -1 Then
+                Exit For
+            End If
+
+            ' Rows that already have a name are skipped, so the name waits for the next free team.
+            If GridStart.Rows(l).Cells(3).Value = "" Then
+                Transfer_NameStart(ReiheNamen, l)
+
+            End If
+
+        Next l
+        SuchFreieReihe()
+
+        WoistTop()
+        Cursor.Current = System.Windows.Forms.Cursors.Default
+    End Sub
+
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+
+        Dim Reihe As Short
+        Dim Antwort As String
+        Dim DeleteStart As Boolean
+        ' The question is asked only when at least one row holds a player.
+        For Reihe = 0 To GridStart.RowCount - 1
+            If GridStart.Rows(Reihe).Cells(8).Value <> "" Then
+                DeleteStart = True
+            End If
+
+        Next Reihe
+        If Not DeleteStart Then Exit Sub
+
+        Antwort = MsgBox(res("440"), 292, "Master of Tournaments©")
+        If Antwort = vbYes Then
+            Dim i As Short
+            Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+            ' Only the first row of each team is cleared.
+            For i = 0 To GridStart.RowCount - 1 Step Teilnehmer
+                Transfer_StartName(i)
+            Next i
+            SuchFreieReihe()
+
+            WoistTop()
+            GChange = True
+            Cursor.Current = System.Windows.Forms.Cursors.Default
+        End If
+
+    End Sub
+    Private Sub Command7_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command7.Click
+        SortiereStartzeiten()
+    End Sub
 End Class

@@ -291,7 +291,7 @@ TeilStart:
                 Zufall = GridStartBeginn.RowCount - 1
         End Select
     End Function
-    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 
         ' An empty name in the first row means the name list holds no players.
         If GridNamen.Rows(0).Cells(2).Value <> "" Then
@@ -306,7 +306,7 @@ TeilStart:
             GChange = True
         End If
     End Sub
-    Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
         UnloadperCommand = True
         ' Saves only when something changed and the list was not deleted. The form is hidden, not
         ' closed.
@@ -410,7 +410,7 @@ TeilStart:
         Dateien.Speicher_Startlst()
         Dateien = Nothing
     End Sub
-    Private Sub Command11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.Click
         Dim Antwort As String
         ' Deleting the only flight is refused.
         If Val(TFlightzahl.Text) = 1 Then
@@ -477,7 +477,7 @@ TeilStart:
         End If
         BeschrifteLetzteReihe()
     End Sub
-    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
 
         Dim AktuelleReihe, EndeReihe As Short
         AktuelleReihe = RowSelected(GridStart)
@@ -504,7 +504,7 @@ TeilStart:
         Call WoistTop()
         GChange = True
     End Sub
-    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
         GChange = True
 
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
@@ -534,7 +534,7 @@ TeilStart:
         WoistTop()
         Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
-    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
 
         Dim Reihe As Short
         Dim Antwort As String
@@ -564,7 +564,7 @@ TeilStart:
         End If
 
     End Sub
-    Private Sub FStartlisteLoch_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FStartlisteLoch_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         ' Runs only on the first activation; clearing GChange keeps loading from counting as a
         ' change.
         If Erst Then

@@ -5,7 +5,7 @@ Partial Friend Class FStartlisteLoch
 	Private FGNeu As Boolean
 	Private Command5(2) As System.Windows.Forms.Button
 
-	Private Sub FStartlisteLoch_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FStartlisteLoch_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		MyDragCursor = New System.Windows.Forms.Cursor(CurDir() & "\3dwarro.cur")
 		MyDropCursor = New System.Windows.Forms.Cursor(CurDir() & "\3dwno.cur")
 		HelpContextID = 1050
@@ -405,7 +405,7 @@ Partial Friend Class FStartlisteLoch
 		End If
 	End Sub
 
-    Private Sub Option3_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option3_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option3.CheckedChanged
         ' Skips handling while IsInitializing is set.
         If IsInitializing = True Then                  'fOR Write Methode to Textbox2.
             Exit Sub
@@ -417,7 +417,7 @@ Partial Friend Class FStartlisteLoch
         End If
     End Sub
 
-    Private Sub Option4_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option4_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option4.CheckedChanged
         If IsInitializing = True Then                  'fOR Write Methode to Textbox2.
             Exit Sub
         End If
@@ -429,7 +429,7 @@ Partial Friend Class FStartlisteLoch
             End If
         End If
     End Sub
-    Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option5_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option5.CheckedChanged
         If IsInitializing = True Then                  'fOR Write Methode to Textbox2.
             Exit Sub
         End If
@@ -438,7 +438,7 @@ Partial Friend Class FStartlisteLoch
             _Command5_0.Enabled = True
         End If
     End Sub
-    Private Sub Option6_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option6_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option6.CheckedChanged
         If IsInitializing = True Then                  'fOR Write Methode to Textbox2.
             Exit Sub
         End If
@@ -447,7 +447,7 @@ Partial Friend Class FStartlisteLoch
             _Command5_1.Enabled = True
         End If
     End Sub
-    Private Sub Option7_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub Option7_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option7.CheckedChanged
         If IsInitializing = True Then                  'fOR Write Methode to Textbox2.
             Exit Sub
         End If
@@ -457,28 +457,28 @@ Partial Friend Class FStartlisteLoch
         End If
     End Sub
 
-    Private Sub Start2Tees_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Start2Tees_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Start2Tees.MouseDown
         ' MouseDown stores the previous start before the new start type is applied on MouseUp: 1
         ' normal, 2 shotgun (Kanone), 3 two tees.
         HoleStartzuvor()
     End Sub
-    Private Sub Start2Tees_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub Start2Tees_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Start2Tees.MouseUp
         IniStart(3)
     End Sub
-    Private Sub StartKanone_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub StartKanone_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartKanone.MouseDown
         HoleStartzuvor()
     End Sub
-    Private Sub StartKanone_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub StartKanone_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartKanone.MouseUp
         IniStart(2)
     End Sub
-    Private Sub StartNormal_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub StartNormal_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartNormal.MouseDown
         HoleStartzuvor()
     End Sub
-    Private Sub StartNormal_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs)
+    Private Sub StartNormal_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles StartNormal.MouseUp
         IniStart(1)
     End Sub
 
-    Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Druck.QueryPageSettings
         Const TxtA8 As Single = 92
         Dim Din4BreiteMm As Single
 

@@ -66,7 +66,7 @@ Partial Friend Class FStartlisteLoch
         FileClose(T_Datei)
     End Sub
 
-    Private Sub PD_Druck_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs)
+    Private Sub PD_Druck_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs) Handles PD_Druck.PrintPage
         Dim GrID As Bagger
         Dim Offset As Single
         Dim KopfOffset As Single
@@ -231,42 +231,42 @@ Partial Friend Class FStartlisteLoch
             Cursor.Current = Cursors.Default
         End With
     End Sub
-    Private Sub FStartliste_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FStartliste_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.F1 Then
             WinHelp(Me, HelpContextID)
         End If
     End Sub
-    Private Sub StartNormal_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartNormal_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartNormal.CheckedChanged
         GChange = True
     End Sub
-    Private Sub StartKanone_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub StartKanone_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles StartKanone.CheckedChanged
         GChange = True
     End Sub
-    Private Sub Start2Tees_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Start2Tees_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Start2Tees.CheckedChanged
         GChange = True
     End Sub
-    Private Sub TFlightzahl_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TFlightzahl_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TFlightzahl.Enter
         TFlightzahl.SelectionStart = Len(TFlightzahl.Text)
     End Sub
 
 
-    Private Sub TIntervall_Enter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TIntervall_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles TIntervall.Enter
         TIntervall.SelectionStart = Len(TIntervall.Text)
         ' Tag keeps the text as it was on entry.
         TIntervall.Tag = TIntervall.Text
     End Sub
 
 
-    Private Sub TIntervall_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TIntervall_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TIntervall.KeyPress
         KeyPressEvents(TIntervall, e)
     End Sub
-    Private Sub TTee_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TTee_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTee.Leave
         If Val(TTee.Text) = 0 Then
             ' Zero or non-numeric entries fall back to the tee of the first grid row.
             TTee.Text = CStr(GridStart.Rows(0).Cells(1).Value)
         End If
     End Sub
-    Private Sub TTee2_Leave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TTee2_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTee2.Leave
         Dim Dim_Intervall As Short
         If Val(TTee2.Text) = 0 Then
             If Start2Tees.Checked = True Then
@@ -288,13 +288,13 @@ Partial Friend Class FStartlisteLoch
     End Sub
 
 
-    Private Sub TTee_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TTee_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TTee.TextChanged
         GChange = True
     End Sub
-    Private Sub TIntervall_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TIntervall_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TIntervall.TextChanged
         GChange = True
     End Sub
-    Private Sub GridNamen_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridNamen_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseMove
         If e.Button = MouseButtons.Left Then
             If dragBoxFromMouseDown <> Rectangle.Empty And Not (dragBoxFromMouseDown.Contains(e.X, e.Y)) Then
                 If GridColordone = False Then GridColordone = True
@@ -312,7 +312,7 @@ Partial Friend Class FStartlisteLoch
             End If
         End If
     End Sub
-    Private Sub GridNamen_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridNamen_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseUp
         Dim XGrid, YGrid As Short
         '-----Loch aussuchen und Name zuordnen
         Dim Gridrahmen As DataGridView.HitTestInfo
@@ -344,12 +344,12 @@ Partial Friend Class FStartlisteLoch
 
 
     End Sub
-    Private Sub GridNamen_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GridNamen_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridNamen.SelectionChanged
         Dim Leer As Short
         Leer = RowSelected(GridNamen)
         LetzteNamenreihe = CShort(Leer)
     End Sub
-    Private Sub GridStart_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridStart_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseMove
 
         If e.Button = MouseButtons.Left Then
             If dragBoxFromMouseDown <> Rectangle.Empty And Not (dragBoxFromMouseDown.Contains(e.X, e.Y)) Then
@@ -369,7 +369,7 @@ Partial Friend Class FStartlisteLoch
             NDrag = False
         End If
     End Sub
-    Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseUp
         Dim GraID As Short
         Dim Gridrahmen As DataGridView.HitTestInfo
         Dim NameReihe As Short

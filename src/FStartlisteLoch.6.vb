@@ -10,7 +10,7 @@ Partial Friend Class FStartlisteLoch
 	Friend WithEvents PD_Druck As System.Drawing.Printing.PrintDocument
 	Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 
-	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 		'* FlightZahl verändern
 		Dim I, Ztanz As Short
 		Dim L As Short
@@ -169,11 +169,11 @@ Partial Friend Class FStartlisteLoch
 			Startlist_Spielart = Strings.Left(Startlist_Spielart, Len(Startlist_Spielart) - 2)
 		End If
 	End Function
-	Private Sub TStartzeit_H_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub TStartzeit_H_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStartzeit_H.Enter
 		'Beim Hineingehen alles auswählen
 		TStartzeit_H.SelectAll()
 	End Sub
-	Private Sub TStartzeit_H_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub TStartzeit_H_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TStartzeit_H.KeyPress
 
 		Dim KeyAscii As Short = Asc(e.KeyChar)
 		Select Case KeyAscii
@@ -194,7 +194,7 @@ Partial Friend Class FStartlisteLoch
 
 		If KeyAscii = 0 Then e.Handled = True
 	End Sub
-	Private Sub TStartzeit_H_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub TStartzeit_H_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStartzeit_H.Leave
 		prüfStartzeit()
 	End Sub
 	''' <summary>
@@ -228,18 +228,18 @@ Partial Friend Class FStartlisteLoch
 		End With
 
 	End Sub
-	Private Sub TStartzeit_H_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub TStartzeit_H_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStartzeit_H.TextChanged
 		' Typing a second hour digit moves the focus to the minutes.
 		If Len(TStartzeit_H.Text) = 2 Then
 			'Focus in die richtige Reihenfolge setzen
 			TStartzeit_M.Focus()
 		End If
 	End Sub
-	Private Sub TStartzeit_M_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub TStartzeit_M_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStartzeit_M.Enter
 		'Beim Hineingehen alles auswählen
 		TStartzeit_M.SelectAll()
 	End Sub
-	Private Sub TStartzeit_M_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+	Private Sub TStartzeit_M_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TStartzeit_M.KeyPress
 		Dim KeyAscii As Short = Asc(e.KeyChar)
 		Select Case KeyAscii
 
@@ -253,26 +253,26 @@ Partial Friend Class FStartlisteLoch
 
 		If KeyAscii = 0 Then e.Handled = True
 	End Sub
-	Private Sub TStartzeit_M_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub TStartzeit_M_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStartzeit_M.Leave
 		prüfStartzeit()
 	End Sub
 
-	Private Sub PrintPreviewDialog1_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub PrintPreviewDialog1_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewDialog1.Activated
 		' Resets the page counter so each preview starts from the first page.
 		m_CurrentPage = 0
 	End Sub
-	Private Sub PrintPreviewDialog1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub PrintPreviewDialog1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrintPreviewDialog1.Load
 		PrintPreviewDialog1.Top = 0
 	End Sub
-	Private Sub Mnu_Labels_Scorekarten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Mnu_Labels_Scorekarten_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Labels_Scorekarten.Click
 		' The flag must be set before Command10 runs.
 		Druck_Scorekarte = True
 		Command10.PerformClick()
 	End Sub
-	Private Sub Mnu_Zurück_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Mnu_Zurück_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Zurück.Click
 		Command10.PerformClick()
 	End Sub
-	Private Sub Mnu_Startlistelöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Mnu_Startlistelöschen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Startlistelöschen.Click
 		'Löschen Startliste
 		Dim Dat As New Dateienmanager
 		Dim Z As Long
@@ -284,10 +284,10 @@ Partial Friend Class FStartlisteLoch
 
 		Command10.PerformClick()
 	End Sub
-	Private Sub Mnu_Hilfe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Mnu_Hilfe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Hilfe.Click
 		WinHelp(Me, HelpContextID)
 	End Sub
-	Private Sub Mnu_Druck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Mnu_Druck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Mnu_Druck.Click
 		Dim Rang As Boolean
 		Dim PlatzTyp As PlatzZuordnungsTyp
 		'Startliste drucken
@@ -371,7 +371,7 @@ Partial Friend Class FStartlisteLoch
 		Me.Focus()
 	End Sub
 
-	Private Sub FStartlisteLoch_Closing(ByVal eventSender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+	Private Sub FStartlisteLoch_Closing(ByVal eventSender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 		Dim CListe_Cancel As Short
 		CListe_Cancel = e.Cancel
 		' While ITErfolg is set, an ordinary close is cancelled and goes through Command10. Only

@@ -3,7 +3,7 @@ Imports System.Data.OleDb
 ''' Presettings for a new start list: flight size, first start time, interval, number of flights,
 ''' start mode with tee(s), and which players (StartlisteTeilnehmer 0 all, 1 men, 2 women).
 ''' FStartliste and FStartlisteLoch copy its controls when no Startlst.dat exists yet, and their
-''' SGeschlecht refer to it, so OK only hides it; it then opens the start list of the day.
+''' SGeschlecht refer to it, so OK only ends the dialog; FStart then opens the start list of the day.
 ''' </summary>
 Partial Class FVorStartliste
 	Inherits System.Windows.Forms.Form
@@ -177,14 +177,8 @@ Partial Class FVorStartliste
 		TStartzeit_M.Text = Format(M, "00")
 		StartlisteTeilnehmer = IIf(OptionHerren.Checked, 1, IIf(OptionDamen.Checked, 2, 0))
 
-		' Hidden, not closed: the start list reads these controls while it loads.
-		Me.Hide()
-		FStart.TopMost = False
-		If Tage.Lochspiel Then
-			FStartlisteLoch.ShowDialog()
-		Else
-			FStartliste.ShowDialog()
-		End If
-		FStart.TopMost = False
+		' OK ends the dialog without disposing it: the caller (FStart) then opens the start list,
+		' which reads these controls while it loads.
+		Me.DialogResult = DialogResult.OK
 	End Sub
 End Class
