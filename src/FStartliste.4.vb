@@ -154,8 +154,8 @@ Partial Friend Class FStartliste
         ' after the first row is labelled.
         Fehler = Initialisiere(DeklFnr, False)     'Uhrzeit erden
 
-        BeschrifteNeueReihe(1)
-        IniPfeil(1)
+        BeschrifteNeueReihe(0)
+        IniPfeil(0)
         LetzteNamenreihe = 1
         GChange = True
         GridStartBeginn.RowCount = 0

@@ -66,6 +66,8 @@ Partial Friend Class FStartliste
     With GridN
       .ColumnCount = 10
     End With
+    ' SortiereStartzeiten sorts the flights in Grid1 by time key (0) and record number (1).
+    Grid1.ColumnCount = 2
   End Sub
   Private Sub FStartliste_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
     Dim Cancel As Short = eventArgs.Cancel

@@ -126,8 +126,8 @@ Partial Friend Class FStartlisteLoch
         GridStartEnde.RowCount = 0
         GridN.RowCount = 0
         L = Initialisiere(Leer, False)
-        BeschrifteNeueReihe(1)
-        IniPfeil(1)
+        BeschrifteNeueReihe(0)
+        IniPfeil(0)
         LetzteNamenreihe = 1
         ' GChange is left True, so closing the form asks whether to save.
         GChange = True

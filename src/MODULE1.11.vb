@@ -277,6 +277,8 @@ Partial Module MODULE1
         myDTFI = New CultureInfo(Culture, False).DateTimeFormat
         ' The "tt" designator in the long time pattern marks a 12-hour clock.
         AMPM = IIf(InStr(myDTFI.LongTimePattern, "tt") > 0, True, False)
+        ' A 24-hour clock writes no designator after a time (" tt"); Mono's cultures still carry one.
+        If Not AMPM Then myDTFI.AMDesignator = "" : myDTFI.PMDesignator = ""
     End Sub
     Public Sub setzeStvgzurück(SpNr As Integer, DatumUhrzeit As DateTime)
         Dim myStechen As New Stechen, DatumUhr As String, früheresStvg As Boolean, neueStvg As Single, Name As String

@@ -1,0 +1,263 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' Startlisten (FVorStartliste, FStartliste, FStartlisteLoch), wie FStart sie über sein Menü öffnet.
+' Die Dialoge sind modal: ein Nutzer (Timer) bedient sie Schritt für Schritt und beantwortet die
+' Rückfragen (MsgBox) der Reihe nach.
+Public Class StartlisteTests
+    Inherits ProgrammTest
+
+    Private Class Nutzer
+        Private WithEvents Uhr As New Timer With {.Interval = 50}
+        Private ReadOnly Schritte As New Queue(Of Func(Of Boolean))
+        Public ReadOnly Antworten As New Queue(Of DialogResult)
+        Public ReadOnly Fragen As New List(Of String)
+        Private Beschäftigt As Boolean
+        Private Beginn As Date
+        Public Fehler As Exception
+
+        ' Ein Schritt läuft, sobald sein Formular sichtbar und geladen ist (Bereit).
+        Public Sub Wenn(ByVal Frm As Func(Of Form), ByVal Tun As Action, Optional ByVal Bereit As Func(Of Boolean) = Nothing)
+            Schritte.Enqueue(Function()
+                                 Dim F = Frm()
+                                 If F Is Nothing OrElse Not F.Visible Then Return False
+                                 If Bereit IsNot Nothing AndAlso Not Bereit() Then Return False
+                                 Tun()
+                                 Return True
+                             End Function)
+        End Sub
+
+        Public Sub Starte()
+            Beginn = Now
+            Uhr.Start()
+            Antworter.Start()
+        End Sub
+
+        Public Sub Fertig()
+            Uhr.Stop()
+            Antworter.Stop()
+            If Fehler IsNot Nothing Then Throw New Exception("Nutzer: " & Fehler.Message, Fehler)
+            Assert.Empty(Schritte)
+        End Sub
+
+        ' Mono lässt einen Timer nicht wieder ein, solange sein Tick läuft: die Rückfragen, die ein
+        ' Schritt auslöst, beantwortet darum eine zweite Uhr.
+        Private WithEvents Antworter As New Timer With {.Interval = 50}
+        Public ReadOnly Dialoge As New Dictionary(Of String, Action(Of Form))
+
+        Private Sub Antworter_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Antworter.Tick
+            For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If Not F.Visible Then Continue For
+                If F.GetType().Name = "MessageBoxForm" Then
+                    Fragen.Add(String.Join("|", F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) CStr(x.GetValue(F)))))
+                    F.DialogResult = If(Antworten.Count > 0, Antworten.Dequeue(), DialogResult.Yes)
+                    Return
+                End If
+                If Dialoge.ContainsKey(F.Name) Then
+                    Antworter.Stop()
+                    Try
+                        Dialoge(F.Name)(F)
+                    Catch ex As Exception
+                        If Fehler Is Nothing Then Fehler = ex
+                    End Try
+                    Antworter.Start()
+                    Return
+                End If
+            Next
+        End Sub
+
+        Private Sub Uhr_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Uhr.Tick
+            If (Now - Beginn).TotalSeconds > 90 AndAlso Fehler Is Nothing Then
+                Fehler = New TimeoutException("Schritt wartet zu lange; offen: " & String.Join(", ", Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).Select(Function(f) f.Name)))
+            End If
+            If Beschäftigt Then
+                If Fehler IsNot Nothing Then SchließeAlle()
+                Return
+            End If
+            If Fehler IsNot Nothing OrElse Schritte.Count = 0 Then
+                If Fehler IsNot Nothing Then SchließeAlle()
+                Return
+            End If
+            Beschäftigt = True
+            Try
+                If Schritte.Peek()() Then Schritte.Dequeue()
+            Catch ex As Exception
+                Fehler = ex
+            Finally
+                Beschäftigt = False
+            End Try
+        End Sub
+
+        Private Sub SchließeAlle()
+            UnloadperCommand = True
+            For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                If F IsNot Programm AndAlso F.Visible AndAlso F.Modal Then F.DialogResult = DialogResult.Cancel
+            Next
+        End Sub
+    End Class
+
+    Private Shared ReadOnly Property Vor As FVorStartliste
+        Get
+            Return ValteVio.My.MyProject.Forms.FVorStartliste
+        End Get
+    End Property
+
+    ' Die offene Instanz, ohne eine neue anzulegen.
+    Private Shared Function Offen(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T).FirstOrDefault()
+    End Function
+
+    ' Eine Serie mit einem Tag (Einzel, je ein Spieler) und acht Teilnehmern, wie FTag und FNaListe sie anlegen.
+    Private Sub TagMitAcht(Optional ByVal Lochspiel As Boolean = False)
+        Dim Tage As DatumTyp
+        Programm.NeueSerie("Startlisten")
+        Programm.NeuerTag()
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        Tage.Turnier = "Erster Tag"
+        Tage.Turnierart = 0
+        Tage.Teilnehmer = 1
+        Tage.Lochspiel = Lochspiel
+        Tage.RG(1) = 1 : Tage.RG(2) = 1             ' volle Vorgabe
+        FilePut(1, Tage, 1)
+        FileClose(1)
+        ' der Platz des Tages (18 Löcher), wie die Platzzuordnung ihn schreibt
+        Dim Pl As PlatzZuordnungsTyp
+        Pl.Initialize()
+        Pl.PNr = 1
+        Pl.TurnierNr = TurnAktuellNr
+        Pl.Geschlecht = 2
+        Pl.Name = "Testplatz"
+        Pl.PPar = 72
+        For k As Integer = 0 To 17
+            Pl.NR(k) = k + 1
+            Pl.Par(k) = 4
+        Next
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(Pl))
+        FilePut(1, Pl, 1)
+        FileClose(1)
+        For i As Integer = 1 To 8
+            Dim Sp As SpielerTyp
+            Sp.Name = "Spieler " & Chr(64 + i)
+            Sp.Club = "GC Test"
+            Sp.Geschlecht = 0
+            Sp.Stamm = 10 + i
+            Sp.Alter = 40
+            Sp.NR = i
+            AktualisierePool(Sp, Now, "")
+            AktualisiereNamelist(Sp, TurnAktuellNr, i, True)
+        Next
+        Programm.PruefToolbar()
+    End Sub
+
+    ' FStartliste ist fertig geladen, wenn sie ihre Flights zeigt (während des Ladens laufen schon Nachrichten).
+    Private Shared Function Geladen() As Boolean
+        Dim F = Offen(Of FStartliste)()
+        Return F IsNot Nothing AndAlso F.GridStart.RowCount > 0 AndAlso F.TFlightzahl.Text <> ""
+    End Function
+
+    Private Shared Function Namen(ByVal F As FStartliste) As List(Of String)
+        Return F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)).ToList()
+    End Function
+
+    Private Shared Function Belegt(ByVal F As FStartliste) As List(Of String)
+        Return Namen(F).Where(Function(n) n <> "").ToList()
+    End Function
+
+    ' Jeder der acht steht genau einmal in der Startliste.
+    Private Shared Sub JederEinmal(ByVal F As FStartliste)
+        Dim B = Belegt(F)
+        Assert.Equal(8, B.Count)
+        Assert.Equal(8, B.Distinct().Count())
+    End Sub
+
+    <Fact>
+    Public Sub Vorgaben_von_Hand_Auslosungen_Startzeiten_Flight_entfernen_speichern_und_wieder_öffnen()
+        TagMitAcht()
+        Dim N As New Nutzer
+        Dim Vorher As New List(Of String)
+        N.Wenn(Function() Vor, Sub()
+                                   Assert.Equal("2", Vor.TFlightzahl.Text)     ' acht Spieler in Vierern
+                                   Vor.TStartzeit_H.Text = "9"
+                                   Vor.TStartzeit_M.Text = "0"
+                                   Vor.TIntervall.Text = "8"
+                                   Vor.CommandOK.PerformClick()
+                               End Sub)
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     Assert.Equal(8, F.GridStart.RowCount)
+                                                     Assert.Equal("09:00", CStr(F.GridStart.Rows(0).Cells(2).Value))
+                                                     Assert.Equal("09:08", CStr(F.GridStart.Rows(4).Cells(2).Value))
+                                                     Assert.Equal(8, F.GridNamen.RowCount)
+                                                     ' von Hand: "<" setzt den gewählten Namen in den gewählten Platz, ">" nimmt ihn zurück
+                                                     F.GridNamen.ClearSelection() : F.GridNamen.Rows(2).Selected = True
+                                                     Dim Name As String = F.GridNamen.Rows(2).Cells(0).Value
+                                                     F.GridStart.ClearSelection() : F.GridStart.Rows(5).Selected = True
+                                                     F.Command1.PerformClick()
+                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(5).Cells(3).Value))
+                                                     F.GridStart.ClearSelection() : F.GridStart.Rows(5).Selected = True
+                                                     F.Command2.PerformClick()
+                                                     Assert.Empty(Belegt(F))
+                                                     ' "<<" füllt alle Plätze, ">>" leert die Liste (nach Rückfrage)
+                                                     F.Command3.PerformClick()
+                                                     JederEinmal(F)
+                                                     F.Command4.PerformClick()
+                                                     Assert.Empty(Belegt(F))
+                                                     ' Auslosung hoch-mittel-tief, dann zufällig
+                                                     F.Command8.PerformClick()
+                                                     JederEinmal(F)
+                                                     F.Button2.PerformClick()
+                                                     JederEinmal(F)
+                                                     ' Startzeit für alle Flights neu
+                                                     F.Option7.Checked = True
+                                                     F.TStartzeit_H.Text = "10" : F.TStartzeit_M.Text = "00"
+                                                     F._Command5_2.PerformClick()
+                                                     Assert.Equal("10:00", CStr(F.GridStart.Rows(0).Cells(2).Value))
+                                                     Assert.Equal("10:08", CStr(F.GridStart.Rows(7).Cells(2).Value))
+                                                     ' ein dritter Flight dazu und wieder entfernt
+                                                     F.TFlightzahl.Text = "3"
+                                                     F.Button1.PerformClick()
+                                                     Assert.Equal(12, F.GridStart.RowCount)
+                                                     Assert.Equal("10:16", CStr(F.GridStart.Rows(8).Cells(2).Value))
+                                                     F.GridNamen.ClearSelection() : F.GridNamen.Rows(0).Selected = True
+                                                     F.BeschrifteNeueReihe(4)
+                                                     F.Command11.PerformClick()              ' Flight 2, übernimmt Zeit und Tee
+                                                     Assert.Equal(8, F.GridStart.RowCount)
+                                                     Assert.Equal(4, Belegt(F).Count)
+                                                     Assert.Equal("10:08", CStr(F.GridStart.Rows(4).Cells(2).Value))
+                                                     Assert.Equal("2", CStr(F.GridStart.Rows(7).Cells(0).Value))
+                                                     Vorher.AddRange(F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value & "|" & r.Cells(3).Value)))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+
+        ' gespeichert: Startlst.dat (zwei Flights) und Tabelle StartLst
+        Dim Fl As FlightTyp
+        Assert.Equal(2, CInt(FileLen("Startlst.dat") \ Len(Fl)))
+        Dim SpNr = Werte("SELECT * FROM StartLst WHERE FileNr = " & Val(File) & " ORDER BY NR", "SpNr_1")
+        Assert.Equal(2, SpNr.Count)
+
+        ' Tag geschlossen und wieder geöffnet (Startlst.dat aus der Tabelle), Startliste ohne Vorgaben: unverändert
+        Dim Serie As Short = Val(File), Tag As Short = TurnAktuellNr
+        ' (den Tag selbst speichert FTag; hier bleiben seine Dateien, wie sie sind)
+        Dim Tagesdateien = {"Datum.dat", "PlatzOrd.dat"}.ToDictionary(Function(d) d, Function(d) IO.File.ReadAllBytes(d))
+        Kill("Startlst.dat")
+        Programm.ÖffneTurnier(Serie, Tag)
+        For Each d In Tagesdateien
+            IO.File.WriteAllBytes(d.Key, d.Value)
+        Next
+        Assert.True(Exists("Startlst.dat"))
+        Dim N2 As New Nutzer
+        N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                      Dim F = Offen(Of FStartliste)()
+                                                      Dim Jetzt = F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value & "|" & r.Cells(3).Value)).ToList()
+                                                      Assert.Equal(Vorher, Jetzt)
+                                                      F.Command10.PerformClick()
+                                                  End Sub, AddressOf Geladen)
+        N2.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N2.Fertig()
+    End Sub
+End Class
