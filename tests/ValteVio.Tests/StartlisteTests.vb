@@ -260,4 +260,14 @@ Public Class StartlisteTests
         Programm.MnuStartliste.PerformClick()
         N2.Fertig()
     End Sub
+
+    <Fact>
+    Public Sub Startzeiten_werden_im_24_Stunden_Format_gespeichert_und_Intervalle_addiert()
+        Assert.Equal("13:30", FStartlisteLoch.speicherStartzeit("01:30 PM"))
+        Assert.Equal("00:15", FStartlisteLoch.speicherStartzeit("12:15 AM"))
+        Assert.Equal("09:00", FStartlisteLoch.speicherStartzeit("09:00"))
+        Dim Zeit As Date
+        Assert.Equal("09:50", stringTimeadd(Zeit, "09:50"))         ' 24-Stunden-Uhr: ohne Zusatz
+        Assert.Equal("10:02", DateAdd(DateInterval.Minute, 12, Zeit).ToString("HH:mm", myDTFI))
+    End Sub
 End Class
