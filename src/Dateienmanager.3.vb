@@ -123,7 +123,7 @@ Partial Friend Class Dateienmanager
         Dim anzFlights As Short
         Dim Dfile1 As Short
         Dim i As Short
-        ' Unlike PlatzOrd, the start list is read from StartLst.dat without the file number
+        ' Unlike PlatzOrd, the start list is read from Startlst.dat without the file number
         ' suffix.
         Tod_DBank("StartLst", False, True)
         Dfile1 = Val(File)
