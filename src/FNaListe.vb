@@ -21,8 +21,8 @@ Partial Class FNaListe
 			ToolStripComboBox1.SelectedIndex = 0
 		End If
 		If ComboGeschlecht.Items.Count = 0 Then
-			ComboGeschlecht.Items.Add("Herren")
-			ComboGeschlecht.Items.Add(res("188"))
+			ComboGeschlecht.Items.Add(res("171"))
+			ComboGeschlecht.Items.Add(res("170"))
 		End If
 		ComboPool.Items.Clear()
 		command.Parameters.Clear()
