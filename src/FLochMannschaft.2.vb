@@ -271,7 +271,7 @@ Partial Friend Class FLochMannschaft
 		' GChange makes closing the form save the teams.
 		GChange = True
 	End Sub
-	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
 		Dim Renamed As New Dateienmanager
 		UnloadperCommand = True
 		If GChange Then speicherTeams()

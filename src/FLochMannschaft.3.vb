@@ -28,7 +28,7 @@ Partial Friend Class FLochMannschaft
 	Public WithEvents Label3 As System.Windows.Forms.Label
     Public WithEvents Button1 As System.Windows.Forms.Button
 
-	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command9_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command9.Click
         Dim PrinterOK As Boolean
 		Dim L, i As Short
         Dim Zeile, Spalte As Integer
@@ -166,12 +166,12 @@ Partial Friend Class FLochMannschaft
         Me.Focus()
     End Sub
 
-	Private Sub FStartliste_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+	Private Sub FStartliste_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		If Erst Then Erst = False
 		
 	End Sub
 	
-	Private Sub FLochmannschaft_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FLochmannschaft_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' Cursor files are read from the current directory. The Cursor constructor throws if a
         ' file is missing, so the form does not load.
         MyDragCursor = New Cursor(CurDir() & "\3dwarro.cur")

@@ -207,7 +207,7 @@ ende:
     ''' When ITErfolg is set and the close did not come from a command, closing is cancelled and
     ''' routed through Command10 instead.
     ''' </summary>
-    Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim Cancel As Short = e.Cancel
         If UnloadperCommand = False Then
             If ITErfolg Then
@@ -217,11 +217,11 @@ ende:
         End If
     End Sub
 
-    Private Sub ComboSortiere_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboSortiere_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboSortiere.SelectedIndexChanged
         SortiereNamen()
     End Sub
 
-    Private Sub GridStartB_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridStartB_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStartB.MouseMove
         Dim ZeigeSchieber As Boolean
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             If dragBoxFromMouseDown <> Rectangle.Empty Then
@@ -263,7 +263,7 @@ ende:
     ''' <summary>
     ''' Mirror of GridStart_MouseUp for drags that start in GridStartB.
     ''' </summary>
-    Private Sub GridStartB_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridStartB_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStartB.MouseUp
         Dim AltReihe As Short
         Dim NReihe As Short
         Dim NGrid As Short
@@ -344,7 +344,7 @@ ende:
         GridStartB.FirstDisplayedScrollingRowIndex = GridStart.FirstDisplayedScrollingRowIndex
     End Sub
 
-    Private Sub GridStartB_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub GridStartB_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles GridStartB.Scroll
         GridStart.FirstDisplayedScrollingRowIndex = GridStartB.FirstDisplayedScrollingRowIndex
     End Sub
 
@@ -354,16 +354,16 @@ ende:
         MsgA = MsgBox(res("387"), 64, "Master of Tournaments©")
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         WinHelp(Me, HelpContextID)
 
     End Sub
 
-    Private Sub T_MannschaftA_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub T_MannschaftA_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_MannschaftA.TextChanged
         ' While Erst is set, text changes are not counted as edits.
         If Not Erst Then GChange = True
     End Sub
-    Private Sub T_MannschaftB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub T_MannschaftB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_MannschaftB.TextChanged
         If Not Erst Then GChange = True
     End Sub
 End Class

@@ -544,7 +544,7 @@ Partial Friend Class FMannschaft
 		End Select
 	End Function
 
-	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 		Dim NReihe As Short
 		Dim StartReihe As Short
 

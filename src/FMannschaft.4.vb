@@ -321,7 +321,7 @@ Partial Friend Class FMannschaft
         GridN.ColumnCount = 13 'Spalten vorhanden
     End Sub
 
-    Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Druck.QueryPageSettings
         Dim DW As Single
         DW = 84
         TxtL = 2

@@ -14,7 +14,7 @@ Partial Friend Class FMannschaft
     ''' Prints one page per call, one section per ComboBox1 entry, and sets HasMorePages until every
     ''' entry is printed.
     ''' </summary>
-    Private Sub PD_Druck_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Druck_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Druck.PrintPage
         Dim Schrift As New Drawing.Font("Arial", 10)
         Dim Size As New SizeF, SchriftB, limit, UL, SpaltenBreite As Single, neueSeite, KeineGefunden As Boolean
         SpaltenBreite = 85
@@ -203,13 +203,13 @@ Naechste:
         FilePut(FNr, s0, 1)
         FileClose(FNr)
     End Sub
-    Private Sub FStartliste_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FStartliste_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.F1 Then
             WinHelp(Me, HelpContextID)
         End If
     End Sub
 
-    Private Sub GridNamen_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub GridNamen_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridNamen.MouseMove
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             If dragBoxFromMouseDown <> Rectangle.Empty And Not dragBoxFromMouseDown.Contains(e.X, e.Y) Then
                 If GridColordone = False Then
@@ -231,7 +231,7 @@ Naechste:
 
     End Sub
 
-    Private Sub GridNamen_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub GridNamen_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridNamen.MouseUp
         ' The drop cursor set during MouseMove is what marks a valid drop target.
         If Cursor.Current.Equals(MyDropCursor) Then
             ' Converts the point back to GridStart coordinates for HitTest.
@@ -254,15 +254,15 @@ Ende:
         SDrag = False
     End Sub
 
-    Private Sub GridNamen_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub GridNamen_MouseWheel(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseWheel
     End Sub
 
-    Private Sub GridNamen_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GridNamen_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridNamen.SelectionChanged
         Dim ZeileSelectiert As Short = RowSelected(GridNamen)
         LetzteNamenreihe = ZeileSelectiert
     End Sub
 
-    Private Sub GridStart_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub GridStart_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridStart.MouseMove
         ' Releasing the button clears the drag box and both drag flags.
         If e.Button <> System.Windows.Forms.MouseButtons.Left Then
             dragBoxFromMouseDown = Rectangle.Empty
@@ -286,7 +286,7 @@ Ende:
 
     End Sub
 
-    Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
+    Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridStart.MouseUp
         If NDrag = False And SDrag = False Then Exit Sub
         Dim hti As DataGridView.HitTestInfo = GridStart.HitTest(e.X, e.Y)
         Dim RowSelectedS As Short = RowSelected(GridStart), RowSelectedN As Short = RowSelected(GridNamen)

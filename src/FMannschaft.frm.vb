@@ -22,7 +22,7 @@ Partial Friend Class FMannschaft
         Public G7 As String
     End Structure
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Dim Flight As MannFlightTyp
         Dim i As Integer
@@ -181,12 +181,12 @@ Partial Friend Class FMannschaft
     End Function
 
 
-    Private Sub B_NeueMannschaft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub B_NeueMannschaft_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_NeueMannschaft.Click
         neueMannschaft()
 
     End Sub
 
-    Private Sub B_Ändern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub B_Ändern_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Ändern.Click
         änderMannschaft()
     End Sub
     Private Sub B_Abbrechen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -212,7 +212,7 @@ Partial Friend Class FMannschaft
     End Sub
 
 
-    Private Sub B_lösch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub B_lösch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_lösch.Click
         Dim MB_Message, MB_Title As String
         Dim Iautom As Boolean
         Dim lvItem As ListViewItem
@@ -282,7 +282,7 @@ Partial Friend Class FMannschaft
     End Sub
 
 
-    Private Sub ComboBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub ComboBox1_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ComboBox1.MouseClick
         ' GChange is cleared before saving, so pending changes are saved once before the selection
         ' changes.
         If GChange Then
@@ -292,7 +292,7 @@ Partial Friend Class FMannschaft
         End If
     End Sub
 
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim Flight As MannFlightTyp
         Dim TeamNr As Integer
         Dim lvItem As ListViewItem
@@ -457,7 +457,7 @@ Partial Friend Class FMannschaft
         End If
     End Sub
 
-    Private Sub TStreichergebnis_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TStreichergebnis_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TStreichergebnis.LostFocus
         Dim MB_Text As String
         Dim MB_Titel As String
         Dim i As Integer
@@ -498,7 +498,7 @@ Partial Friend Class FMannschaft
         GChange = True
     End Sub
 
-    Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim x As Short = CShort(e.Cancel)
         ' A close that does not come from a command is cancelled and sent through Command10, so
         ' closing takes the same path as that button.
@@ -508,16 +508,16 @@ Partial Friend Class FMannschaft
         End If
     End Sub
 
-    Private Sub ComboSortiere_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ComboSortiere_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboSortiere.SelectedIndexChanged
 
         SortiereNamen()
     End Sub
 
-    Private Sub TStreichergebnis_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TStreichergebnis_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStreichergebnis.TextChanged
         ChangeStart = True
     End Sub
 
-    Private Sub B_NeueMannschaft_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub B_NeueMannschaft_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles B_NeueMannschaft.MouseDown
         ' Pending changes are saved before a new team is started.
         If GChange Then
             GChange = False
@@ -526,7 +526,7 @@ Partial Friend Class FMannschaft
         End If
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' The timer is stopped first so neueMannschaft runs only once.
         Timer1.Enabled = False
         neueMannschaft()
