@@ -170,7 +170,7 @@ Partial Friend Class FMannschaft
                 End If
             Next j
             FileClose(1)
-            If ComboBox1.Items.Count > 0 Then Command9.Enabled = True
+            If ComboBox1.Items.Count > 0 And Not DemoVers Then Command9.Enabled = True
         Else
             ' Without a team file, the grids, arrow buttons and team combo are locked.
             Sperre(False)

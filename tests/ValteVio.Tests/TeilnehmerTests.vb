@@ -31,12 +31,13 @@ Public Class TeilnehmerTests
         Dim T As New Timer With {.Interval = 50}
         AddHandler T.Tick, Sub()
                                T.Stop()
+                               Dim F As Form = Form()
                                Try
                                    Tun()
                                Catch ex As Exception
                                    Fehler = ex
                                End Try
-                               Form().Close()
+                               If Not F.IsDisposed Then F.Close()
                            End Sub
         T.Start()
         Zeige()

@@ -1,0 +1,218 @@
+Imports System.Windows.Forms
+Imports Xunit
+
+' Club-Mannschaften (FMannschaft) und Lochspiel-Paarungen (FLochMannschaft), beide über FStarts Menü.
+Public Class MannschaftTests
+    Inherits ProgrammTest
+
+    ' Ein Tag mit Spielern; Mannschaftswertung mit Flights je Mannschaft und Streichergebnissen.
+    Private Shared Sub TagMitSpielern(ByVal Spieler As Integer, ByVal Flights As Short, ByVal Streich As Short, Optional ByVal Lochspiel As Boolean = False)
+        TeilnehmerTests.NeuerTurniertag(T_Einzel, 1)
+        Dim Tage As DatumTyp = Nothing
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        Tage.Mannschaft = True
+        Tage.MannGrösse = Flights
+        Tage.MannStreich = Streich
+        Tage.Lochspiel = Lochspiel
+        Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.Klasse = 3
+        FilePut(1, Tage, 1)
+        FileClose(1)
+        ' Der Platz, wie FPLatzzuordnung ihn zuordnet: 18 Löcher Par 4, CR 72, Slope 113
+        Dim P As PlatzZuordnungsTyp = Nothing
+        P.Initialize()
+        P.TurnierNr = TurnAktuellNr : P.Name = "Testplatz" : P.PNr = 1 : P.CR = 72 : P.Slope = 113
+        P.Farbe = 3 : P.Geschlecht = 2 : P.Platzfolge = "1. Neun·2. Neun" : P.Altersklassen = "" : P.NettoKlassen = ""
+        For i As Short = 0 To 17
+            P.Par(i) = 4 : P.Vor(i) = i + 1 : P.NR(i) = i + 1 : P.PPar += 4
+        Next
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
+        FilePut(1, P, 1)
+        FileClose(1)
+        Dim Dm As New Dateienmanager
+        Dm.Speicher_Datum()
+        Dm.Speicher_PlatzOrd()
+        For i As Integer = 1 To Spieler
+            Dim S As SpielerTyp
+            S.Name = "Spieler " & Chr(64 + i) : S.Club = "GC" : S.Stamm = 10 + i
+            Dim Nr As Short = 0
+            AktualisierePoolfile(S, Now, Nr)
+            AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
+        Next
+    End Sub
+
+    ' Beantwortet den Namensdialog FTurnier mit den Namen der Reihe nach, solange der Test läuft.
+    Private Shared ReadOnly Namen As New Queue(Of String)
+    Private Shared Antworter As Timer
+    Private Shared Sub NenneMannschaften(ByVal ParamArray N As String())
+        For Each x In N : Namen.Enqueue(x) : Next
+        If Antworter IsNot Nothing Then Exit Sub
+        Antworter = New Timer With {.Interval = 50}
+        AddHandler Antworter.Tick, Sub()
+                                       Dim F = Application.OpenForms("FTurnier")
+                                       If F Is Nothing OrElse Not F.Visible OrElse Namen.Count = 0 Then Exit Sub
+                                       Dim D As FTurnier = F
+                                       D.Text1.Text = Namen.Dequeue()
+                                       D.CommandOK.PerformClick()
+                                   End Sub
+        Antworter.Start()
+    End Sub
+
+    Public Overrides Sub Dispose()
+        If Antworter IsNot Nothing Then Antworter.Dispose() : Antworter = Nothing
+        Namen.Clear()
+        MyBase.Dispose()
+    End Sub
+
+    ' Beantwortet das nächste Meldungsfenster mit der Taste, deren Text mit Taste beginnt.
+    Friend Shared Meldungen As New List(Of String)
+    Friend Shared Sub Antworte(ByVal Taste As String)
+        Dim M As New Timer With {.Interval = 50}
+        AddHandler M.Tick, Sub()
+                               For Each F As Form In Application.OpenForms
+                                   If F.GetType().Name.Contains("MessageBox") Then
+                                       M.Stop()
+                                       Dim Text As String = ""
+                                       ' Mono zeichnet den Meldungstext selbst; er steht in einem Feld des Fensters
+                                       For Each Feld In F.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                           If Feld.FieldType Is GetType(String) Then Text &= CStr(Feld.GetValue(F)) & "|"
+                                       Next
+                                       Meldungen.Add(Text)
+                                       For Each C As Control In F.Controls
+                                           If TypeOf C Is Button AndAlso C.Text.Replace("&", "").StartsWith(Taste) Then CType(C, Button).PerformClick() : Exit Sub
+                                       Next
+                                       F.Close()
+                                       Exit Sub
+                                   End If
+                               Next
+                           End Sub
+        M.Start()
+    End Sub
+
+    Private Shared ReadOnly Property Mann As FMannschaft
+        Get
+            Return ValteVio.My.MyProject.Forms.FMannschaft
+        End Get
+    End Property
+
+    ' Die Maus auf einem Steuerelement (die Aktion vor dem Klick, die den Stand sichert)
+    Private Shared Sub Maus(ByVal C As Control, ByVal Ereignis As String)
+        GetType(Control).GetMethod(Ereignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
+    End Sub
+
+    Private Shared Sub NeueMannschaft()
+        Maus(Mann.B_NeueMannschaft, "OnMouseDown")
+        Mann.B_NeueMannschaft.PerformClick()
+    End Sub
+
+    Private Shared Sub WähleMannschaft(ByVal Name As String)
+        Maus(Mann.ComboBox1, "OnMouseClick")
+        Mann.ComboBox1.SelectedIndex = Mann.ComboBox1.Items.Cast(Of Object).Select(Function(x) RTrim(x)).ToList().IndexOf(Name)
+    End Sub
+
+    ' Spieler aus der Namensliste auf den nächsten freien Platz (Knopf "<")
+    Private Shared Sub Teile(ByVal Spieler As String, ByVal Platz As Integer)
+        For Each R As DataGridViewRow In Mann.GridNamen.Rows
+            R.Selected = (CStr(R.Cells(0).Value) = Spieler)
+        Next
+        For Each R As DataGridViewRow In Mann.GridStart.Rows
+            R.Selected = (R.Index = Platz)
+        Next
+        Mann.Command1.PerformClick()
+    End Sub
+
+    Private Shared Function Aufstellung() As String
+        Return String.Join(",", Mann.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(R) Trim(CStr(R.Cells(1).Value & ""))))
+    End Function
+
+    Private Shared Sub Bild(ByVal Name As String)
+        Application.DoEvents()
+        Diagnostics.Process.Start("import", "-window root /tmp/w10/" & Name & ".png").WaitForExit()
+    End Sub
+
+    <Fact>
+    Public Sub Zwei_Mannschaften_Spieler_zugeteilt_eine_umbenannt_eine_gelöscht_und_wieder_geöffnet()
+        TagMitSpielern(4, 2, 0)
+        NenneMannschaften("Alpha", "Beta", "Gamma")
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Teile("Spieler A", 0)
+                    Teile("Spieler B", 1)
+                    Assert.Equal("Spieler A,Spieler B", Aufstellung())
+                    NeueMannschaft()
+                    Teile("Spieler C", 0)
+                    Teile("Spieler D", 1)
+                    Bild("m1")
+                    WähleMannschaft("Alpha")
+                    Assert.Equal("Spieler A,Spieler B", Aufstellung())
+                    WähleMannschaft("Beta")
+                    Assert.Equal("Spieler C,Spieler D", Aufstellung())
+                    Mann.B_Ändern.PerformClick()
+                    WähleMannschaft("Alpha")
+                    Antworte("Y")
+                    Mann.B_lösch.PerformClick()
+                    Assert.Equal(New Object() {"Gamma"}, Mann.ComboBox1.Items.Cast(Of Object).Select(Function(x) CObj(RTrim(x))).ToArray())
+                    Mann.TStreichergebnis.Text = "1"
+                    Bild("m2")
+                    Mann.Command10.PerformClick()
+                End Sub)
+        Assert.Equal(0, Namen.Count)
+
+        Dim Sql As String = "Select MannNr, MannName from Mannschaft where FileNr = " & Val(File)
+        Assert.Equal(New Object() {"Gamma"}, Werte(Sql, "MannName").Select(Function(x) CObj(RTrim(x))).ToArray())
+        Dim Nr As Integer = CInt(Werte(Sql, "MannNr")(0))
+        Assert.Equal(New Object() {2, 2}, Werte("Select MannNr from Mannflights where FileNr = " & Val(File), "MannNr").Select(Function(x) CObj(CInt(x))).ToArray())
+        Assert.Equal(1, CInt(Werte("Select MannStreich from Datum where FileNr = " & Val(File), "MannStreich")(0)))
+
+        ' Tag schließen und wieder öffnen: die Arbeitsdateien kommen aus den Tabellen
+        Dim TNr As Short = TurnAktuellNr
+        Programm.MnuKille.PerformClick()
+        Programm.ÖffneTurnier(1, TNr)
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    Assert.Equal("Gamma", RTrim(Mann.ComboBox1.Text))
+                    Assert.Equal("Spieler C,Spieler D", Aufstellung())
+                    Assert.Equal("1", Mann.TStreichergebnis.Text)
+                    Assert.Equal(New Object() {"Spieler A", "Spieler B"}, Mann.GridNamen.Rows.Cast(Of DataGridViewRow).Select(Function(R) CObj(Trim(CStr(R.Cells(0).Value & "")))).Where(Function(x) x <> "" And x <> "---").ToArray())
+                    Mann.Command10.PerformClick()
+                End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Eine_Mannschaft_mit_Ergebnis_bleibt_und_Streichergebnisse_bleiben_unter_der_Mannschaftsgröße()
+        TagMitSpielern(2, 2, 0)
+        NenneMannschaften("Alpha")
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Teile("Spieler A", 0)
+                    Mann.Command10.PerformClick()
+                End Sub)
+        ' Die Rangliste hat der Mannschaft ein Ergebnis geschrieben
+        Dim M As MannschaftTyp = Nothing
+        FileOpen(1, "Mannschaft." & File, OpenMode.Random, , , Len(M))
+        FileGet(1, M, 1)
+        M.GesBrutto = 85
+        FilePut(1, M, 1)
+        FileClose(1)
+
+        Meldungen.Clear()
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    Antworte("O")
+                    Mann.B_lösch.PerformClick()
+                    Assert.Equal("Alpha", RTrim(Mann.ComboBox1.Text))
+                    Mann.TStreichergebnis.Text = "2"
+                    Antworte("O")
+                    GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Mann.TStreichergebnis, {EventArgs.Empty})
+                    Assert.Equal("0", Mann.TStreichergebnis.Text)
+                    Mann.Command10.PerformClick()
+                End Sub)
+        Assert.Equal(2, Meldungen.Count)
+        Assert.Contains(res("636"), Meldungen(0))
+        Assert.Contains(res("129"), Meldungen(1))
+        Assert.Equal(New Object() {"Alpha"}, Werte("Select MannName from Mannschaft where FileNr = " & Val(File), "MannName").Select(Function(x) CObj(RTrim(x))).ToArray())
+    End Sub
+End Class
