@@ -273,6 +273,9 @@ Partial Friend Class FLochMannschaft
 	End Sub
 	Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
 		Dim Renamed As New Dateienmanager
+		' Under Mono the button's DialogResult closes the form before Click: FormClosing has then
+		' already saved and closed through this button, and a second pass would save the cleared grids.
+		If UnloadperCommand Then Exit Sub
 		UnloadperCommand = True
 		If GChange Then speicherTeams()
 		FStart.TopMost = False

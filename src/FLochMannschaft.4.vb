@@ -307,14 +307,15 @@ Partial Friend Class FLochMannschaft
             hti = GridStart.HitTest(X1, Y1)
             Grid = GridStart
 
-            ' RowIndex -1 means the point is not on a data row of that grid.
-            If hti.RowIndex = -1 Then
+            ' RowIndex -1 means the point is not on a data row of that grid (Mono's HitTest does
+            ' not look at the width, so the point is also checked against it).
+            If hti.RowIndex = -1 Or X1 < 0 Or X1 >= GridStart.Width Then
                 X1 = GridNamen.Left - GridStartB.Left + eventArgs.X
                 Y1 = GridNamen.Top - GridStartB.Top + eventArgs.Y
                 hti = GridStartB.HitTest(X1, Y1)
                 Grid = GridStartB
 
-                If hti.RowIndex = -1 Then
+                If hti.RowIndex = -1 Or X1 < 0 Or X1 >= GridStartB.Width Then
                     Exit Sub
                 End If
 

@@ -366,4 +366,13 @@ ende:
     Private Sub T_MannschaftB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_MannschaftB.TextChanged
         If Not Erst Then GChange = True
     End Sub
+
+    ''' <summary>
+    ''' The drag that the MouseMove handlers follow starts here: it begins once the pointer leaves
+    ''' this box around the point where the left button went down.
+    ''' </summary>
+    Private Sub Grid_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseDown, GridStart.MouseDown, GridStartB.MouseDown
+        Dim D As Size = SystemInformation.DragSize
+        dragBoxFromMouseDown = IIf(e.Button = System.Windows.Forms.MouseButtons.Left, New Rectangle(e.X - D.Width \ 2, e.Y - D.Height \ 2, D.Width, D.Height), Rectangle.Empty)
+    End Sub
 End Class

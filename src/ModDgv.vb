@@ -48,7 +48,8 @@ With Grid
         
         If Not Weite Then
             lBreit += Ausr * AlterWert / 1000
-            .Columns.Item(.ColumnCount - 1).Width = Ausr * AlterWert / 1000
+            ' Below MinimumWidth the width is raised to it, as .NET does (Mono would throw)
+            .Columns.Item(.ColumnCount - 1).Width = Math.Max(Ausr * AlterWert / 1000, .Columns.Item(.ColumnCount - 1).MinimumWidth)
         Else
             .Columns.Item(.ColumnCount - 1).Width = lBreit
         End If

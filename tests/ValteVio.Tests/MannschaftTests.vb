@@ -1,4 +1,5 @@
 Imports System.Windows.Forms
+Imports System.Drawing
 Imports Xunit
 
 ' Club-Mannschaften (FMannschaft) und Lochspiel-Paarungen (FLochMannschaft), beide über FStarts Menü.
@@ -15,6 +16,7 @@ Public Class MannschaftTests
         Tage.MannGrösse = Flights
         Tage.MannStreich = Streich
         Tage.Lochspiel = Lochspiel
+        Tage.LochDiff1 = 3 : Tage.LochDiff2 = 4
         Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
         Tage.Klasse = 3
         FilePut(1, Tage, 1)
@@ -214,5 +216,63 @@ Public Class MannschaftTests
         Assert.Contains(res("636"), Meldungen(0))
         Assert.Contains(res("129"), Meldungen(1))
         Assert.Equal(New Object() {"Alpha"}, Werte("Select MannName from Mannschaft where FileNr = " & Val(File), "MannName").Select(Function(x) CObj(RTrim(x))).ToArray())
+    End Sub
+
+    Private Shared ReadOnly Property Loch As FLochMannschaft
+        Get
+            Return ValteVio.My.MyProject.Forms.FLochMannschaft
+        End Get
+    End Property
+
+    ' Zieht einen Spieler aus der Namensliste mit der Maus auf Reihe Reihe von Team A oder B.
+    Private Shared Sub Ziehe(ByVal Spieler As String, ByVal Ziel As DataGridView, ByVal Reihe As Integer)
+        Dim N As DataGridView = Loch.GridNamen
+        Dim Zeile As Integer = N.Rows.Cast(Of DataGridViewRow).First(Function(R) RTrim(CStr(R.Cells(0).Value & "")) = Spieler).Index
+        N.ClearSelection()
+        N.Rows(Zeile).Selected = True
+        Dim Von As Rectangle = N.GetCellDisplayRectangle(0, Zeile, False)
+        Dim Nach As Rectangle = Ziel.GetCellDisplayRectangle(1, Reihe, False)
+        Dim P As New Point(Ziel.Left - N.Left + Nach.X + Nach.Width \ 2, Ziel.Top - N.Top + Nach.Y + Nach.Height \ 2)
+        Dim M = Function(Name As String) GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        M("OnMouseDown").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 1, Von.X + 5, Von.Y + 5, 0)})
+        M("OnMouseMove").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 0, P.X, P.Y, 0)})
+        M("OnMouseUp").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0)})
+    End Sub
+
+    Private Shared Function Paarungen() As String
+        Return String.Join(",", Enumerable.Range(0, Loch.GridStart.RowCount).Select(Function(i) Trim(CStr(Loch.GridStart.Rows(i).Cells(1).Value & "")) & "-" & Trim(CStr(Loch.GridStartB.Rows(i).Cells(1).Value & ""))))
+    End Function
+
+    <Fact>
+    Public Sub Vier_Lochspiel_Paarungen_Team_A_gegen_Team_B_gespeichert_und_wieder_gelesen()
+        TagMitSpielern(8, 0, 0, True)
+        TeilnehmerTests.Bediene(Sub() Programm.MnuLochMannschaft.PerformClick(), Function() Loch,
+                Sub()
+                    Assert.Equal(4, Loch.GridStart.RowCount)
+                    For k As Integer = 0 To 3
+                        Ziehe("Spieler " & Chr(65 + k), Loch.GridStart, k)
+                        Ziehe("Spieler " & Chr(69 + k), Loch.GridStartB, k)
+                    Next
+                    Loch.T_MannschaftA.Text = "Nord"
+                    Loch.T_MannschaftB.Text = "Süd"
+                    Bild("l1")
+                    Assert.Equal("Spieler A-Spieler E,Spieler B-Spieler F,Spieler C-Spieler G,Spieler D-Spieler H", Paarungen())
+                    Loch.Command10.PerformClick()
+                End Sub)
+        Dim Sql As String = "Select MannschaftAB, Mannschaftsname, Mannschaftsname1, StartNr from Lochmannschaft where FileNr = " & Val(File) & " order by StartNr, MannschaftAB"
+        Assert.Equal("1 A Nord Spieler A,1 B Süd Spieler E,2 A Nord Spieler B,2 B Süd Spieler F,3 A Nord Spieler C,3 B Süd Spieler G,4 A Nord Spieler D,4 B Süd Spieler H",
+                     String.Join(",", Werte(Sql, "StartNr").Select(Function(x, i) x.ToString & " " & RTrim(Werte(Sql, "MannschaftAB")(i)) & " " & RTrim(Werte(Sql, "Mannschaftsname")(i)) & " " & RTrim(Werte(Sql, "Mannschaftsname1")(i)))))
+
+        ' Tag schließen und wieder öffnen: Lochmannschaft.dat kommt aus der Tabelle
+        Dim TNr As Short = TurnAktuellNr
+        Programm.MnuKille.PerformClick()
+        Programm.ÖffneTurnier(1, TNr)
+        TeilnehmerTests.Bediene(Sub() Programm.MnuLochMannschaft.PerformClick(), Function() Loch,
+                Sub()
+                    Assert.Equal("Spieler A-Spieler E,Spieler B-Spieler F,Spieler C-Spieler G,Spieler D-Spieler H", Paarungen())
+                    Assert.Equal("Nord", Loch.T_MannschaftA.Text)
+                    Assert.Equal("Süd", Loch.T_MannschaftB.Text)
+                    Loch.Command10.PerformClick()
+                End Sub)
     End Sub
 End Class
