@@ -446,8 +446,9 @@ Partial Friend Class FLochMannschaft
         With e.PageSettings
             ' PrintableArea is in hundredths of an inch, and × 0.254 gives mm. Example: 827 gives
             ' about 210 mm.
-            SeitenBreite = .PrintableArea.Width * 0.254 '25.4 ist 1 Inch = 2.54 centimeter
-            Din4Höhe = .PrintableArea.Height * 0.254 '25.4 ist 1 Inch = 2.54 centimeter
+            ' Mono gives an empty PrintableArea: the paper's size stands in for it.
+            SeitenBreite = IIf(.PrintableArea.Width > 0, .PrintableArea.Width, .PaperSize.Width) * 0.254 '25.4 ist 1 Inch = 2.54 centimeter
+            Din4Höhe = IIf(.PrintableArea.Height > 0, .PrintableArea.Height, .PaperSize.Height) * 0.254 '25.4 ist 1 Inch = 2.54 centimeter
             'Den linken Rand rausrechnen.
             With .Margins
                 ' Centres a text block 99 × 2 = 198 mm wide. On 210 mm that leaves (210 − 198) / 2

@@ -339,7 +339,8 @@ Partial Friend Class FMannschaft
         With e.PageSettings.PrintableArea
             ' PrintableArea is in hundredths of an inch, and 0.254 turns that into millimetres,
             ' e.g. 800 gives 203.2.
-            iz = .Width * 0.254F
+            ' Mono gives an empty PrintableArea: the paper's width stands in for it.
+            iz = IIf(.Width > 0, .Width, e.PageSettings.PaperSize.Width) * 0.254F
         End With
 
         With e.PageSettings.Margins

@@ -438,7 +438,8 @@ Namespace Global.Microsoft.Office.Interop.Word
 
         ' A paragraph mark (vbCr, or vbCrLf) in the text starts a new paragraph.
         Public Sub InsertBefore(Text As String)
-            If Text Is Nothing Then Text = ""
+            ' Nothing to insert (VB's Replace turns "" into Nothing)
+            If Text Is Nothing OrElse Text = "" Then Exit Sub
             Dim Teile() As String = Replace(Text, vbCrLf, vbCr).Split(CChar(vbCr))
             Dim Ziel As Paragraph = Absätze()(0)
             For i As Integer = 0 To Teile.Length - 2

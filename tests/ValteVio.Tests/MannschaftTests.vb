@@ -63,6 +63,7 @@ Public Class MannschaftTests
 
     Public Overrides Sub Dispose()
         If Antworter IsNot Nothing Then Antworter.Dispose() : Antworter = Nothing
+        If Ausgabe IsNot Nothing Then Ausgabe.Dispose() : Ausgabe = Nothing
         Namen.Clear()
         MyBase.Dispose()
     End Sub
@@ -274,5 +275,91 @@ Public Class MannschaftTests
                     Assert.Equal("Süd", Loch.T_MannschaftB.Text)
                     Loch.Command10.PerformClick()
                 End Sub)
+    End Sub
+
+    ' Beantwortet FHTMFrage (Drucken oder HTML) und schließt die HTML-Ansicht FWeb, solange der Test
+    ' läuft; die gezeigte HTML-Datei (FWeb löscht sie beim Schließen) steht dann in Gezeigt.
+    Private Shared Ausgabe As Timer
+    Private Shared Gezeigt As String
+    Private Shared Sub AntworteAusgabe(ByVal AlsHTML As Boolean)
+        If Ausgabe IsNot Nothing Then Ausgabe.Dispose()
+        Ausgabe = New Timer With {.Interval = 50}
+        AddHandler Ausgabe.Tick, Sub()
+                                     Dim F = ValteVio.My.MyProject.Forms
+                                     If F.FHTMFrage.Visible Then
+                                         F.FHTMFrage.Option2.Checked = AlsHTML
+                                         F.FHTMFrage.Option1.Checked = Not AlsHTML
+                                         F.FHTMFrage.CommandOK.PerformClick()
+                                     ElseIf Application.OpenForms("FWeb") IsNot Nothing AndAlso Application.OpenForms("FWeb").Visible Then
+                                         Gezeigt = NeuesHTML(Now.AddMinutes(-1))
+                                         Application.OpenForms("FWeb").Close()
+                                     End If
+                                 End Sub
+        Ausgabe.Start()
+    End Sub
+
+    ' Text der PDF-Seiten, die nach Beginn in der PDF-Warteschlange ankamen und Wort enthalten.
+    Private Shared Function NeuesPdf(ByVal Beginn As DateTime, ByVal Wort As String) As String
+        Dim Ordner As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        For Versuch As Integer = 1 To 40
+            If IO.Directory.Exists(Ordner) Then
+                For Each Datei In IO.Directory.GetFiles(Ordner, "*.pdf")
+                    If IO.File.GetLastWriteTime(Datei) >= Beginn Then
+                        Dim Pr = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & Datei & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                        Dim Text As String = Pr.StandardOutput.ReadToEnd()
+                        Pr.WaitForExit()
+                        If Text.Contains(Wort) Then Return Text
+                    End If
+                Next
+            End If
+            Threading.Thread.Sleep(500)
+        Next
+        Return ""
+    End Function
+
+    ' Text der neuesten HTML-Datei in TempO\HTML, die nach Beginn geschrieben wurde.
+    Private Shared Function NeuesHTML(ByVal Beginn As DateTime) As String
+        Dim Neu = IO.Directory.GetFiles(TempO.Replace("\", "/") & "/HTML").Where(Function(D) IO.File.GetLastWriteTime(D) >= Beginn).OrderBy(Function(D) IO.File.GetLastWriteTime(D)).LastOrDefault()
+        Return If(Neu Is Nothing, "", IO.File.ReadAllText(Neu))
+    End Function
+
+    <Fact>
+    Public Sub Aufstellung_gedruckt_und_als_HTML_Paarungen_gedruckt()
+        TagMitSpielern(2, 1, 0)
+        DemoVers = False : PrinterTrue = True : PrinterName = ""
+        NenneMannschaften("Alpha")
+        Dim Html As String = ""
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Teile("Spieler A", 0)
+                    Assert.True(Mann.Command9.Enabled)
+                    AntworteAusgabe(False)
+                    Mann.Command9.PerformClick()
+                    AntworteAusgabe(True)
+                    Mann.Command9.PerformClick()
+                    Html = Gezeigt
+                    Mann.Command10.PerformClick()
+                End Sub)
+        Assert.Contains("Spieler A", Html)
+        ' Die Seite kommt an (Titel, Mannschaft); die Zeilen der Spieler stehen noch übereinander (siehe Bericht)
+        Assert.Contains("Alpha", NeuesPdf(Beginn, "Mannschaftsaufstellung"))
+
+        TagMitSpielern(2, 0, 0, True)
+        Beginn = Now.AddSeconds(-1)
+        TeilnehmerTests.Bediene(Sub() Programm.MnuLochMannschaft.PerformClick(), Function() Loch,
+                Sub()
+                    Ziehe("Spieler A", Loch.GridStart, 0)
+                    Ziehe("Spieler B", Loch.GridStartB, 0)
+                    Assert.True(Loch.Command9.Enabled)
+                    AntworteAusgabe(False)
+                    Loch.Command9.PerformClick()
+                    Loch.Command10.PerformClick()
+                End Sub)
+        Dim Pdf As String = NeuesPdf(Beginn, "Paarungen")
+        Assert.Contains("Einzel", Pdf)
+        Assert.Contains("11.0", Pdf)
+        Assert.Contains("12.0", Pdf)
     End Sub
 End Class
