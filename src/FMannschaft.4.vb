@@ -170,7 +170,7 @@ Partial Friend Class FMannschaft
                 End If
             Next j
             FileClose(1)
-            If ComboBox1.Items.Count > 0 Then Command9.Enabled = True
+            If ComboBox1.Items.Count > 0 And Not DemoVers Then Command9.Enabled = True
         Else
             ' Without a team file, the grids, arrow buttons and team combo are locked.
             Sperre(False)
@@ -321,7 +321,7 @@ Partial Friend Class FMannschaft
         GridN.ColumnCount = 13 'Spalten vorhanden
     End Sub
 
-    Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Druck_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Druck.QueryPageSettings
         Dim DW As Single
         DW = 84
         TxtL = 2
@@ -340,7 +340,8 @@ Partial Friend Class FMannschaft
         With e.PageSettings.PrintableArea
             ' PrintableArea is in hundredths of an inch, and 0.254 turns that into millimetres,
             ' e.g. 800 gives 203.2.
-            iz = .Width * 0.254F
+            ' Mono gives an empty PrintableArea: the paper's width stands in for it.
+            iz = IIf(.Width > 0, .Width, e.PageSettings.PaperSize.Width) * 0.254F
         End With
 
         With e.PageSettings.Margins
