@@ -46,11 +46,12 @@ With Grid
         a(b) = Right(Tmp, Len(Tmp) - InStr(Tmp, "#"))
         Ausr = Val(Tmp)
         
+        ' Eine Breite unter MinimumWidth (z. B. AlterWert 0) wird MinimumWidth, wie unter .NET; Mono wirft dort.
         If Not Weite Then
             lBreit += Ausr * AlterWert / 1000
-            .Columns.Item(.ColumnCount - 1).Width = Ausr * AlterWert / 1000
+            .Columns.Item(.ColumnCount - 1).Width = Math.Max(Ausr * AlterWert / 1000, .Columns.Item(.ColumnCount - 1).MinimumWidth)
         Else
-            .Columns.Item(.ColumnCount - 1).Width = lBreit
+            .Columns.Item(.ColumnCount - 1).Width = Math.Max(lBreit, .Columns.Item(.ColumnCount - 1).MinimumWidth)
         End If
         j = k + 1
         b += 1

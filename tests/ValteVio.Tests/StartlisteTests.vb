@@ -129,6 +129,8 @@ Public Class StartlisteTests
         Pl.Geschlecht = 2
         Pl.Name = "Testplatz"
         Pl.PPar = 72
+        Pl.Farbe = 3                                ' Abschlag gelb
+        Pl.Slope = 113 : Pl.CR = 72
         For k As Integer = 0 To 17
             Pl.NR(k) = k + 1
             Pl.Par(k) = 4
@@ -269,5 +271,45 @@ Public Class StartlisteTests
         Dim Zeit As Date
         Assert.Equal("09:50", stringTimeadd(Zeit, "09:50"))         ' 24-Stunden-Uhr: ohne Zusatz
         Assert.Equal("10:02", DateAdd(DateInterval.Minute, 12, Zeit).ToString("HH:mm", myDTFI))
+    End Sub
+    ' Die Startliste, mit allen acht in zwei Flights, gedruckt (PDF-Warteschlange) und als HTML geschrieben.
+    <Fact>
+    Public Sub Startliste_drucken_und_als_HTML()
+        DemoVers = False
+        TagMitAcht()
+        Dim N As New Nutzer
+        Dim Seiten As Integer = 0
+        Dim HTMLDateien As New List(Of String)
+        Dim Ausgabe As Boolean = False          ' False: Drucker, True: HTML
+        N.Dialoge("FHTMFrage") = Sub(Fm)
+                                     Dim Frage = DirectCast(Fm, FHTMFrage)
+                                     Frage.Option2.Checked = Ausgabe
+                                     Frage.Option1.Checked = Not Ausgabe
+                                     Frage.CommandOK.PerformClick()
+                                 End Sub
+        N.Dialoge("FWeb") = Sub(Fm)
+                                HTMLDateien.AddRange(IO.Directory.GetFiles(TempO.Replace("\", "/") & "/HTML", "*.htm").Select(Function(d) IO.File.ReadAllText(d)))
+                                Fm.Close()
+                            End Sub
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     AddHandler F.PD_Druck.PrintPage, Sub(s, e) Seiten += 1
+                                                     Assert.True(F.Mnu_Druck.Enabled)
+                                                     F.Mnu_Druck.PerformClick()
+                                                     Ausgabe = True
+                                                     F.Mnu_Druck.PerformClick()
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+        Assert.Equal(1, Seiten)
+        Assert.Single(HTMLDateien)
+        For i As Integer = 1 To 8
+            Assert.Contains("Spieler " & Chr(64 + i), HTMLDateien(0))
+        Next
+        Assert.Empty(N.Fragen)
     End Sub
 End Class
