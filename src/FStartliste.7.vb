@@ -224,6 +224,20 @@ Partial Friend Class FStartliste
         GChange = True
     End Sub
 
+    ' Ein Klick wählt den Flight (BeschrifteNeueReihe: AlteReihe, Zeit, Tee, Flightgröße für die Knöpfe);
+    ' gezogen wird erst, wenn die Maus das Rechteck um den Klickpunkt verlässt (MouseMove).
+    Private Sub GridStart_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseDown
+        dragBoxFromMouseDown = Rectangle.Empty
+        Dim hti As DataGridView.HitTestInfo = GridStart.HitTest(e.X, e.Y)
+        If e.Button <> MouseButtons.Left Or hti.RowIndex = -1 Then Exit Sub
+        BeschrifteNeueReihe(CShort(hti.RowIndex))
+        dragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+    End Sub
+    Private Sub GridNamen_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseDown
+        dragBoxFromMouseDown = Rectangle.Empty
+        If e.Button <> MouseButtons.Left Or GridNamen.HitTest(e.X, e.Y).RowIndex = -1 Then Exit Sub
+        dragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+    End Sub
     Private Sub GridNamen_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseMove
         If e.Button = MouseButtons.Left Then
             ' A drag begins only after the pointer leaves the box around the mouse-down point.

@@ -312,4 +312,45 @@ Public Class StartlisteTests
         Next
         Assert.Empty(N.Fragen)
     End Sub
+    ' Die Maus, wie der Nutzer sie führt: Drücken, Ziehen und Loslassen auf einem Gitter, Punkte in dessen Koordinaten.
+    Private Shared Sub Maus(ByVal Gitter As DataGridView, ByVal Ereignis As String, ByVal Punkt As Drawing.Point, Optional ByVal Taste As MouseButtons = MouseButtons.Left)
+        GetType(Control).GetMethod("On" & Ereignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Gitter, New Object() {New MouseEventArgs(Taste, 1, Punkt.X, Punkt.Y, 0)})
+    End Sub
+
+    Private Shared Function Mitte(ByVal Gitter As DataGridView, ByVal Reihe As Integer) As Drawing.Point
+        Dim R = Gitter.GetCellDisplayRectangle(0, Reihe, False)
+        Return New Drawing.Point(R.X + R.Width \ 2, R.Y + R.Height \ 2)
+    End Function
+
+    ' Ein Klick auf einen Flight wählt ihn für "Entfernen"; ein Name wird aus der Namensliste in einen Platz gezogen.
+    <Fact>
+    Public Sub Flight_anklicken_und_Namen_in_die_Startliste_ziehen()
+        TagMitAcht()
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     Dim Name As String = F.GridNamen.Rows(3).Cells(0).Value
+                                                     ' gezogen: vom vierten Namen auf den dritten Platz
+                                                     Dim Von = Mitte(F.GridNamen, 3)
+                                                     Dim Ziel = Mitte(F.GridStart, 2)
+                                                     Ziel.Offset(F.GridStart.Left - F.GridNamen.Left, F.GridStart.Top - F.GridNamen.Top)
+                                                     Maus(F.GridNamen, "MouseDown", Von)
+                                                     Maus(F.GridNamen, "MouseMove", Ziel)
+                                                     Maus(F.GridNamen, "MouseUp", Ziel)
+                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
+                                                     Assert.Equal(7, F.GridNamen.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells(0).Value) <> ""))
+                                                     ' geklickt: Flight 2 gewählt und entfernt, Flight 1 mit dem Namen bleibt
+                                                     Maus(F.GridStart, "MouseDown", Mitte(F.GridStart, 5))
+                                                     Maus(F.GridStart, "MouseUp", Mitte(F.GridStart, 5))
+                                                     Assert.Equal("2", F.TNr.Text)
+                                                     F.Command11.PerformClick()
+                                                     Assert.Equal(4, F.GridStart.RowCount)
+                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+    End Sub
 End Class
