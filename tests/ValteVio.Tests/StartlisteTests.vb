@@ -353,4 +353,72 @@ Public Class StartlisteTests
         Programm.MnuStartliste.PerformClick()
         N.Fertig()
     End Sub
+    ' Lochmannschaft.dat, wie FLochMannschaft.speicherTeams sie schreibt: je Paarung ein Satz für A und einer für B.
+    Private Sub VierPaarungen()
+        Dim GL As LochMannschaftTyp
+        FileOpen(1, "Lochmannschaft.dat", OpenMode.Random, , , Len(GL))
+        For i As Integer = 1 To 8
+            GL.File = Val(File)
+            GL.TurnierNr = TurnAktuellNr
+            GL.LaufNr = i
+            GL.StartNr = (i + 1) \ 2
+            GL.Startreihe = GL.StartNr - 1
+            GL.MannNr = i
+            GL.MannNR1 = i
+            GL.MannschaftAB = If(i Mod 2 = 1, "A", "B")
+            GL.Mannschaftsname = If(i Mod 2 = 1, "Heim", "Gast")
+            GL.Mannschaftsname1 = "Spieler " & Chr(64 + i)
+            GL.StV = 10 + i
+            GL.SpV = 10 + i
+            GL.TSpV = ""
+            GL.Ergebnis1 = ""
+            FilePut(1, GL, i)
+        Next
+        FileClose(1)
+    End Sub
+
+    ' Lochspiel: Vorgaben, Paarungen in Flights, gespeichert und unverändert wieder geöffnet.
+    <Fact>
+    Public Sub Lochspiel_Startliste_Vorgaben_Flights_speichern_und_wieder_öffnen()
+        TagMitAcht(True)
+        VierPaarungen()
+        Dim N As New Nutzer
+        Dim Vorher As New List(Of String)
+        N.Wenn(Function() Vor, Sub()
+                                   Vor.TStartzeit_H.Text = "9"
+                                   Vor.TStartzeit_M.Text = "0"
+                                   Vor.TIntervall.Text = "10"
+                                   Vor.CommandOK.PerformClick()
+                               End Sub)
+        Dim Reihen = Function(F As FStartlisteLoch) F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value & "|" & r.Cells(3).Value)).ToList()
+        N.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
+                                                         Dim F = Offen(Of FStartlisteLoch)()
+                                                         ' zwei Flights zu je zwei Paarungen, ab 09:00 alle zehn Minuten
+                                                         Assert.Equal("2", F.TFlightzahl.Text)
+                                                         Assert.Equal(8, F.GridStart.RowCount)
+                                                         Assert.Equal("09:10", CStr(F.GridStart.Rows(4).Cells(2).Value))
+                                                         ' "<<" setzt alle Paarungen in die Flights, jeder Spieler einmal
+                                                         F.Command3.PerformClick()
+                                                         Dim Namen = F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)).Where(Function(x) x <> "").ToList()
+                                                         Assert.Equal(8, Namen.Distinct().Count())
+                                                         Vorher.AddRange(Reihen(F))
+                                                         F.Command10.PerformClick()
+                                                     End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
+        N.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N.Fertig()
+        Dim Fl As FlightTyp
+        Assert.Equal(2, CInt(FileLen("Startlst.dat") \ Len(Fl)))
+        Assert.Equal(2, Werte("SELECT * FROM StartLst WHERE FileNr = " & Val(File), "NR").Count)
+        ' wieder geöffnet (Startlst.dat da, ohne Vorgaben): unverändert
+        Dim N2 As New Nutzer
+        N2.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
+                                                          Dim F = Offen(Of FStartlisteLoch)()
+                                                          Assert.Equal(Vorher, Reihen(F))
+                                                          F.Command10.PerformClick()
+                                                      End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
+        N2.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N2.Fertig()
+    End Sub
 End Class
