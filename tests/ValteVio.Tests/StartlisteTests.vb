@@ -129,6 +129,8 @@ Public Class StartlisteTests
         Pl.Geschlecht = 2
         Pl.Name = "Testplatz"
         Pl.PPar = 72
+        Pl.Farbe = 3                                ' Abschlag gelb
+        Pl.Slope = 113 : Pl.CR = 72
         For k As Integer = 0 To 17
             Pl.NR(k) = k + 1
             Pl.Par(k) = 4
@@ -269,5 +271,154 @@ Public Class StartlisteTests
         Dim Zeit As Date
         Assert.Equal("09:50", stringTimeadd(Zeit, "09:50"))         ' 24-Stunden-Uhr: ohne Zusatz
         Assert.Equal("10:02", DateAdd(DateInterval.Minute, 12, Zeit).ToString("HH:mm", myDTFI))
+    End Sub
+    ' Die Startliste, mit allen acht in zwei Flights, gedruckt (PDF-Warteschlange) und als HTML geschrieben.
+    <Fact>
+    Public Sub Startliste_drucken_und_als_HTML()
+        DemoVers = False
+        TagMitAcht()
+        Dim N As New Nutzer
+        Dim Seiten As Integer = 0
+        Dim HTMLDateien As New List(Of String)
+        Dim Ausgabe As Boolean = False          ' False: Drucker, True: HTML
+        N.Dialoge("FHTMFrage") = Sub(Fm)
+                                     Dim Frage = DirectCast(Fm, FHTMFrage)
+                                     Frage.Option2.Checked = Ausgabe
+                                     Frage.Option1.Checked = Not Ausgabe
+                                     Frage.CommandOK.PerformClick()
+                                 End Sub
+        N.Dialoge("FWeb") = Sub(Fm)
+                                HTMLDateien.AddRange(IO.Directory.GetFiles(TempO.Replace("\", "/") & "/HTML", "*.htm").Select(Function(d) IO.File.ReadAllText(d)))
+                                Fm.Close()
+                            End Sub
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     AddHandler F.PD_Druck.PrintPage, Sub(s, e) Seiten += 1
+                                                     Assert.True(F.Mnu_Druck.Enabled)
+                                                     F.Mnu_Druck.PerformClick()
+                                                     Ausgabe = True
+                                                     F.Mnu_Druck.PerformClick()
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+        Assert.Equal(1, Seiten)
+        Assert.Single(HTMLDateien)
+        For i As Integer = 1 To 8
+            Assert.Contains("Spieler " & Chr(64 + i), HTMLDateien(0))
+        Next
+        Assert.Empty(N.Fragen)
+    End Sub
+    ' Die Maus, wie der Nutzer sie führt: Drücken, Ziehen und Loslassen auf einem Gitter, Punkte in dessen Koordinaten.
+    Private Shared Sub Maus(ByVal Gitter As DataGridView, ByVal Ereignis As String, ByVal Punkt As Drawing.Point, Optional ByVal Taste As MouseButtons = MouseButtons.Left)
+        GetType(Control).GetMethod("On" & Ereignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Gitter, New Object() {New MouseEventArgs(Taste, 1, Punkt.X, Punkt.Y, 0)})
+    End Sub
+
+    Private Shared Function Mitte(ByVal Gitter As DataGridView, ByVal Reihe As Integer) As Drawing.Point
+        Dim R = Gitter.GetCellDisplayRectangle(0, Reihe, False)
+        Return New Drawing.Point(R.X + R.Width \ 2, R.Y + R.Height \ 2)
+    End Function
+
+    ' Ein Klick auf einen Flight wählt ihn für "Entfernen"; ein Name wird aus der Namensliste in einen Platz gezogen.
+    <Fact>
+    Public Sub Flight_anklicken_und_Namen_in_die_Startliste_ziehen()
+        TagMitAcht()
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     Dim Name As String = F.GridNamen.Rows(3).Cells(0).Value
+                                                     ' gezogen: vom vierten Namen auf den dritten Platz
+                                                     Dim Von = Mitte(F.GridNamen, 3)
+                                                     Dim Ziel = Mitte(F.GridStart, 2)
+                                                     Ziel.Offset(F.GridStart.Left - F.GridNamen.Left, F.GridStart.Top - F.GridNamen.Top)
+                                                     Maus(F.GridNamen, "MouseDown", Von)
+                                                     Maus(F.GridNamen, "MouseMove", Ziel)
+                                                     Maus(F.GridNamen, "MouseUp", Ziel)
+                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
+                                                     Assert.Equal(7, F.GridNamen.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells(0).Value) <> ""))
+                                                     ' geklickt: Flight 2 gewählt und entfernt, Flight 1 mit dem Namen bleibt
+                                                     Maus(F.GridStart, "MouseDown", Mitte(F.GridStart, 5))
+                                                     Maus(F.GridStart, "MouseUp", Mitte(F.GridStart, 5))
+                                                     Assert.Equal("2", F.TNr.Text)
+                                                     F.Command11.PerformClick()
+                                                     Assert.Equal(4, F.GridStart.RowCount)
+                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+    End Sub
+    ' Lochmannschaft.dat, wie FLochMannschaft.speicherTeams sie schreibt: je Paarung ein Satz für A und einer für B.
+    Private Sub VierPaarungen()
+        Dim GL As LochMannschaftTyp
+        FileOpen(1, "Lochmannschaft.dat", OpenMode.Random, , , Len(GL))
+        For i As Integer = 1 To 8
+            GL.File = Val(File)
+            GL.TurnierNr = TurnAktuellNr
+            GL.LaufNr = i
+            GL.StartNr = (i + 1) \ 2
+            GL.Startreihe = GL.StartNr - 1
+            GL.MannNr = i
+            GL.MannNR1 = i
+            GL.MannschaftAB = If(i Mod 2 = 1, "A", "B")
+            GL.Mannschaftsname = If(i Mod 2 = 1, "Heim", "Gast")
+            GL.Mannschaftsname1 = "Spieler " & Chr(64 + i)
+            GL.StV = 10 + i
+            GL.SpV = 10 + i
+            GL.TSpV = ""
+            GL.Ergebnis1 = ""
+            FilePut(1, GL, i)
+        Next
+        FileClose(1)
+    End Sub
+
+    ' Lochspiel: Vorgaben, Paarungen in Flights, gespeichert und unverändert wieder geöffnet.
+    <Fact>
+    Public Sub Lochspiel_Startliste_Vorgaben_Flights_speichern_und_wieder_öffnen()
+        TagMitAcht(True)
+        VierPaarungen()
+        Dim N As New Nutzer
+        Dim Vorher As New List(Of String)
+        N.Wenn(Function() Vor, Sub()
+                                   Vor.TStartzeit_H.Text = "9"
+                                   Vor.TStartzeit_M.Text = "0"
+                                   Vor.TIntervall.Text = "10"
+                                   Vor.CommandOK.PerformClick()
+                               End Sub)
+        Dim Reihen = Function(F As FStartlisteLoch) F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value & "|" & r.Cells(3).Value)).ToList()
+        N.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
+                                                         Dim F = Offen(Of FStartlisteLoch)()
+                                                         ' zwei Flights zu je zwei Paarungen, ab 09:00 alle zehn Minuten
+                                                         Assert.Equal("2", F.TFlightzahl.Text)
+                                                         Assert.Equal(8, F.GridStart.RowCount)
+                                                         Assert.Equal("09:10", CStr(F.GridStart.Rows(4).Cells(2).Value))
+                                                         ' "<<" setzt alle Paarungen in die Flights, jeder Spieler einmal
+                                                         F.Command3.PerformClick()
+                                                         Dim Namen = F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)).Where(Function(x) x <> "").ToList()
+                                                         Assert.Equal(8, Namen.Distinct().Count())
+                                                         Vorher.AddRange(Reihen(F))
+                                                         F.Command10.PerformClick()
+                                                     End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
+        N.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N.Fertig()
+        Dim Fl As FlightTyp
+        Assert.Equal(2, CInt(FileLen("Startlst.dat") \ Len(Fl)))
+        Assert.Equal(2, Werte("SELECT * FROM StartLst WHERE FileNr = " & Val(File), "NR").Count)
+        ' wieder geöffnet (Startlst.dat da, ohne Vorgaben): unverändert
+        Dim N2 As New Nutzer
+        N2.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
+                                                          Dim F = Offen(Of FStartlisteLoch)()
+                                                          Assert.Equal(Vorher, Reihen(F))
+                                                          F.Command10.PerformClick()
+                                                      End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
+        N2.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N2.Fertig()
     End Sub
 End Class
