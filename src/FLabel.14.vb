@@ -55,7 +55,7 @@ Partial Class FLabel
 
 	End Sub
 
-	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
 		Dim dm As New Dateienmanager
 		command.CommandText = "SELECT Zusatz FROM Scorekarte WHERE FileNr = " & Val(File) & " and TurnierNr = " & CStr(TurnAktuellNr) & ""
 		Dim K_Neu As Boolean
@@ -76,7 +76,7 @@ Partial Class FLabel
 		Me.Dispose()
 	End Sub
 
-	Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
 		WinHelp(Me, HelpContextID)
 	End Sub
 
@@ -84,7 +84,7 @@ Partial Class FLabel
 
     End Sub
 
-	Private Sub FLabel_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FLabel_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim SEinstellung As PlatzZuordnungsTyp
 		Dim D_Daten As DatumTyp
 		Dim HSE As PlatzZuordnungsTyp
@@ -400,7 +400,7 @@ Partial Class FLabel
 		Next PaperRandy
 
 	End Sub
-	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		Dim Pen_Backcolor As New System.Drawing.Pen(System.Drawing.SystemColors.Control)
 		Dim Brush_Highlight As New System.Drawing.SolidBrush(System.Drawing.ColorTranslator.FromOle(QBColor(12)))
 		Dim Picture1_Graph As System.Drawing.Graphics
@@ -427,7 +427,7 @@ Partial Class FLabel
 			Erst = False
 		End If
 	End Sub
-	Private Sub SpinnOben_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SpinnOben_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinnOben.ValueChanged
 
 		If Erst = False Then
 			Picture1Clickx = -1
@@ -439,7 +439,7 @@ Partial Class FLabel
 		End If
 
 	End Sub
-	Private Sub SpinnRechts_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SpinnRechts_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinnRechts.ValueChanged
 		If Erst = False Then
 			Picture1Clickx = -1
 			Picture1Clicky = -1
@@ -449,7 +449,7 @@ Partial Class FLabel
 			LabelTreffer = False
 		End If
 	End Sub
-	Private Sub SpinnSpalte_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SpinnSpalte_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinnSpalte.ValueChanged
 		If Erst = False Then
 			Picture1Clickx = -1
 			Picture1Clicky = -1
@@ -459,19 +459,7 @@ Partial Class FLabel
 			LabelTreffer = False
 		End If
 	End Sub
-	Private Sub SpinnZeile_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
-		If Erst = False Then
-			Picture1Clickx = -1
-			Picture1Clicky = -1
-			ZeichneLabels()
-			Zeil = 0
-			Spalt = 0
-			LabelTreffer = False
-		End If
-
-	End Sub
-	Private Sub SpinnZwischen_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs)
-
+	Private Sub SpinnZeile_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinnZeile.ValueChanged
 		If Erst = False Then
 			Picture1Clickx = -1
 			Picture1Clicky = -1
@@ -482,10 +470,22 @@ Partial Class FLabel
 		End If
 
 	End Sub
-	Private Sub Picture1_Paint1(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+	Private Sub SpinnZwischen_ValueChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SpinnZwischen.ValueChanged
+
+		If Erst = False Then
+			Picture1Clickx = -1
+			Picture1Clicky = -1
+			ZeichneLabels()
+			Zeil = 0
+			Spalt = 0
+			LabelTreffer = False
+		End If
+
+	End Sub
+	Private Sub Picture1_Paint1(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Picture1.Paint
 		ZeichneLabels()
 	End Sub
-	Private Sub FLabel_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub FLabel_Activated(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 
         If Me.Tag <> "E" Then
             If ErstGS = True Then
@@ -501,7 +501,7 @@ Partial Class FLabel
             Timer1.Start()
         End If
 	End Sub
-	Private Sub Command1_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Command1_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
 		Dim DGevent As System.Windows.Forms.DataGridViewRow
 		gesperrt = True
 

@@ -22,7 +22,7 @@ Partial Friend Class FLabel
 	Private ScoreChoose As Boolean
 
 
-	Private Sub Command5_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Command5_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command5.Click
 		Dim i As Short
 		If Zeil = 0 Or Spalt = 0 Then
 			Dim antwort As Long = MsgBox(res(473), 64%, res(115))
@@ -82,7 +82,7 @@ Partial Friend Class FLabel
 			prüfSelection()
 		End If
 	End Sub
-	Private Sub Command6_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Command6_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
 		Dim druck As System.Drawing.Printing.PrintDocument
 		Dim i, OldScNr As Short
 		Dim antwort As Long : Dim prnlist As String
@@ -188,7 +188,7 @@ Partial Friend Class FLabel
 	End Sub
 
 
-	Private Sub Command9_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Command9_Click1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command9.Click
 		Dim antwort As Long
 		' No label layout has been chosen yet, so the user is sent back to the first tab.
 		If Zeil = 0 Or Spalt = 0 Then
@@ -243,13 +243,13 @@ Partial Friend Class FLabel
 10:		antwort = MsgBox(res(322), 16%, "Master of Tournaments©")
 	End Sub
 
-	Private Sub Picture1_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+	Private Sub Picture1_MouseDown1(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseDown
 		Picture1Clickx = e.X
 		Picture1Clicky = e.Y
 		ZeichneLabels()
 	End Sub
 
-	Private Sub Check1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub Check1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check1.CheckedChanged
 		If Check1.CheckState = System.Windows.Forms.CheckState.Checked Then ZeichneGrau() Else ZeichneLabels()
 	End Sub
 

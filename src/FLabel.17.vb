@@ -15,7 +15,7 @@ Partial Friend Class FLabel
 	Friend WithEvents Label7 As System.Windows.Forms.Label
 	Friend WithEvents ComboBox2 As System.Windows.Forms.ComboBox
 
-    Private Sub PD_Labels_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Labels_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Labels.PrintPage
         Dim TextMax, MaxPlatzNam As String
         Dim MTFontBold As Boolean
         Dim xp, yp As Double
@@ -425,7 +425,7 @@ ende:
         End With
     End Sub
 
-    Private Sub Tabstrip1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Tabstrip1_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Tabstrip1.SelectedIndexChanged
         ' TabstripStop suppresses this handler while it is set.
         If TabstripStop = True Then Exit Sub
         With Me.Tabstrip1
@@ -505,7 +505,7 @@ ende:
         End With
     End Sub
 
-    Private Sub FLabel_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub FLabel_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         If KeyCode = System.Windows.Forms.Keys.F1 Then
             WinHelp(Me, HelpContextID)

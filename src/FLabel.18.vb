@@ -15,7 +15,7 @@ Partial Friend Class FLabel
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
 #End Region
 #Region "selektiere Kd"
-    Private Sub GridStart_CellMouseClick(ByVal sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs)
+    Private Sub GridStart_CellMouseClick(ByVal sender As Object, e As System.Windows.Forms.DataGridViewCellMouseEventArgs) Handles GridStart.CellMouseClick
         Dim gr As DataGridViewRow
         Dim ID As Short
         If e.RowIndex = -1 Then Exit Sub
@@ -100,7 +100,7 @@ Partial Friend Class FLabel
     End Function
 #End Region
 #Region "Neue Labels erzeugen"
-    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         command.CommandText = "SELECT * FROM Labeldat WHERE LabelName = ?"
         command.Parameters.Clear()
         command.Parameters.AddWithValue("@LabelName", ComboBox1.Text)
@@ -131,7 +131,7 @@ Partial Friend Class FLabel
         ZeichneLabels()
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim ultima As Boolean
         ultima = CBool(IIf(Check1.CheckState = CheckState.Checked, True, False))
         ' Values are saved ×100 to match the /100 on load; e.g. 5.5 is stored as 550.
@@ -146,7 +146,7 @@ Partial Friend Class FLabel
         Antwort = MsgBox(Mldg, Stil, Titel)
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim ultima As Boolean
         MFlag = 101 : FTurnier.ShowDialog()
         ' An empty Tag means no name was entered, and nothing is stored.
@@ -191,7 +191,7 @@ Partial Friend Class FLabel
 #End Region
 #Region "Labels drucken"
 
-    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' The last remaining layout cannot be deleted.
         If ComboBox1.Items.Count = 1 Then
             Mldg = res(477) : Stil = vbInformation : Titel = res(115)
@@ -222,7 +222,7 @@ Partial Friend Class FLabel
         PrintPreviewDialog1.Top = 0
     End Sub
 #Region "Drucke Score"
-    Private Sub PD_ScoreLoch_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_ScoreLoch_PrintPage(ByVal sender As System.Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_ScoreLoch.PrintPage
         Dim Titel, KopfNeu As String
         Dim weg As Boolean
         Dim p, p2 As PlatzZuordnungsTyp
@@ -417,7 +417,7 @@ Ende:
         Cursor.Current = Cursors.Default
     End Sub
 
-    Private Sub PD_ScoreLoch_QueryPageSettings(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_ScoreLoch_QueryPageSettings(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_ScoreLoch.QueryPageSettings
         Dim Papierformat As System.Drawing.Printing.PaperKind
         Dim P As System.Drawing.Printing.PaperSize
         Dim i As Short

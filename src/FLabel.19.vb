@@ -43,7 +43,7 @@ Partial Friend Class FLabel
         Return fitstart
     End Function
 
-    Private Sub Command11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Command11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command11.Click
         Dim row As DataGridViewRow
 
         ' Blocks GridStart_SelectionChanged, which would otherwise copy the checkbox values back
@@ -62,7 +62,7 @@ Partial Friend Class FLabel
         Option1.Checked = True
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
 
         ScoreChoose = False
         ScoreTreffer = 0
@@ -118,7 +118,7 @@ Err_Print:
         Spielanalyse = False
     End Sub
 
-    Private Sub PD_Erfassung_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PD_Erfassung_PrintPage(ByVal sender As Object, ByVal ev As System.Drawing.Printing.PrintPageEventArgs) Handles PD_Erfassung.PrintPage
         Dim PlayerArray(4) As Short
         Cursor.Current = Cursors.WaitCursor
         ev.Graphics.PageUnit = GraphicsUnit.Millimeter
@@ -177,7 +177,7 @@ Err_Print:
 
     End Sub
 
-    Private Sub PD_Erfassung_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Erfassung_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Erfassung.QueryPageSettings
         Dim PKind As System.Drawing.Printing.PaperKind
         If RB_ErfassA4.Checked Then
             PKind = Printing.PaperKind.A4
@@ -209,7 +209,7 @@ Err_Print:
         End With
     End Sub
 
-    Private Sub GridStart_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub GridStart_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridStart.SelectionChanged
         If gesperrt = True Then Exit Sub
         Dim row As DataGridViewRow
         With GridStart
@@ -225,7 +225,7 @@ Err_Print:
 
     End Sub
 
-    Private Sub PD_Labels_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs)
+    Private Sub PD_Labels_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Labels.QueryPageSettings
         e.PageSettings.Landscape = False
         Dim I As Short
         For I = 0 To PD_Labels.PrinterSettings.PaperSizes.Count - 1

@@ -10,8 +10,9 @@ Partial Class FLabel
     ''' </summary>
     Private Const Zoll100toMM As Single = 0.254
 #Region " Druck scorekarte 9 Flächig a-d "
-    Private ColorBack_B() As Brush
-    Private ColorFore_B() As Brush
+    ' Abschlagfarben wie Schreib_Farbe (Farbe - 1): Schwarz, Weiß, Gelb, Blau, Rot, Orange, Grün; Schrift darauf
+    Private ColorBack_B() As Brush = {Brushes.Black, Brushes.White, Brushes.Yellow, Brushes.Blue, Brushes.Red, Brushes.Orange, Brushes.Green}
+    Private ColorFore_B() As Brush = {Brushes.White, Brushes.Black, Brushes.Black, Brushes.White, Brushes.Black, Brushes.Black, Brushes.White}
     Private ErstGS As Boolean = True
 
 #End Region
