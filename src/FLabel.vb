@@ -563,8 +563,8 @@ Tst:
 	Sub DruckerbereitL(ByVal ev As System.Drawing.Printing.PrintPageEventArgs, ByRef ZeilenHoehe As Double, ByRef ZeilenZahl As Short, ByRef SchriftHöhe As Single, ByRef MaxTextLänge As Single, ByRef MaxTxtLängeAktuell As Single, ByRef Abstand As Single, ByRef TextMax As String, ByRef MTFontBold As Boolean)
 		
 		Dim a As Short
-		Dim PrintFont As New System.Drawing.Font("Arial", SchriftHöhe)
-		Dim PrintFontB As New System.Drawing.Font("Arial", SchriftHöhe, System.Drawing.FontStyle.Bold)
+		Dim PrintFont As System.Drawing.Font
+		Dim PrintFontB As System.Drawing.Font
 		Dim TextWidth As New SizeF
 		Dim Fon As System.Drawing.Font
 		
