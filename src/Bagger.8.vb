@@ -337,6 +337,7 @@ Fehler:
         'Ü.txt öffnen und Überschriften formatieren
         Daf = FreeFile()
         ' Ü.txt is opened relative to the current directory.
+        TextAlsUtf8("Ü.txt")
         FileOpen(Daf, "Ü.txt", OpenMode.Input)
         Do While EOF(Daf) = False
             Zeile = LineInput(Daf)

@@ -46,6 +46,7 @@ Partial Friend Class FWeb
         FileClose(F1)
         '----------------------------------------
         ReDim Platz(0)
+        TextAlsUtf8("Ü.txt")
         FileOpen(F1, "Ü.txt", OpenMode.Input)
         Do Until EOF(F1)
             Wert = LineInput(F1)

@@ -90,6 +90,7 @@ Partial Friend Class FWeb
         End If
 
 
+        TextAlsUtf8("Ü.txt")
         FileOpen(Datei, "Ü.txt", OpenMode.Input)
         Do While Not EOF(Datei)
             Eingabe = LineInput(Datei)

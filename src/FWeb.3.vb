@@ -82,6 +82,7 @@ Partial Class FWeb
         ' Lines starting with "Platz=" or "Pufferzone=" lose the prefix and go to Übergabe from
         ' index 1. Every other line goes to Stlängen at its line number in the file. More than 30
         ' lines raises an index error and jumps to Fehler.
+        TextAlsUtf8("Ü.txt")
         FileOpen(k, "Ü.txt", OpenMode.Input)
         Do Until EOF(k)
             Zeile = LineInput(k)

@@ -56,6 +56,7 @@ Partial Friend Class FWeb
         FileOpen(FileNumber, "Datum.dat", OpenMode.Random, , , Len(lblDatum))
         FileGet(FileNumber, lblDatum, 1)
         FileClose(FileNumber)
+        TextAlsUtf8("Ü.txt")
         FileOpen(FileNumber, "Ü.txt", OpenMode.Input)
         Do While Not EOF(FileNumber)
             Dok20 = LineInput(FileNumber)

@@ -79,6 +79,7 @@ Partial Friend Class FWeb
             Word.WdTableFormat.wdTableFormatWeb1, Word.WdTableFormat.wdTableFormatWeb2, Word.WdTableFormat.wdTableFormatWeb3}
 
         ' The file number is reused after Datum.dat was closed.
+        TextAlsUtf8("Ü.txt")
         FileOpen(Datei1, "Ü.txt", OpenMode.Input)
         Do Until EOF(Datei1)
             LeseZeile = LineInput(Datei1) 'bereits gelesene Zeile abspeichern

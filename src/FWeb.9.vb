@@ -176,6 +176,7 @@ Partial Friend Class FWeb
         ReDim ÜSchrift(0)
         ReDim TextLeer(30)
         'SiegerhTML-Preise Matschen----------------------------
+        TextAlsUtf8("Ü.txt")
         FileOpen(DateiHandle, "Ü.txt", OpenMode.Input)
         Do Until EOF(DateiHandle)
             WortTab = LineInput(DateiHandle)

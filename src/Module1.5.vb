@@ -292,6 +292,17 @@ Partial Module MODULE1
     End Function
 
 
+    ' FilePut schreibt unter Mono Text mit einem Byte je Zeichen (Latin-1), LineInput liest UTF-8: eine so
+    ' geschriebene Datei wird vor dem Lesen als Text nach UTF-8 gebracht; eine schon lesbare bleibt, wie sie ist.
+    Public Sub TextAlsUtf8(ByVal Datei As String)
+        Dim Bytes() As Byte = System.IO.File.ReadAllBytes(Datei)
+        Try
+            Call New System.Text.UTF8Encoding(False, True).GetString(Bytes)
+        Catch
+            System.IO.File.WriteAllText(Datei, System.Text.Encoding.GetEncoding(28591).GetString(Bytes))
+        End Try
+    End Sub
+
     ' Unter Mono bleibt PageSettings.PrintableArea leer (0 × 0): dann ist es das ganze Blatt im gewählten
     ' Format und in der gewählten Lage, in 1/100 Zoll wie dort. Aufruf in QueryPageSettings nach der Papierwahl.
     Public Sub Druckbereich(ByVal Seite As System.Drawing.Printing.PageSettings)

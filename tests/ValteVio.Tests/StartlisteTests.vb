@@ -310,6 +310,8 @@ Public Class StartlisteTests
         For i As Integer = 1 To 8
             Assert.Contains("Spieler " & Chr(64 + i), HTMLDateien(0))
         Next
+        ' Die Überschrift aus Ü.txt (FilePut schreibt Latin-1) kommt ohne verlorene Zeichen an
+        Assert.False(HTMLDateien(0).Contains(ChrW(&HFFFD)))
         Assert.Empty(N.Fragen)
     End Sub
     ' Die Maus, wie der Nutzer sie führt: Drücken, Ziehen und Loslassen auf einem Gitter, Punkte in dessen Koordinaten.
