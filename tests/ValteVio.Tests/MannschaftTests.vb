@@ -324,8 +324,8 @@ Public Class MannschaftTests
     End Function
 
     <Fact>
-    Public Sub Aufstellung_gedruckt_und_als_HTML_Paarungen_gedruckt()
-        TagMitSpielern(2, 1, 0)
+    Public Sub Aufstellung_und_Paarungen_gedruckt_und_als_HTML()
+        TagMitSpielern(2, 2, 0)
         DemoVers = False : PrinterTrue = True : PrinterName = ""
         NenneMannschaften("Alpha")
         Dim Html As String = ""
@@ -334,6 +334,7 @@ Public Class MannschaftTests
                 Sub()
                     If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
                     Teile("Spieler A", 0)
+                    Teile("Spieler B", 1)
                     Assert.True(Mann.Command9.Enabled)
                     AntworteAusgabe(False)
                     Mann.Command9.PerformClick()
@@ -343,8 +344,10 @@ Public Class MannschaftTests
                     Mann.Command10.PerformClick()
                 End Sub)
         Assert.Contains("Spieler A", Html)
-        ' Die Seite kommt an (Titel, Mannschaft); die Zeilen der Spieler stehen noch übereinander (siehe Bericht)
-        Assert.Contains("Alpha", NeuesPdf(Beginn, "Mannschaftsaufstellung"))
+        Dim Seite As String = NeuesPdf(Beginn, "Mannschaftsaufstellung")
+        Assert.Contains("Alpha", Seite)
+        Assert.Contains("Spieler A", Seite)
+        Assert.Contains("Spieler B", Seite)
 
         TagMitSpielern(2, 0, 0, True)
         Beginn = Now.AddSeconds(-1)
@@ -355,8 +358,14 @@ Public Class MannschaftTests
                     Assert.True(Loch.Command9.Enabled)
                     AntworteAusgabe(False)
                     Loch.Command9.PerformClick()
+                    Gezeigt = ""
+                    AntworteAusgabe(True)
+                    Loch.Command9.PerformClick()
+                    Html = Gezeigt
                     Loch.Command10.PerformClick()
                 End Sub)
+        Assert.Contains("Spieler A", Html)
+        Assert.Contains("Spieler B", Html)
         Dim Pdf As String = NeuesPdf(Beginn, "Paarungen")
         Assert.Contains("Einzel", Pdf)
         Assert.Contains("11.0", Pdf)
