@@ -18,6 +18,7 @@ Public Class MannschaftTests
         Tage.Lochspiel = Lochspiel
         Tage.LochDiff1 = 3 : Tage.LochDiff2 = 4
         Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
         Tage.Klasse = 3
         FilePut(1, Tage, 1)
         FileClose(1)
@@ -217,6 +218,40 @@ Public Class MannschaftTests
         Assert.Contains(res("636"), Meldungen(0))
         Assert.Contains(res("129"), Meldungen(1))
         Assert.Equal(New Object() {"Alpha"}, Werte("Select MannName from Mannschaft where FileNr = " & Val(File), "MannName").Select(Function(x) CObj(RTrim(x))).ToArray())
+    End Sub
+
+    ' Eine Karte über 18 Löcher Par 4 mit Brutto Schlägen.
+    Private Shared Function Karte(ByVal Spieler As String, ByVal Brutto As Integer) As ScoreTests.Karte
+        Dim Über As Integer = Brutto - 72
+        Return New ScoreTests.Karte With {.Name = Spieler, .Schläge = Enumerable.Range(0, 18).Select(Function(i) 4 + Über \ 18 + If(i < Über Mod 18, 1, 0)).ToArray()}
+    End Function
+
+    ' Drei Flights je Mannschaft, ein Streichergebnis: die zwei besten Karten zählen.
+    <Fact>
+    Public Sub Mannschaftsergebnis_ohne_das_schlechteste_Ergebnis_jeder_Mannschaft()
+        TagMitSpielern(6, 3, 1)
+        NenneMannschaften("Alpha", "Beta")
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Teile("Spieler A", 0) : Teile("Spieler B", 1) : Teile("Spieler C", 2)
+                    NeueMannschaft()
+                    Teile("Spieler D", 0) : Teile("Spieler E", 1) : Teile("Spieler F", 2)
+                    Mann.Command10.PerformClick()
+                End Sub)
+        ScoreTests.Eingabe(Programm.MnuScoreNeu, Karte("Spieler A", 80), Karte("Spieler B", 85), Karte("Spieler C", 90),
+                           Karte("Spieler D", 100), Karte("Spieler E", 78), Karte("Spieler F", 82))
+        Dim M As MannschaftTyp = Nothing
+        Dim Ergebnis As New Dictionary(Of String, Short)
+        FileOpen(1, "Mannschaft." & File, OpenMode.Random, , , Len(M))
+        For i As Integer = 1 To LOF(1) / Len(M)
+            FileGet(1, M, i)
+            Ergebnis(RTrim(M.Mannschaftsname)) = M.GesBrutto
+        Next
+        FileClose(1)
+        ' Alpha: 80 + 85 ohne 90; Beta: 78 + 82 ohne 100
+        Assert.Equal(165S, Ergebnis("Alpha"))
+        Assert.Equal(160S, Ergebnis("Beta"))
     End Sub
 
     Private Shared ReadOnly Property Loch As FLochMannschaft

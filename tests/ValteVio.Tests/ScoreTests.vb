@@ -77,7 +77,7 @@ Public Class ScoreTests
 
     ' Eine Karte der Eingabe: wer (Name in FSucheingabe), die Schläge (FScore) oder das Ergebnis
     ' (FResults: brutto, netto), Zurück statt Speichern, NR.
-    Private Class Karte
+    Friend Class Karte
         Public Name As String
         Public Schläge As Integer()
         Public Ergebnis As Integer()
@@ -87,7 +87,7 @@ Public Class ScoreTests
 
     ' Beantwortet die Dialoge der Scoreeingabe so, wie ein Benutzer sie bedient: je Karte den
     ' Spieler in FSucheingabe, dann die Karte; zum Schluss Abbrechen. Gestartet wie aus dem Menü.
-    Private Sub Eingabe(ByVal Menü As System.Windows.Forms.ToolStripMenuItem, ByVal ParamArray Karten As Karte())
+    Friend Shared Sub Eingabe(ByVal Menü As System.Windows.Forms.ToolStripMenuItem, ByVal ParamArray Karten As Karte())
         Dim Nächste As Integer = 0
         Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 50}
         Dim F As FScore = ValteVio.My.MyProject.Forms.FScore
