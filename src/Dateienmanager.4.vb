@@ -27,6 +27,14 @@ Partial Friend Class Dateienmanager
             Next X
             FileClose(1)
         End If
+        ' Teamlist: the teams of all days of the file with their players, as TeamName_TeamNr and the series ranking read them.
+        command.Parameters.Clear()
+        command.Parameters.AddWithValue("@FileNr", Val(File))
+        command.CommandText = "DELETE FROM Teamlist WHERE FileNr = ?"
+        command.ExecuteNonQuery()
+        command.CommandText = "INSERT INTO Teamlist (FileNr, TeamNr, SpNr_1, SpNr_2, SpNr_3, SpNr_4, IdNr_1, IdNr_2, IdNr_3, IdNr_4) SELECT FileNr, TeamNr, SpNr_1, SpNr_2, SpNr_3, SpNr_4, SpNr_1, SpNr_2, SpNr_3, SpNr_4 FROM TeamFile WHERE FileNr = ?"
+        command.ExecuteNonQuery()
+        command.Parameters.Clear()
 
     End Sub
 

@@ -179,5 +179,8 @@ Public Class TeilnehmerTests
         FileGet(1, Team, 1)
         FileClose(1)
         Assert.Equal(5002S, Team.TeamNr)
+        ' Der Name des Paares (Teamlist), wie Scoreeingabe und Jahreswertung ihn lesen
+        Assert.Equal("Berg, B. / Cramer, C.", TeamName_TeamNr(Team.TeamNr, " / "))
+        Assert.Equal({5002S}, Werte("Select TeamNr from Teamlist where FileNr = " & Val(File), "TeamNr").Select(Function(x) CShort(x)).ToArray())
     End Sub
 End Class
