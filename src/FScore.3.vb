@@ -449,14 +449,14 @@ Partial Friend Class FScore
             Case System.Windows.Forms.Keys.Right
                 Taste = False
                 'nach rechts
-                If i < 9 Then
+                If i < 9 And i + 9 <= Zahllöcher Then
                     Score(i + 9).Focus()
                 End If
                 '..........................................
             Case System.Windows.Forms.Keys.Down
                 Taste = False
                 'nab
-                If i < 17 Then
+                If i < Zahllöcher Then
                     Score(i + 1).Focus()
                 Else
                     Command1.Focus()

@@ -150,8 +150,7 @@ Partial Friend Class FScore
             Label21.Visible = False
             Label28.Visible = False
             Label29.Visible = False
-            ' Assumes 18 holes, indexed 0 to 17.
-            For Counter = 0 To 17
+            For Counter = 0 To Zahllöcher
                 netto(Counter).Visible = False
                 PB(Counter).Visible = False
                 PN(Counter).Visible = False

@@ -265,7 +265,7 @@ Partial Class FSucheingabe
 		FScore.label5(8).Text = "Tee " & AbschlagSex(PlZu.AbschlagGeschlecht) & ":"
 		FScore._Label6_0.Text = PlatzNameNeun(1, PlZu.Platzfolge)
 		FScore._Label6_1.Text = PlatzNameNeun(2, PlZu.Platzfolge)
-		For Ind = 0 To 17
+		For Ind = 0 To IIf(Tage._9Lochturnier, 8, 17)
 			FScore.Par(Ind).Text = PlZu.Par(Ind).ToString
 			GPar = GPar + PlZu.Par(Ind)
 			If Ind = 8 Then FScore.Par1.Text = LTrim(GPar)
@@ -282,7 +282,7 @@ Partial Class FSucheingabe
 		FScore.Hcp.Tag = CStr(V)
 		FScore.label5(4).Text = res(445) & " " & SHandi(V, True, False)
 		Handicap(CShort(V), PlZu.Vor, Hand)
-		For Ind = 0 To 17
+		For Ind = 0 To IIf(Tage._9Lochturnier, 8, 17)
 			FScore.Strich(Ind).Text = TStrich(CShort(Hand(Ind) + 1))
 		Next
 

@@ -104,7 +104,7 @@ Public Class ScoreTests
                                  ElseIf F.Visible Then
                                      Dim K As Karte = Karten(Nächste)
                                      If K.Schläge IsNot Nothing Then
-                                         For i As Integer = 0 To 17
+                                         For i As Integer = 0 To K.Schläge.Length - 1
                                              F.Score(i).Focus()
                                              F.Score(i).Text = IIf(K.Schläge(i) = 0, "", K.Schläge(i).ToString)
                                          Next
@@ -224,6 +224,23 @@ Public Class ScoreTests
         Assert.Equal(82S, R.GesBrutto)
         Assert.Equal(1S, R.RangBruttoSpArt)
         Assert.Equal(1, Werte("SELECT NR FROM Jahr WHERE NR = 5001", "NR").Count)
+    End Sub
+
+    ' Ein 9-Loch-Tag: die Karte hat neun Löcher.
+    <Fact>
+    Public Sub Neun_Loch_Karte()
+        LegeTagAn(0, False, 1, False, "Anton", 18.0!)
+        Dim D As DatumTyp
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(1, D, 1)
+        D._9Lochturnier = True
+        FilePut(1, D, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Datum()
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Anton", .Schläge = Anton.Take(9).ToArray()})
+        Dim A = KarteVon("Anton")
+        Assert.Equal(45S, A.GesBrutto)
+        Assert.Equal({4S, 9S, 5S}, {A.Brutto(0), A.Brutto(4), A.Brutto(8)})
     End Sub
 
     ' Netto und Stablefordpunkte je Loch, wie FScore sie beim Verlassen des Lochs zeigt.
