@@ -18,6 +18,7 @@ Public Class MannschaftTests
         Tage.Lochspiel = Lochspiel
         Tage.LochDiff1 = 3 : Tage.LochDiff2 = 4
         Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
         Tage.Klasse = 3
         FilePut(1, Tage, 1)
         FileClose(1)
@@ -219,6 +220,40 @@ Public Class MannschaftTests
         Assert.Equal(New Object() {"Alpha"}, Werte("Select MannName from Mannschaft where FileNr = " & Val(File), "MannName").Select(Function(x) CObj(RTrim(x))).ToArray())
     End Sub
 
+    ' Eine Karte über 18 Löcher Par 4 mit Brutto Schlägen.
+    Private Shared Function Karte(ByVal Spieler As String, ByVal Brutto As Integer) As ScoreTests.Karte
+        Dim Über As Integer = Brutto - 72
+        Return New ScoreTests.Karte With {.Name = Spieler, .Schläge = Enumerable.Range(0, 18).Select(Function(i) 4 + Über \ 18 + If(i < Über Mod 18, 1, 0)).ToArray()}
+    End Function
+
+    ' Drei Flights je Mannschaft, ein Streichergebnis: die zwei besten Karten zählen.
+    <Fact>
+    Public Sub Mannschaftsergebnis_ohne_das_schlechteste_Ergebnis_jeder_Mannschaft()
+        TagMitSpielern(6, 3, 1)
+        NenneMannschaften("Alpha", "Beta")
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Teile("Spieler A", 0) : Teile("Spieler B", 1) : Teile("Spieler C", 2)
+                    NeueMannschaft()
+                    Teile("Spieler D", 0) : Teile("Spieler E", 1) : Teile("Spieler F", 2)
+                    Mann.Command10.PerformClick()
+                End Sub)
+        ScoreTests.Eingabe(Programm.MnuScoreNeu, Karte("Spieler A", 80), Karte("Spieler B", 85), Karte("Spieler C", 90),
+                           Karte("Spieler D", 100), Karte("Spieler E", 78), Karte("Spieler F", 82))
+        Dim M As MannschaftTyp = Nothing
+        Dim Ergebnis As New Dictionary(Of String, Short)
+        FileOpen(1, "Mannschaft." & File, OpenMode.Random, , , Len(M))
+        For i As Integer = 1 To LOF(1) / Len(M)
+            FileGet(1, M, i)
+            Ergebnis(RTrim(M.Mannschaftsname)) = M.GesBrutto
+        Next
+        FileClose(1)
+        ' Alpha: 80 + 85 ohne 90; Beta: 78 + 82 ohne 100
+        Assert.Equal(165S, Ergebnis("Alpha"))
+        Assert.Equal(160S, Ergebnis("Beta"))
+    End Sub
+
     Private Shared ReadOnly Property Loch As FLochMannschaft
         Get
             Return ValteVio.My.MyProject.Forms.FLochMannschaft
@@ -324,8 +359,8 @@ Public Class MannschaftTests
     End Function
 
     <Fact>
-    Public Sub Aufstellung_gedruckt_und_als_HTML_Paarungen_gedruckt()
-        TagMitSpielern(2, 1, 0)
+    Public Sub Aufstellung_und_Paarungen_gedruckt_und_als_HTML()
+        TagMitSpielern(2, 2, 0)
         DemoVers = False : PrinterTrue = True : PrinterName = ""
         NenneMannschaften("Alpha")
         Dim Html As String = ""
@@ -334,6 +369,7 @@ Public Class MannschaftTests
                 Sub()
                     If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
                     Teile("Spieler A", 0)
+                    Teile("Spieler B", 1)
                     Assert.True(Mann.Command9.Enabled)
                     AntworteAusgabe(False)
                     Mann.Command9.PerformClick()
@@ -343,8 +379,10 @@ Public Class MannschaftTests
                     Mann.Command10.PerformClick()
                 End Sub)
         Assert.Contains("Spieler A", Html)
-        ' Die Seite kommt an (Titel, Mannschaft); die Zeilen der Spieler stehen noch übereinander (siehe Bericht)
-        Assert.Contains("Alpha", NeuesPdf(Beginn, "Mannschaftsaufstellung"))
+        Dim Seite As String = NeuesPdf(Beginn, "Mannschaftsaufstellung")
+        Assert.Contains("Alpha", Seite)
+        Assert.Contains("Spieler A", Seite)
+        Assert.Contains("Spieler B", Seite)
 
         TagMitSpielern(2, 0, 0, True)
         Beginn = Now.AddSeconds(-1)
@@ -355,8 +393,14 @@ Public Class MannschaftTests
                     Assert.True(Loch.Command9.Enabled)
                     AntworteAusgabe(False)
                     Loch.Command9.PerformClick()
+                    Gezeigt = ""
+                    AntworteAusgabe(True)
+                    Loch.Command9.PerformClick()
+                    Html = Gezeigt
                     Loch.Command10.PerformClick()
                 End Sub)
+        Assert.Contains("Spieler A", Html)
+        Assert.Contains("Spieler B", Html)
         Dim Pdf As String = NeuesPdf(Beginn, "Paarungen")
         Assert.Contains("Einzel", Pdf)
         Assert.Contains("11.0", Pdf)
