@@ -39,17 +39,17 @@ Partial Class FLabel
 		Select Case Ausrichtung
 			Case "L"
 				For I = 1 To T
-					ev.Graphics.DrawString(HKZZeichen(I), DrawfontF, Drawbrush, New PointF(PX(I) + L_Sc, Y))
+					DruckText(ev.Graphics, HKZZeichen(I), DrawfontF, Drawbrush, New PointF(PX(I) + L_Sc, Y))
 				Next 
 			Case "M"
 				For I = 1 To T
-					L_Size = ev.Graphics.MeasureString(HKZZeichen(I), DrawfontF)
-					ev.Graphics.DrawString(HKZZeichen(I), DrawfontF, Drawbrush, New PointF(PX(I) + L_Sc - L_Size.Width / 2, Y))
+					L_Size = DruckMass(ev.Graphics, HKZZeichen(I), DrawfontF)
+					DruckText(ev.Graphics, HKZZeichen(I), DrawfontF, Drawbrush, New PointF(PX(I) + L_Sc - L_Size.Width / 2, Y))
 				Next 
 			Case "R"
 				For I = 1 To T
-					L_Size = ev.Graphics.MeasureString(HKZZeichen(I), DrawfontF)
-					ev.Graphics.DrawString(HKZZeichen(I), DrawfontF, Drawbrush, New PointF(PX(I) + L_Sc - L_Size.Width, Y))
+					L_Size = DruckMass(ev.Graphics, HKZZeichen(I), DrawfontF)
+					DruckText(ev.Graphics, HKZZeichen(I), DrawfontF, Drawbrush, New PointF(PX(I) + L_Sc - L_Size.Width, Y))
 				Next 
 		End Select
 
@@ -235,6 +235,8 @@ Partial Class FLabel
             If Tage.Lochspiel = True Then
                 Label_SingleLoch()
                 Tabstrip1.TabPages.Remove(TabPage1)
+                ' Die Scorekartenseite ist nun die erste: gezeigt und mit dem Gitter eingerichtet (Mono zeigt sie nach dem Entfernen nicht)
+                TabPage2.Show() : Tabstrip1_SelectedIndexChanged(Tabstrip1, EventArgs.Empty)
                 MannschaftsNr = 6
             Else
                 Label_Single()

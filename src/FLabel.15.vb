@@ -152,6 +152,8 @@ Partial Friend Class FLabel
 			Else
 				druck.PrinterSettings.PrinterName = PrinterName
 			End If
+			' Die Ausrichtung der Seite gilt für den ganzen Druck (Mono legt sie beim Druckbeginn fest)
+			druck.DefaultPageSettings.Landscape = RB_A4.Checked
 			If PrinterTrue = True Then
 				druck.Print()
 			Else

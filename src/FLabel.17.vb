@@ -332,7 +332,7 @@ ende:
         ' Drops one character from the end of the course name per pass until name plus "·Tee "
         ' plus colour fits MaxLänge.
         Do
-            TextSize = ev.Graphics.MeasureString(PlatzName & CheckStr, TextFont)
+            TextSize = DruckMass(ev.Graphics, PlatzName & CheckStr, TextFont)
             If TextSize.Width > MaxLänge Then
                 PlatzName = Strings.Left(PlatzName, Len(PlatzName) - 1)
             Else
@@ -365,7 +365,7 @@ ende:
             For LiPos = 2 To 6
                 TextFont = Norma
                 If LiPos = 3 Or LiPos = 4 And Turni = True Then TextFont = Fett
-                TextSize = ev.Graphics.MeasureString(Zeile(LiPos), TextFont)
+                TextSize = DruckMass(ev.Graphics, Zeile(LiPos), TextFont)
                 If TextSize.Width > MaxLänge Then
                     MaxLänge = TextSize.Width
                     TextMax = Zeile(LiPos)

@@ -279,7 +279,7 @@ Partial Friend Class FLabel
 			LogoDatei(3, imageFiler)
 			myImage = Image.FromFile(imageFiler)
 			'Grafikgröße zur Rechtecksgröße skaliert
-			szf = ev.Graphics.MeasureString("B", schr_I)
+			szf = DruckMass(ev.Graphics, "B", schr_I)
 			y = szf.Height + AbY
 			' The logo height is the 14 pt text height plus 5.5, and its width keeps the
 			' image's aspect ratio.
@@ -314,7 +314,7 @@ Partial Friend Class FLabel
 			LogoDatei(3, imageFiler)
 			myImage = Image.FromFile(imageFiler)
 			'Grafikgröße zur Rechtecksgröße skaliert
-			szf = ev.Graphics.MeasureString("B", schr_I)
+			szf = DruckMass(ev.Graphics, "B", schr_I)
 			y = szf.Height + AbY
 			g = myImage.Size.Width * y / myImage.Size.Height
 			Rechteck = New System.Drawing.RectangleF(L_sc, o_sc - 21, g, y)

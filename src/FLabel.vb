@@ -34,24 +34,24 @@ Partial Friend Class FLabel
 		End If
 		Select Case iLetter
 			Case 1
-				TextWidth = ev.Graphics.MeasureString(Txt, PrintFont)
+				TextWidth = DruckMass(ev.Graphics, Txt, PrintFont)
 			Case 2
-				TextWidth = ev.Graphics.MeasureString(Txt, Printfont2)
+				TextWidth = DruckMass(ev.Graphics, Txt, Printfont2)
 		End Select
 		Select Case Ausrichtung
 			Case "Links"
 				Select Case iLetter
 					Case 1
-						ev.Graphics.DrawString(Txt, PrintFont, Brushes.Black, New PointF(X, Y))
+						DruckText(ev.Graphics, Txt, PrintFont, Brushes.Black, New PointF(X, Y))
 					Case 2
-						ev.Graphics.DrawString(Txt, Printfont2, Brushes.Black, New PointF(X, Y))
+						DruckText(ev.Graphics, Txt, Printfont2, Brushes.Black, New PointF(X, Y))
 				End Select
 			Case "Rechts"
 				Select Case iLetter
 					Case 1
-						ev.Graphics.DrawString(Txt, PrintFont, Brushes.Black, New PointF(X - TextWidth.Width, Y))
+						DruckText(ev.Graphics, Txt, PrintFont, Brushes.Black, New PointF(X - TextWidth.Width, Y))
 					Case 2
-						ev.Graphics.DrawString(Txt, Printfont2, Brushes.Black, New PointF(X - TextWidth.Width, Y))
+						DruckText(ev.Graphics, Txt, Printfont2, Brushes.Black, New PointF(X - TextWidth.Width, Y))
 				End Select
 		End Select
 		
@@ -355,17 +355,17 @@ Partial Friend Class FLabel
 			' MeasureString returns width 0 for an empty string, so this loop ends by the time
 			' Text(1) is empty.
 			Do 
-				TextWidth = ev.Graphics.MeasureString(Text(1), PrintFont3)
+				TextWidth = DruckMass(ev.Graphics, Text(1), PrintFont3)
 				If TextWidth.Width <= MaxTextLänge Then Exit Do
 				Text(1) = Microsoft.VisualBasic.Left(Text(1), Len(Text(1)) - 1)
 			Loop 
 			Text(1) = RTrim(Text(1))
-			TextWidth = ev.Graphics.MeasureString((Text(1) & sLang), PrintFont3)
+			TextWidth = DruckMass(ev.Graphics, (Text(1) & sLang), PrintFont3)
 			X = MaxTextLänge - TextWidth.Width
 			
 			If X > 0 Then
 				Do 
-					TextWidth = ev.Graphics.MeasureString(Text(0), PrintFont3)
+					TextWidth = DruckMass(ev.Graphics, Text(0), PrintFont3)
 					If TextWidth.Width <= X Then Exit Do
 					Text(0) = Microsoft.VisualBasic.Left(Text(0), Len(Text(0)) - 1)
 				Loop 
@@ -388,7 +388,7 @@ Partial Friend Class FLabel
 		' Only Platzname is shortened. VorText and Rest together must fit within MaxTextLänge;
 		' otherwise Platzname runs out, and Left gets a negative length and throws.
 		Do 
-			TextWidth = ev.Graphics.MeasureString(VorText & Platzname & Rest, PrintFont)
+			TextWidth = DruckMass(ev.Graphics, VorText & Platzname & Rest, PrintFont)
 			If TextWidth.Width <= MaxTextLänge Then Exit Do
 			Platzname = Microsoft.VisualBasic.Left(Platzname, Len(Platzname) - 1)
 		Loop 
@@ -401,7 +401,7 @@ Partial Friend Class FLabel
 		
 		On Error GoTo 10
 ' Any error while measuring or cutting makes the result an empty string.
-Tst: TextWidth = ev.Graphics.MeasureString(Txt, PrintFont)
+Tst: TextWidth = DruckMass(ev.Graphics, Txt, PrintFont)
 		If TextWidth.Width <= MaxTextLänge Then
 			MaxTxt = Txt
 			Exit Function
@@ -429,9 +429,9 @@ Tst: TextWidth = ev.Graphics.MeasureString(Txt, PrintFont)
 Tst: 
 			Select Case iLetter
 				Case 1
-					TextWidth = ev.Graphics.MeasureString(Txt, PrintFont)
+					TextWidth = DruckMass(ev.Graphics, Txt, PrintFont)
 				Case 2
-					TextWidth = ev.Graphics.MeasureString(Txt, Printfont2)
+					TextWidth = DruckMass(ev.Graphics, Txt, Printfont2)
 			End Select
 
 			If TextWidth.Width <= Laenge Then
@@ -455,7 +455,7 @@ Tst:
 		Trennzeichen = ","
 		' Room for the "·SpVg " suffix is reserved up front. The names are cut one character at a
 		' time, and the suffix is always appended whole.
-		THcpW = ev.Graphics.MeasureString("·SpVg " & THcp, PrintFont)
+		THcpW = DruckMass(ev.Graphics, "·SpVg " & THcp, PrintFont)
 		For I = 0 To Teilnehmer - 1
 			If (Microsoft.VisualBasic.Left(Namen(I), 1) <> "") And (Microsoft.VisualBasic.Left(Namen(I), 1) <> "-") Then
 				' With up to two players the full name is shown; with more, only surnames are
@@ -474,7 +474,7 @@ Tst:
 Tst: 
 		If OhneBegrenzung = True Then
 		Else
-			TextWidth = ev.Graphics.MeasureString(Txt, PrintFont)
+			TextWidth = DruckMass(ev.Graphics, Txt, PrintFont)
 			
 			' If the suffix alone is wider than MaxTextLänge, the cutting runs past empty, Left
 			' raises, and the handler returns "".
@@ -581,7 +581,7 @@ Tst:
 			Else
 				Fon = PrintFont
 			End If
-			TextWidth = ev.Graphics.MeasureString(TextMax, Fon)
+			TextWidth = DruckMass(ev.Graphics, TextMax, Fon)
 			' If no size fits, SchriftHöhe ends at 2.0 while Abstand and MaxTxtLängeAktuell keep
 			' their previous values.
 			If (((ZeilenHoehe - 6) / TextWidth.Height) >= ZeilenZahl) Then

@@ -293,11 +293,11 @@ Partial Module MODULE1
 
 
     ' Unter Mono bleibt PageSettings.PrintableArea leer (0 × 0): dann ist es das ganze Blatt im gewählten
-    ' Format und in der gewählten Lage, in 1/100 Zoll wie dort. Aufruf in QueryPageSettings nach der Papierwahl.
+    ' Format, in 1/100 Zoll, hochkant gemessen (quer ist Height die lange Seite, wie FLabels Querseiten sie lesen). Aufruf in QueryPageSettings nach der Papierwahl.
     Public Sub Druckbereich(ByVal Seite As System.Drawing.Printing.PageSettings)
         If Not Seite.PrintableArea.IsEmpty Then Exit Sub
         Dim B As System.Drawing.Printing.PaperSize = Seite.PaperSize
-        Dim Bereich As New System.Drawing.RectangleF(0, 0, IIf(Seite.Landscape, B.Height, B.Width), IIf(Seite.Landscape, B.Width, B.Height))
+        Dim Bereich As New System.Drawing.RectangleF(0, 0, B.Width, B.Height)
         GetType(System.Drawing.Printing.PageSettings).GetField("printableArea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Seite, Bereich)
     End Sub
 
