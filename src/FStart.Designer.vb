@@ -26,6 +26,7 @@
         Me.MnuStartliste = New System.Windows.Forms.ToolStripMenuItem
         Me.MnuStartlisteLoch = New System.Windows.Forms.ToolStripMenuItem
         Me.MnuLabel = New System.Windows.Forms.ToolStripMenuItem
+        Me.MnuErfassung = New System.Windows.Forms.ToolStripMenuItem
         Me.MnuErgebnis = New System.Windows.Forms.ToolStripMenuItem
         Me.MnuScoreNeu = New System.Windows.Forms.ToolStripMenuItem
         Me.MnuScoreKorr = New System.Windows.Forms.ToolStripMenuItem
@@ -147,7 +148,7 @@
         '
         'MnuStart
         '
-        Me.MnuStart.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuStartliste, Me.MnuStartlisteLoch, Me.MnuLabel})
+        Me.MnuStart.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MnuStartliste, Me.MnuStartlisteLoch, Me.MnuLabel, Me.MnuErfassung})
         Me.MnuStart.Name = "MnuStart"
         Me.MnuStart.Text = "&Startliste"
         '
@@ -165,6 +166,8 @@
         '
         Me.MnuLabel.Name = "MnuLabel"
         Me.MnuLabel.Text = "Labels && S&corekarten ..."
+        Me.MnuErfassung.Name = "MnuErfassung"
+        Me.MnuErfassung.Text = "&Erfassungsbögen ..."
         '
         'MnuErgebnis
         '
@@ -320,6 +323,7 @@
     Friend WithEvents MnuStartliste As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuStartlisteLoch As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuLabel As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MnuErfassung As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuErgebnis As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuScoreNeu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MnuScoreKorr As System.Windows.Forms.ToolStripMenuItem

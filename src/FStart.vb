@@ -331,6 +331,7 @@ Friend Class FStart
         MnuStartliste.Enabled = Tag
         MnuStartlisteLoch.Enabled = Tag
         MnuLabel.Enabled = Tag
+        MnuErfassung.Enabled = Tag
         MnuScoreNeu.Enabled = Tag
         MnuScoreKorr.Enabled = Tag
         MnuScoreLösch.Enabled = Tag
@@ -554,6 +555,12 @@ Friend Class FStart
         Me.TopMost = False
         FLabel.ShowDialog()
         My.Forms.FLabel = Nothing
+    End Sub
+
+    ' FLabel mit Tag "E" zeigt nur die Erfassungsbögen (ohne Startliste)
+    Private Sub MnuErfassung_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuErfassung.Click
+        FLabel.Tag = "E"
+        ZeigeLabel()
     End Sub
 #End Region
 

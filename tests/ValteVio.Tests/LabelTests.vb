@@ -48,6 +48,21 @@ Public Class LabelTests
             AktualisiereNamelist(S, TNr, i + 1, True)
         Next
 
+        ' Lochspiel: die Paarungen Adler–Berger und Conrad–Dietrich (Lochmannschaft.dat, wie
+        ' FLochMannschaft.speicherTeams sie schreibt), jede ein Flight mit ihrer Startnummer
+        If Lochspiel Then
+            Dim GL As LochMannschaftTyp
+            FileOpen(1, "Lochmannschaft.dat", OpenMode.Random, , , Len(GL))
+            For i = 1 To 4
+                GL.File = Val(File) : GL.TurnierNr = TNr : GL.LaufNr = i
+                GL.StartNr = (i + 1) \ 2 : GL.Startreihe = GL.StartNr - 1 : GL.MannNr = i : GL.MannNR1 = i
+                GL.MannschaftAB = If(i Mod 2 = 1, "A", "B") : GL.Mannschaftsname = If(i Mod 2 = 1, "Heim", "Gast")
+                GL.Mannschaftsname1 = Spieler(i - 1) : GL.StV = 9 + i : GL.SpV = 9 + i : GL.TSpV = "" : GL.Ergebnis1 = ""
+                FilePut(1, GL, i)
+            Next
+            FileClose(1)
+        End If
+
         StartlisteTeilnehmer = 0
         Dim F As FlightTyp
         FileOpen(1, "Startlst.dat", OpenMode.Random, , , Len(F))
@@ -58,7 +73,7 @@ Public Class LabelTests
             F.Startzeit = FStartlisteLoch.speicherStartzeit(If(fl = 1, "09:00", "09:10"))
             For i = 0 To 1
                 F.SpNr(i + 1) = (fl - 1) * 2 + i + 1
-                F.StartNr(i + 1) = (fl - 1) * 2 + i + 1
+                F.StartNr(i + 1) = If(Lochspiel, fl, (fl - 1) * 2 + i + 1)
                 F.Startreihe(i + 1) = (fl - 1) * 2 + i
             Next
             F.Zahl = 2 : F.Geschlecht = StartlisteTeilnehmer
@@ -72,7 +87,7 @@ Public Class LabelTests
 
     ' Öffnet FLabel über FStarts Menü und führt Aktion darin aus; Dialoge (Druckdialog, Meldungen,
     ' FTurnier) beantwortet ein Timer: OK/Ja, FTurnier mit Name.
-    Private Sub InFLabel(ByVal Aktion As Action, Optional ByVal Name As String = "")
+    Private Sub InFLabel(ByVal Aktion As Action, Optional ByVal Name As String = "", Optional ByVal Menü As ToolStripMenuItem = Nothing)
         Dim Fehler As Exception = Nothing
         Dim Begonnen As Boolean
         ' Zwei Timer: ein Timer tickt nicht, solange sein eigener Tick läuft (Mono)
@@ -102,7 +117,7 @@ Public Class LabelTests
             End Sub
         Knecht.Start()
         Starter.Start()
-        Programm.MnuLabel.PerformClick()
+        Call If(Menü, Programm.MnuLabel).PerformClick()
         Knecht.Stop()
         Starter.Stop()
         If Fehler IsNot Nothing Then Throw New Exception("in FLabel", Fehler)
@@ -183,7 +198,7 @@ Public Class LabelTests
                      KlickeLabel(2, 2)
                      Fl.Command5.PerformClick()
                  End Sub)
-        Dim Text As String = NeuesPdf(Beginn, "Adler, Anna")
+        Dim Text As String = NeuesPdf(Beginn, "Zähler Berger, Bernd")
         For Each N In Spieler.Concat({"Waldplatz"})
             Assert.Contains(N, Text)
         Next
@@ -199,7 +214,7 @@ Public Class LabelTests
                      KlickeZeile(2)
                      Fl.Command9.PerformClick()
                  End Sub)
-        Dim Text As String = NeuesPdf(Beginn, "Conrad, Clara")
+        Dim Text As String = NeuesPdf(Beginn, "Zähler Dietrich, Dora")
         Assert.Contains("Conrad, Clara", Text)
         Assert.DoesNotContain("Berger, Bernd", Text)
     End Sub
@@ -271,5 +286,46 @@ Public Class LabelTests
         Assert.True(Druckbar)
         Assert.Equal({"Dietrich, Dora"}, Nach2.ToArray())
         Assert.Empty(Nach3)
+    End Sub
+
+    <Fact>
+    Public Sub Scorekarten_Zählspiel_werden_gedruckt()
+        MacheTag(False)
+        DemoVers = False : PrinterTrue = True
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        InFLabel(Sub()
+                     Fl.Tabstrip1.SelectedTab = Fl.TabPage2
+                     Fl.Command6.PerformClick()
+                 End Sub)
+        Dim Text As String = NeuesPdf(Beginn, "Anna Adler ·")
+        For Each N In {"Anna Adler", "Bernd Berger", "Clara Conrad", "Dora Dietrich", "Waldplatz"}
+            Assert.Contains(N, Text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Scorekarten_Lochspiel_werden_gedruckt()
+        MacheTag(True)
+        DemoVers = False : PrinterTrue = True
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        InFLabel(Sub() Fl.Command6.PerformClick())
+        Dim Text As String = NeuesPdf(Beginn, "Anna Adler (")
+        For Each N In {"Anna Adler", "Bernd Berger", "Clara Conrad", "Dora Dietrich", "Waldplatz"}
+            Assert.Contains(N, Text)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Erfassungsbögen_werden_gedruckt()
+        MacheTag(False)
+        DemoVers = False : PrinterTrue = True
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        InFLabel(Sub()
+                     Fl.ZahlBögen.Value = 3
+                     Fl.Button5.PerformClick()
+                 End Sub, Menü:=Programm.MnuErfassung)
+        ' drei Bögen, zwei je A4-Seite: Seite 1 mit zweien, Seite 2 mit einem
+        Dim Seiten() As String = NeuesPdf(Beginn, "Musterclub Lindenau").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
+        Assert.Equal({2, 1}, Seiten.Select(Function(S) (S.Length - S.Replace("Musterclub Lindenau", "").Length) \ "Musterclub Lindenau".Length).ToArray())
     End Sub
 End Class
