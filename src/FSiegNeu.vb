@@ -241,25 +241,33 @@ Partial Class FSiegNeu
 	Private Sub PD_Sieger_PrintPage(ByVal sender As Object, ByVal ev As PrintPageEventArgs) Handles PD_Sieger.PrintPage
 		Dim Schrift As New Font("Arial", 9)
 		Dim Fett As New Font("Arial", 9, FontStyle.Bold)
-		Dim Yp As Single = ev.MarginBounds.Top
+		' The page in points (Mono places text in points whatever the unit): the margins, given in
+		' hundredths of an inch, turned into points.
+		ev.Graphics.PageUnit = GraphicsUnit.Point
+		Dim Rand As New RectangleF(ev.MarginBounds.Left * 0.72!, ev.MarginBounds.Top * 0.72!, ev.MarginBounds.Width * 0.72!, ev.MarginBounds.Height * 0.72!)
+		Dim Yp As Single = Rand.Top
 		Dim Xp, Faktor As Single
 		Dim Gesamt As Integer
 		Dim Reihe As DataGridViewRow
 		Dim F As Font
 		Dim Text As String
+		' Under Mono a text in a rectangle is clipped in device units and vanishes on paper: no clip,
+		' whole lines only, so a cell keeps to its row.
+		Dim Format As New StringFormat(StringFormatFlags.NoClip Or StringFormatFlags.LineLimit)
 
 		For Each Spalte As DataGridViewColumn In Grid1.Columns
 			Gesamt += Spalte.Width
 		Next
-		Faktor = IIf(Gesamt > ev.MarginBounds.Width, ev.MarginBounds.Width / Gesamt, 1)
+		Faktor = IIf(Gesamt > Rand.Width, Rand.Width / Gesamt, 1)
 
 		If DruckZeile = 0 Then
-			ev.Graphics.DrawString(Label1.Text, New Font("Arial", 12, FontStyle.Bold), Brushes.Black, ev.MarginBounds.Left, Yp)
-			Yp += ev.Graphics.MeasureString(Label1.Text, New Font("Arial", 12, FontStyle.Bold)).Height + 10
+			Dim Kopf As SizeF = ev.Graphics.MeasureString(Label1.Text, New Font("Arial", 12, FontStyle.Bold), Rand.Width)
+			ev.Graphics.DrawString(Label1.Text, New Font("Arial", 12, FontStyle.Bold), Brushes.Black, New RectangleF(Rand.Left, Yp, Rand.Width, Kopf.Height), Format)
+			Yp += Kopf.Height + 10
 		End If
-		Xp = ev.MarginBounds.Left
+		Xp = Rand.Left
 		For Each Spalte As DataGridViewColumn In Grid1.Columns
-			ev.Graphics.DrawString(Spalte.HeaderText, Fett, Brushes.Black, New RectangleF(Xp, Yp, Spalte.Width * Faktor, Fett.Height))
+			ev.Graphics.DrawString(Spalte.HeaderText, Fett, Brushes.Black, New RectangleF(Xp, Yp, Spalte.Width * Faktor, Fett.Height), Format)
 			Xp += Spalte.Width * Faktor
 		Next
 		Yp += Fett.Height + 4
@@ -267,17 +275,17 @@ Partial Class FSiegNeu
 		Do While DruckZeile < Grid1.Rows.Count
 			Reihe = Grid1.Rows(DruckZeile)
 			F = IIf(Reihe.DefaultCellStyle.Font Is Nothing, Schrift, Fett)
-			If Yp + F.Height > ev.MarginBounds.Bottom Then
+			If Yp + F.Height > Rand.Bottom Then
 				ev.HasMorePages = True
 				Exit Sub
 			End If
-			Xp = ev.MarginBounds.Left
+			Xp = Rand.Left
 			If Reihe.Cells.Count > 1 AndAlso (Reihe.Cells(1).Value Is Nothing) Then
 				ev.Graphics.DrawString(CStr(Reihe.Cells(0).Value & ""), F, Brushes.Black, Xp, Yp)
 			Else
 				For Each Zelle As DataGridViewCell In Reihe.Cells
 					Text = CStr(Zelle.Value & "")
-					ev.Graphics.DrawString(Text, F, Brushes.Black, New RectangleF(Xp, Yp, Grid1.Columns(Zelle.ColumnIndex).Width * Faktor, F.Height))
+					ev.Graphics.DrawString(Text, F, Brushes.Black, New RectangleF(Xp, Yp, Grid1.Columns(Zelle.ColumnIndex).Width * Faktor, F.Height), Format)
 					Xp += Grid1.Columns(Zelle.ColumnIndex).Width * Faktor
 				Next
 			End If

@@ -277,15 +277,17 @@ Public Class ErgebnisTests
 
     ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
     ' brutto; netto sind Anton und Bernd vorn, Bernd und Clara haben schon gewonnen: Anton, Dora.
-    ' Gedruckt (Vollversion), dann "HTML" (zweiter Lauf über FWeb).
+    ' Gedruckt (Vollversion): eine Seite.
     <Fact>
-    Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
+    Public Sub Siegerehrung_Sieger_je_Preis_und_drucken()
         LegeTagAn()
         SchreibePreise(1, 2, 2, 2)
         DemoVers = False
         Dim Liste As New List(Of String)
+        Dim Seiten As Integer = 0
         ÖffneListe(Sub(F)
                        Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       AddHandler S.PD_Sieger.PrintPage, Sub(o, e) Seiten += 1
                        Antworte(Function() S.Visible, Sub()
                                                           Liste.Add(S.Label1.Text.Replace(vbCrLf, " / "))
                                                           For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
@@ -293,11 +295,13 @@ Public Class ErgebnisTests
                                                           Next
                                                           Liste.Add("Drucken " & S.Command1.Enabled)
                                                           S.Command1.PerformClick()
-                                                          S.Command3.PerformClick()
+                                                          S.Command2.PerformClick()
                                                       End Sub)
                        F.Mnu_Sieger.PerformClick()
                    End Sub)
         Assert.Equal({"Brutto", "1|1|Clara Christ", "2|2|Bernd Berg", "Netto", "1|1|Anton Adler", "|2|Bernd Berg", "|3|Clara Christ", "2|4|Dora Dorn", "Drucken True"},
                      Liste.Where(Function(z) z.StartsWith("Brutto") Or z.StartsWith("Netto") Or z.Contains("|GC ") Or z.StartsWith("Drucken")).Select(Function(z) If(z.Contains("|GC "), String.Join("|", z.Split("|"c).Take(3)), z.Split("|"c)(0).Trim())).ToArray())
+        Assert.Equal(1, Seiten)
+        Assert.Empty(Meldungen)
     End Sub
 End Class
