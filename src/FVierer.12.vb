@@ -632,6 +632,8 @@ Gefunden:
                         If Art = 0 Then
                             FSiegNeu.SiegerHTML_Total(NurDruck, Gitter, 8, KlassenKomma)
                         Else
+                            ' FWeb takes the day's header lines from Ü.txt, as the list's own output writes it.
+                            Schreibe_Txt(AnalysiereWertung(LabelS(5).Text))
                             FWeb.SiegerHTML_Total(NurDruck, Gitter, 8, KlassenKomma)
                         End If
                     End If

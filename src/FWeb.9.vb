@@ -550,7 +550,7 @@ Partial Friend Class FWeb
                                 .Font.Size = 16
                                 .Bold = 0
                                 .Underline = False
-                                .InsertBefore(RTrim(SiegerHTM.Brutto) & " " & RTrim(SiegerHTM.WertungZeile_0))
+                                .InsertBefore(RTrim(SiegerHTM.Brutto) & " " & RTrim(Replace(SiegerHTM.WertungZeile_0, vbNullChar, "")))
                             End With
 
                             ParursRangeKurz1 = .Range.Paragraphs.Item(2).Range
