@@ -14,7 +14,7 @@ Partial Friend Class Dateienmanager
 
         Const RelDateiName As String = "Datum."
         Dim Turnierliste As DatumTyp, DatumGrunddaten As DatumTyp
-        Dim rdat As Long
+        Dim rdat As Integer
         Dim AnzStelle As Short, i As Short, StelleMax As Short, SatzNr As Short
         Dim dateinummer As Short
 

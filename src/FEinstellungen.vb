@@ -27,7 +27,7 @@ Partial Public Class FEinstellungen
     ''' All captions come from res by key. One key serves the same caption in each of the six class
     ''' groups.
     ''' </summary>
-    Private Sub FEinstellungen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub FEinstellungen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The second tab is the one shown first when the dialog opens.
         Me.TabControl1.SelectedTab = Me.TabPage2
         CenterF(Me, False)
@@ -227,6 +227,17 @@ Partial Public Class FEinstellungen
     Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
         Me.Tag = ""
         Me.Hide()
+    End Sub
+
+    Private Sub Command3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command3.Click
+        WinHelp(Me, HelpContextID)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the standard values (the default row); Command1 saves them.
+    ''' </summary>
+    Private Sub Command6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command6.Click
+        Call holeDaten(20)
     End Sub
 
 End Class

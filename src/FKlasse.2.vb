@@ -141,7 +141,7 @@ System.Object, ByVal eventArgs As System.EventArgs) Handles Check1.CheckedChange
 	End Sub
 	
 	Private Sub Timer1_Tick(ByVal eventSender As _
-System.Object, ByVal eventArgs As System.EventArgs)
+System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		
 		' Stopping first makes the reset run once per timer start.
 		Timer1.Stop()

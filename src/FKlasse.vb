@@ -4,7 +4,7 @@ Imports VB = Microsoft.VisualBasic
 Partial Friend Class FKlasse
 	Inherits System.Windows.Forms.Form
     Friend WithEvents Timer1 As System.Windows.Forms.Timer
-    Private ZahlKlassen() As Short
+    Private ZahlKlassen(2) As Short
     Private IO() As Single
     Private IU() As Single
     Private MaxHcp As Short 'Zum Abbruch der Hcp Berechnung, wenn Obergrenze erreicht
@@ -16,12 +16,12 @@ Partial Friend Class FKlasse
     Private Sex() As Short
     Private Turnierspielerzahl As Short
     Private LetztZehner() As Short
-    Private Klass(,,) As Single
-    Private Einser() As System.Windows.Forms.ComboBox
-    Private Zehner() As System.Windows.Forms.ComboBox
-    Private TSpieler() As System.Windows.Forms.TextBox
-    Private Hcp() As System.Windows.Forms.TextBox
-    Private Klasse() As System.Windows.Forms.RadioButton
+    Private Klass(2, 5, 5) As Single
+    Private Einser(5) As System.Windows.Forms.ComboBox
+    Private Zehner(5) As System.Windows.Forms.ComboBox
+    Private TSpieler(5) As System.Windows.Forms.TextBox
+    Private Hcp(5) As System.Windows.Forms.TextBox
+    Private Klasse(5) As System.Windows.Forms.RadioButton
     Private Geschlecht As Short
     Private Frame1(5) As System.Windows.Forms.GroupBox
     Private SpArt(5) As System.Windows.Forms.ComboBox
@@ -95,7 +95,7 @@ Partial Friend Class FKlasse
     End Sub
 
 
-    Private Sub FKlasse_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub FKlasse_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
         ' A close not started by the button is cancelled and sent through Command2, so both ways
         ' of closing follow one path.
         If Not UnloadperCommand Then
@@ -105,8 +105,64 @@ Partial Friend Class FKlasse
 
         FStart.TopMost = True
     End Sub
-    Private Sub FKlasse_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub FKlasse_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = System.Windows.Forms.Keys.F1 Then WinHelp(Me, HelpContextID)
+    End Sub
+
+    ''' <summary>
+    ''' Writes the limits and game types back where FKlasse_Load read them, record 1 of Datum.dat:
+    ''' the individual ranking into KlHandiE_m/_f, KlasseE and SpArtE_*, otherwise KlHandi_m/_f,
+    ''' Klasse and SpArt_*. Group 2 (all players) goes into _m with Klasse 3, groups 0 and 1 into
+    ''' _m and _f with Klasse 1 or 2 for the group shown. Only the upper limits of all classes but
+    ''' the last are stored; NettoKl adds the last one.
+    ''' </summary>
+    Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
+        Dim Datum As DatumTyp
+        Dim nDatei As Integer, k As Short
+        Dim KlM(5) As Single, KlF(5) As Single, Arten(5) As String
+        ZwischenSpeicher()
+        For k = 0 To 5
+            If Geschlecht = 2 Then
+                If k < ZahlKlassen(2) - 1 Then KlM(k) = Klass(2, ZahlKlassen(2) - 1, k)
+            Else
+                If k < ZahlKlassen(0) - 1 Then KlM(k) = Klass(0, ZahlKlassen(0) - 1, k)
+                If k < ZahlKlassen(1) - 1 Then KlF(k) = Klass(1, ZahlKlassen(1) - 1, k)
+            End If
+            ' The boxes list Z, S and P in this order.
+            Arten(k) = Mid("ZSP", SpArt(k).SelectedIndex + 1, 1)
+        Next k
+        nDatei = FreeFile()
+        FileOpen(nDatei, "Datum.dat", OpenMode.Random, OpenAccess.Default, OpenShare.Default, Len(Datum))
+        FileGet(nDatei, Datum, 1)
+        With Datum
+            If Einzelwertung Then
+                .KlHandiE_m = KlM : .KlHandiE_f = KlF : .KlasseE = Geschlecht + 1
+                .SpArtE_0 = Arten(0) : .SpArtE_1 = Arten(1) : .SpArtE_2 = Arten(2)
+                .SpArtE_3 = Arten(3) : .SpArtE_4 = Arten(4) : .SpArtE_5 = Arten(5)
+            Else
+                .KlHandi_m = KlM : .KlHandi_f = KlF : .Klasse = Geschlecht + 1
+                .SpArt_0 = Arten(0) : .SpArt_1 = Arten(1) : .SpArt_2 = Arten(2)
+                .SpArt_3 = Arten(3) : .SpArt_4 = Arten(4) : .SpArt_5 = Arten(5)
+            End If
+        End With
+        FilePut(nDatei, Datum, 1)
+        FileClose(nDatei)
+        Tag = "OK"
+        UnloadperCommand = True
+        Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Closes without saving; Datum.dat keeps its limits.
+    ''' </summary>
+    Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
+        Tag = ""
+        UnloadperCommand = True
+        Hide()
+    End Sub
+
+    Private Sub Command8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command8.Click
+        WinHelp(Me, HelpContextID)
     End Sub
 
 
@@ -186,7 +242,7 @@ Partial Friend Class FKlasse
         For d = 1 To Turnierspielerzahl
             If Berechtigt(Geschlecht, d, Sex(d)) Then
                 f = f + 1
-                If f = SpielerzahlProKlasse(e) Then
+                If f = SpielerzahlProKlasse(e - 1) Then
                     Handiwert(e) = TurnierStamm(d)
                     f = 0
                     e = e + 1

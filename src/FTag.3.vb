@@ -97,7 +97,7 @@ Partial Friend Class FTag
 		Command9.Focus()
 	End Sub
 	
-	Private Sub FTag_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FTag_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		
 		Dim T1 As Integer
 		Dim TMax As Integer

@@ -7,6 +7,14 @@ Partial Friend Class FTag
 	''' Shared by all instances; the decimal and fraction handlers do nothing while it is set.
 	''' </summary>
 	Private Shared IsInitializing As Boolean
+
+	Public Sub New()
+		' InitializeComponent checks OptionBruch, which would run its handler before Load has
+		' filled Text3.
+		IsInitializing = True
+		InitializeComponent()
+		IsInitializing = False
+	End Sub
 	
 	''' <summary>
 	''' Text3 value at Enter, restored if the box is left empty.
@@ -257,7 +265,7 @@ Partial Friend Class FTag
 		Hide()
 	End Sub
 	
-	Private Sub FTag_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+	Private Sub FTag_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 		' F1 opens help at the form's HelpContextID.
 		If e.KeyCode = System.Windows.Forms.Keys.F1 Then WinHelp(Me, HelpContextID)
 	End Sub
@@ -515,7 +523,7 @@ Partial Friend Class FTag
 	''' A close not started by Command2 is cancelled and sent through Command2, so the discard
 	''' question is asked on every path.
 	''' </summary>
-	Private Sub FTag_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+	Private Sub FTag_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 		Dim Cancel As Short = e.Cancel
 		If Not UnloadperCommandTag Then
 			e.Cancel = True
@@ -525,7 +533,7 @@ Partial Friend Class FTag
 		End If
 	End Sub
 	
-	Private Sub OptionBruch_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OptionBruch_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionBruch.CheckedChanged
 		Dim Bsp As Short
 		If IsInitializing Then Exit Sub
 		_Label2_0.Text = "/"
@@ -552,7 +560,7 @@ Partial Friend Class FTag
         End If
     End Sub
 
-	Private Sub OptionDezimal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub OptionDezimal_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptionDezimal.CheckedChanged
 		Dim Bsp As Short
 		Dim Handicap() As Integer
 		If IsInitializing Then Exit Sub
@@ -580,7 +588,7 @@ Partial Friend Class FTag
     Public WithEvents OptionBruch As System.Windows.Forms.RadioButton
     Public WithEvents CheckCSA As System.Windows.Forms.CheckBox
     Public WithEvents Combo2 As System.Windows.Forms.ComboBox
-    Dim Text5() As System.Windows.Forms.TextBox
-    Dim Option3() As System.Windows.Forms.RadioButton
-    Dim Option4() As System.Windows.Forms.RadioButton
+    Dim Text5(1) As System.Windows.Forms.TextBox
+    Dim Option3(2) As System.Windows.Forms.RadioButton
+    Dim Option4(3) As System.Windows.Forms.RadioButton
 End Class

@@ -1,7 +1,7 @@
 Partial Friend Class FTag
     Inherits System.Windows.Forms.Form
 
-    Private Sub CheckLogo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckLogo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckLogo.CheckedChanged
         Dim lp As Long, zef As System.Drawing.Image
         Dim db As Dateienmanager = New Dateienmanager
         Dim logopfad As String
@@ -83,7 +83,7 @@ Partial Friend Class FTag
     End Sub
 
 
-    Private Sub BLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub BLogo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BLogo.Click
         Dim lp As Long, zef As System.Drawing.Image
         Dim logopfad As String
         Dim db As Dateienmanager = New Dateienmanager
@@ -144,7 +144,7 @@ Partial Friend Class FTag
         db = Nothing
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         command.CommandText = "DELETE * FROM Logo WHERE FileNr = " & Val(File) & ""
         command.ExecuteNonQuery()
         ' The CheckedChanged handler acts only on Checked, so unchecking here starts no logo
@@ -155,7 +155,7 @@ Partial Friend Class FTag
         BLogo.Enabled = False
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Dim ok As Boolean, LName As String
         ok = LogoDatei(3, LName)
@@ -173,14 +173,14 @@ Partial Friend Class FTag
         End If
     End Sub
 
-    Private Sub CheckCSA_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckCSA_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckCSA.CheckedChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
         End If
     End Sub
 
-    Private Sub CheckCRAusgleich_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckCRAusgleich_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckCRAusgleich.CheckedChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
@@ -238,21 +238,21 @@ Partial Friend Class FTag
         FileClose(OrdResultFNr)
     End Sub
 
-    Private Sub OptCR_Automatic_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptCR_Automatic_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptCR_Automatic.CheckedChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
         End If
     End Sub
 
-    Private Sub OptBruttounterschied_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptBruttounterschied_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptBruttounterschied.CheckedChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
         End If
     End Sub
 
-    Private Sub OptCRDifferenz_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OptCRDifferenz_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OptCRDifferenz.CheckedChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
@@ -294,7 +294,7 @@ Partial Friend Class FTag
     End Function
 
 
-    Private Sub TextBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.Enter
         With TextBox1
 
             ' Tag keeps the text as it was on entering the box.
@@ -302,7 +302,7 @@ Partial Friend Class FTag
         End With
     End Sub
 
-    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox1_KeyPress(ByVal sender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs) Handles TextBox1.KeyPress
         Dim KeyAscii As Short = CShort(Asc(EventArgs.KeyChar))
         Select Case KeyAscii
             ' Every other key is swallowed, so minus signs and decimal separators cannot be typed
@@ -315,7 +315,7 @@ Partial Friend Class FTag
     End Sub
 
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
@@ -323,13 +323,13 @@ Partial Friend Class FTag
     End Sub
 
 
-    Private Sub TextBox2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox2_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.Enter
         With TextBox2
             .SelectionStart = 0 : .SelectionLength = 1 : .Tag = .Text
         End With
     End Sub
 
-    Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub TextBox2_KeyPress(ByVal sender As System.Object, ByVal EventArgs As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress
         Dim KeyAscii As Short = CShort(Asc(EventArgs.KeyChar))
         Select Case KeyAscii
             Case 8, 48 To 57 ' Rücktaste und Ziffern erlaubt
@@ -339,7 +339,7 @@ Partial Friend Class FTag
         If KeyAscii = 0 Then EventArgs.Handled = True
     End Sub
 
-    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
@@ -347,7 +347,7 @@ Partial Friend Class FTag
     End Sub
 
 
-    Private Sub CB_Lochwettspiell_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CB_Lochwettspiell_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CB_Lochwettspiel.CheckedChanged
         ' Beim Laden einst. Datenändderung löschen
         If Comb = False Then
             DatenChange = True
@@ -370,7 +370,7 @@ Partial Friend Class FTag
         End If
     End Sub
 
-    Private Sub RB_Lwsp_Brutto_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RB_Lwsp_Brutto_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_Lwsp_Brutto.CheckedChanged
         If RB_Lwsp_Brutto.Checked Then
             TextBox1.Enabled = False
             TextBox2.Enabled = False
@@ -380,7 +380,7 @@ Partial Friend Class FTag
         End If
     End Sub
 
-    Private Sub RB_Lwsp_Netto_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RB_Lwsp_Netto_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_Lwsp_Netto.CheckedChanged
         If RB_Lwsp_Netto.Checked Then
             TextBox1.Enabled = True
             TextBox2.Enabled = True
@@ -391,11 +391,11 @@ Partial Friend Class FTag
     End Sub
 
 
-    Private Sub B_Lwsp_Wertung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub B_Lwsp_Wertung_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Lwsp_Wertung.Click
         FLochwertung.ShowDialog()
     End Sub
 
-    Private Sub Combo2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Combo2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo2.SelectedIndexChanged
         Dim DateiNr As Integer, Antwort As Long
         Dim Gr As Font = New Font("MS Sans Serif", 8.25!)
         Dim Fett As Font = New Font("MS Sans Serif", 8.25!, FontStyle.Bold)
@@ -525,7 +525,7 @@ Partial Friend Class FTag
         End If
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim Top As Short = Me.Top
         ' The form is moved 100 pixels below the primary screen while the settings dialog is open,
         ' and put back afterwards.
@@ -544,7 +544,7 @@ Partial Friend Class FTag
         HelpContextID = 1010
     End Sub
 
-    Private Sub RBStechen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RBStechen_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RBStechenOhne.CheckedChanged
         ' A switch between two radio buttons raises the event on both. Testing Checked marks the
         ' change once, for the button that was turned on.
         If sender.Checked = True Then
@@ -555,7 +555,7 @@ Partial Friend Class FTag
         End If
     End Sub
 
-    Private Sub RBStechenSchwer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RBStechenSchwer_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RBStechenSchwer.CheckedChanged
         If sender.Checked = True Then
             ' Beim Laden einst. Datenändderung löschen
             If Comb = False Then
@@ -568,7 +568,7 @@ Partial Friend Class FTag
 
     End Sub
 
-    Private Sub CheckResults_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckResults_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckResults.CheckedChanged
         If Me.CheckResults.CheckState = CheckState.Checked Then
             Me.RBStechenSchwer.Enabled = False
             Me.Option1.Enabled = False

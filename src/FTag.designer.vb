@@ -1405,7 +1405,6 @@
         '
         Me.Command2.BackColor = System.Drawing.SystemColors.Control
         Me.Command2.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Command2.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Command2.ForeColor = System.Drawing.SystemColors.ControlText
         Me.Command2.Location = New System.Drawing.Point(1048, 562)
         Me.Command2.Margin = New System.Windows.Forms.Padding(4)

@@ -6,7 +6,7 @@ Partial Friend Class FTag
 	Dim Datum As DatumTyp
 	Dim Tage As DatumTyp
 	Dim Comb As Boolean
-	Dim Text3() As TextBox
+	Dim Text3(1) As TextBox
 	Const MaxTage As Short = 4 ' rounds of a tournament: Bsp 0 to 2 give 2 to 4
 	Private Alba As Boolean
 	Private Erst As Boolean

@@ -3,7 +3,7 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class FKlasse
 	Inherits System.Windows.Forms.Form
 
-	Private Sub FKlasse_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub FKlasse_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim k As Short
 		'UPGRADE_WARNING: Lower bound of array m was changed from 1 to 0. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="0F1C9BE1-0FFB-42DC-ABDA-34C6B83CBAA0"'
 		Dim m(5) As String
@@ -146,6 +146,7 @@ Partial Friend Class FKlasse
 			With Klasse(k)
 				.Tag = k
 				AddHandler .CheckedChanged, AddressOf Klasse_CheckedChanged
+				AddHandler .MouseDown, AddressOf Klasse_MouseDown
 			End With
 		Next 
 

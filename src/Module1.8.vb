@@ -153,8 +153,9 @@ nächste:
     End Function
 
     ''' <summary>
-    ''' Aktion 0 reports whether logo rows exist, 1 stores Datei, 2 reads it back, 3 returns the
-    ''' Logo flag of TurnierDat. An error returns the flag found so far, which is False for 1 and 2.
+    ''' Aktion L_Exists reports whether logo rows exist, L_Speichern stores Datei, L_Holen reads it
+    ''' back, L_LogoCheck returns the Logo flag of TurnierDat. An error returns the flag found so
+    ''' far, which is False for storing and reading back.
     ''' </summary>
     Public Function LogoDatei(Aktion As Short, Optional ByRef Datei As String = "") As Boolean
         Dim TempLogo As Boolean
@@ -162,7 +163,7 @@ nächste:
 
         On Error GoTo ErrorHandler
         Select Case Aktion
-            Case 3
+            Case L_LogoCheck
                 command.CommandText = "SELECT Logo FROM TurnierDat WHERE FileNr = " & Val(File) & ""
                 dataReader = command.ExecuteReader()
                 While dataReader.Read()
@@ -171,13 +172,13 @@ nächste:
                     End If
                 End While
                 dataReader.Close()
-            Case 1 'Schreiben
+            Case L_Speichern 'Schreiben
                 FileInDB(Datei, Val(File), Erfolg)
                 If Erfolg Then Return True
-            Case 2 'Lesen
+            Case L_Holen 'Lesen
                 FileOutDB(Datei, Val(File), Erfolg)
                 If Erfolg Then Return True
-            Case 0
+            Case L_Exists
                 command.CommandText = "SELECT LaufNr FROM Logo WHERE FileNr = " & Val(File) & ""
                 dataReader = command.ExecuteReader()
                 If dataReader.HasRows Then TempLogo = True
@@ -286,12 +287,11 @@ ErrorHandler:
         Dim bytes As Byte() = My.Computer.FileSystem.ReadAllBytes(File)
         Dim iRestbyte As Short = bytes.Length Mod BinBlockSize
         ' Example: a 400-byte file gives jChunks 2 and iRestbyte 40, stored as LaufNr 1 and 2 with
-        ' Laenge 180 and LaufNr 3 with Laenge 39.
+        ' Laenge 180 and LaufNr 3 with Laenge 40.
         Dim jChunks As Short = bytes.Length \ BinBlockSize
-        ' VB array bounds are inclusive, so bVoll holds 181 bytes while Pos steps by 180;
-        ' FileOutDB writes every chunk minus its last byte, so a row with Laenge 180 gives back
-        ' exactly 180 bytes. Keep both sides in step.
-        Dim bVoll(BinBlockSize) As Byte
+        ' VB array bounds are inclusive, so bVoll holds 180 bytes as Pos steps by 180; FileOutDB
+        ' writes Laenge bytes of each row. Keep both sides in step.
+        Dim bVoll(BinBlockSize - 1) As Byte
         Dim bResBy(iRestbyte - 1) As Byte
         Dim datMan As New Dateienmanager
         Dim Logo, Endung As String
@@ -324,11 +324,11 @@ ErrorHandler:
             command.Parameters.Clear()
             Pos += BinBlockSize
         Next
-        ' A remainder of 0 or 1 byte adds no row.
-        If iRestbyte > 1 Then
+        ' A remainder of 0 bytes adds no row.
+        If iRestbyte > 0 Then
             FileGet(FN, bResBy, Pos, False, False)      ' Read remaining uneven bytes
             LaufNr += 1
-            BinSize = iRestbyte - 1
+            BinSize = iRestbyte
             Logo = Convert.ToBase64String(bResBy)        '   Convert these bytes into a base64 character string
 
             command.CommandText = "INSERT INTO Logo (FileNr, Suffix, Laenge, LaufNr, LogoBild) VALUES (" & FileNr & ", ?, " & BinSize & ", " & LaufNr & ", '" & Logo & "')"
@@ -370,14 +370,14 @@ ErrorHandler:
                 ' Path.GetRandomFileName returns an 8.3 name; cutting the last three characters
                 ' keeps the dot, so "abcdefgh.xyz" with suffix "png" becomes "abcdefgh.png".
                 LogoName = Left$(RandomLogoName, Len(RandomLogoName) - 3)
-                File = TempO & "\" & LogoName & suffix
+                File = Path.Combine(TempO, LogoName & suffix)
                 LogoName = File
                 Call Tod(File)
             End If
             Logo = System.Convert.FromBase64String(sOut) ' convert back to byte array
             ' Ausgabe des Logo-Files
             Dim stream As FileStream = New FileStream(File, FileMode.Append, FileAccess.Write)
-            stream.Write(Logo, 0, Logo.Length - 1)
+            stream.Write(Logo, 0, dataReader.Item("Laenge"))
             stream.Close()
         End While
 

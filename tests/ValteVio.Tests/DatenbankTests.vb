@@ -102,9 +102,9 @@ Public Class DatenbankTests
     <Fact>
     Public Sub JaNein_Spalte_kommt_als_Boolean()
         Sql("INSERT INTO TurnierDat (FileNr, Name) VALUES (1, 'Serie')")
-        Assert.False(LogoDatei(3))
+        Assert.False(LogoDatei(L_LogoCheck))
         Sql("UPDATE TurnierDat set Logo = true WHERE FileNr = 1")
-        Assert.True(LogoDatei(3))
+        Assert.True(LogoDatei(L_LogoCheck))
     End Sub
 
     <Fact>
