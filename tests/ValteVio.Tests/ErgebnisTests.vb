@@ -16,7 +16,9 @@ Public Class ErgebnisTests
         {"Berg, Bernd", 0, "GC Süd", 10.0!, New Short() {4, 4, 4, 4, 4, 5, 5, 5, 5, 5, 5, 5, 5, 4, 4, 5, 5, 4}},
         {"Adler, Anton", 0, "GC Nord", 18.0!, New Short() {4, 4, 4, 4, 9, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5}}}
 
-    Private Sub LegeTagAn()
+    ' Weitere: mehr Spieler wie in Spieler; Tag: ein Datum (yyyyMMdd) statt heute, mit CSA/CBA
+    ' (für das Feld ab zehn Spielern, das CBA vor 2016 braucht)
+    Private Sub LegeTagAn(Optional ByVal Weitere As Object(,) = Nothing, Optional ByVal Tag As String = "")
         Dim D As DatumTyp
         Dim P As PlatzZuordnungsTyp
         Dim i As Short
@@ -29,6 +31,7 @@ Public Class ErgebnisTests
         D.Teilnehmer = 1
         D.Stechen_Renamed = 1
         D.CSA = -1000
+        If Tag <> "" Then D.Datum = Tag : D.CSA = 0
         D.SpArt_0 = "Z" : D.SpArt_1 = "Z" : D.SpArt_2 = "Z" : D.SpArt_3 = "Z" : D.SpArt_4 = "Z" : D.SpArt_5 = "Z"
         D.SpArtE_0 = "Z" : D.SpArtE_1 = "Z" : D.SpArtE_2 = "Z" : D.SpArtE_3 = "Z" : D.SpArtE_4 = "Z" : D.SpArtE_5 = "Z"
         D.Klasse = 3
@@ -61,13 +64,15 @@ Public Class ErgebnisTests
         Call New Dateienmanager().Speicher_PlatzOrd()
         Programm.ÖffneTurnier(CShort(Val(MODULE1.File)), TNr)
 
-        For i = 0 To Spieler.GetUpperBound(0)
-            Dim S As New SpielerTyp With {.Name = Spieler(i, 0), .Geschlecht = Spieler(i, 1), .Club = Spieler(i, 2), .Stamm = Spieler(i, 3), .Alter = 40, .Jahrgang = 1986}
-            Dim Nr As Short = 0
-            AktualisierePoolfile(S, Now, Nr)
-            AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
-            AktualisierePool(S, Now, "")
-            SchreibeKarte(Nr, S, Spieler(i, 4))
+        For Each Feld As Object(,) In {Spieler, If(Weitere, New Object(-1, 4) {})}
+            For i = 0 To Feld.GetUpperBound(0)
+                Dim S As New SpielerTyp With {.Name = Feld(i, 0), .Geschlecht = Feld(i, 1), .Club = Feld(i, 2), .Stamm = Feld(i, 3), .Alter = 40, .Jahrgang = 1986}
+                Dim Nr As Short = 0
+                AktualisierePoolfile(S, Now, Nr)
+                AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
+                AktualisierePool(S, Now, "")
+                SchreibeKarte(Nr, S, Feld(i, 4))
+            Next
         Next
         ' Wie nach dem Verlassen der Scoreeingabe: Rangliste neu, die Runde gespeichert (Jahr)
         Call New Stechen().ErstelleRangdat(MODULE1.File)
@@ -303,5 +308,58 @@ Public Class ErgebnisTests
                      Liste.Where(Function(z) z.StartsWith("Brutto") Or z.StartsWith("Netto") Or z.Contains("|GC ") Or z.StartsWith("Drucken")).Select(Function(z) If(z.Contains("|GC "), String.Join("|", z.Split("|"c).Take(3)), z.Split("|"c)(0).Trim())).ToArray())
         Assert.Equal(1, Seiten)
         Assert.Empty(Meldungen)
+    End Sub
+
+    ' Schläge je Loch: alle gleich
+    Private Shared Function Runde(ByVal Schlag As Short) As Short()
+        Return Enumerable.Repeat(Schlag, 18).ToArray()
+    End Function
+
+    ' CBA (Regel ab 2014 bis 2015, der Tag ist der 15.6.2015) über das Menü von FVierer, angezeigt in FCSA, als HTML
+    ' geschrieben. Von Hand nach CBA_Berechnung2014: gezählt werden Stammvorgaben bis 26,4 (Dora
+    ' nicht); Klasse 1 (bis 4,4, Pufferzone ab 35 Punkten): Clara 34, Kurt 21; Klasse 2 (bis 11,4,
+    ' ab 34): Bernd 36, Ida 26, Jan 26; Klasse 3 (bis 18,4, ab 33): Anton 38; Klasse 4 (bis 26,4,
+    ' ab 32): Emil 38, Fritz, Gerd, Hans je 20. 10 Spieler, 3 in der Pufferzone.
+    ' KF = (2 * 0,43 + 3 * 0,35 + 1 * 0,35 + 4 * 0,41) / 10 = 0,39; M = 3,9; Sigma = Wurzel(10 * 0,39
+    ' * 0,61) = 1,5424. CSA1 = M - 0,53 Sigma - 0,73 M = 0,24 → 0; CSA2 = M - 0,88 Sigma - 0,55 M =
+    ' 0,40 → 0; CSA3 = M - 1,37 Sigma - 0,3 M = 0,62 → 1; CSA4 = M - 1,96 Sigma + 1 = 1,88 → 2;
+    ' CSA5 = M + 3,5 Sigma = 9,30 → 9. Grenzen steigen um mindestens 1: 0, 1, 2, 3, 9. 3 Spieler
+    ' in der Pufferzone: CBA -1.
+    <Fact>
+    Public Sub CBA_auf_bekanntem_Feld_anzeigen_und_HTML()
+        LegeTagAn(New Object(,) {
+            {"Eck, Emil", 0, "GC Süd", 20.0!, Runde(5)},
+            {"Fink, Fritz", 0, "GC Süd", 20.0!, Runde(6)},
+            {"Gans, Gerd", 0, "GC Süd", 20.0!, Runde(6)},
+            {"Hahn, Hans", 0, "GC Süd", 20.0!, Runde(6)},
+            {"Igel, Ida", 1, "GC Nord", 8.0!, Runde(5)},
+            {"Jung, Jan", 0, "GC Nord", 8.0!, Runde(5)},
+            {"Kauz, Kurt", 0, "GC Nord", 3.0!, Runde(5)}}, "20150615")
+        Dim Zeilen As New List(Of String)
+        Dim Html As String = ""
+        ÖffneListe(Sub(F)
+                       Dim C As FCSA = ValteVio.My.MyProject.Forms.FCSA
+                       Dim W As FWeb = ValteVio.My.MyProject.Forms.FWeb
+                       Antworte(Function() C.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In C.Grid1.Rows
+                                                              Zeilen.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Take(8).Select(Function(c2) Convert.ToString(c2.Value))).TrimEnd("|"c))
+                                                          Next
+                                                          ' FWeb zeigt die Datei, solange es offen ist (beim Schließen löscht es TempO\HTML)
+                                                          Antworte(Function() W.Visible, Sub()
+                                                                                             Html = System.IO.File.ReadAllText(TempO.Replace("\", "/") & "/HTML/Pufferzonenanpassung (CBA).htm")
+                                                                                             W.Close()
+                                                                                         End Sub)
+                                                          C.Command1.PerformClick()
+                                                          C.Command2.PerformClick()
+                                                      End Sub)
+                       F.Mnu_CSA.PerformClick()
+                   End Sub)
+        Assert.Contains("Spieler Klasse 1 bis 4||||||10", Zeilen)
+        Assert.Contains("Pufferzone erreicht gesamt||||||3", Zeilen)
+        Assert.Contains("Spieler in der Pufferzone||0 - 0|1 - 1|2 - 2|3 - 3|4 - 8|9 - 10", Zeilen)
+        Assert.Contains("CBA: -1", Zeilen)
+        Assert.Empty(Meldungen)
+        Assert.Contains("CBA: -1", Html)
+        Assert.Contains("4 - 8", Html)
     End Sub
 End Class
