@@ -362,4 +362,81 @@ Public Class ErgebnisTests
         Assert.Contains("CBA: -1", Html)
         Assert.Contains("4 - 8", Html)
     End Sub
+
+    ' Sonderpreise: in FSonder eingetragen (Sieger mit Nummer, wie der Benutzer sie tippt) und
+    ' gespeichert; beim nächsten Öffnen steht der Preis mit dem Namen des Siegers da.
+    <Fact>
+    Public Sub Sonderpreise_speichern_und_anzeigen()
+        LegeTagAn()
+        Dim Nr As Short = CShort(Werte("Select Nr From Poolfile where Name like 'Christ%'", "Nr")(0))
+        Dim Zeilen As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim S As FSonder = ValteVio.My.MyProject.Forms.FSonder
+                       Antworte(Function() S.Visible, Sub()
+                                                          Dim Z As Integer = S.Grid1.Rows.Add()
+                                                          S.Grid1.Rows(Z).Cells(0).Value = "Nearest to the Pin"
+                                                          S.Grid1.Rows(Z).Cells(1).Value = "7"
+                                                          S.Grid1.Rows(Z).Cells(2).Value = DirectCast(S.Grid1.Columns(2), System.Windows.Forms.DataGridViewComboBoxColumn).Items(1)
+                                                          S.Grid1.Rows(Z).Cells(3).Value = CStr(Nr)
+                                                          S.Grid1.Rows(Z).Cells(5).Value = "2,10 m"
+                                                          S.Command1.PerformClick()
+                                                      End Sub)
+                       F.Mnu_Sonder.PerformClick()
+                       Antworte(Function() S.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
+                                                              If Not Z.IsNewRow Then Zeilen.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                          Next
+                                                          S.Close()
+                                                      End Sub)
+                       F.Mnu_Sonder.PerformClick()
+                   End Sub)
+        Assert.Equal({"Nearest to the Pin|7|" & res(144) & "|" & Nr & "|Christ, Clara|2,10 m"}, Zeilen.ToArray())
+        Assert.Empty(Meldungen)
+    End Sub
+
+    ' Skins (Zocker gesetzt, wie FStart es für den Zocker-Eigner tut): die Skintabelle zeigt die
+    ' Zeilen der Tabelle SkinTabelle; die Bilanz des Tages (ErstelleRangdatZ) zeigt die vier
+    ' Spieler nach dem Rang über 18 Löcher, angehakte Zocker bleiben nach OK gespeichert.
+    <Fact>
+    Public Sub Skins_Tabelle_und_Bilanz()
+        LegeTagAn()
+        Zocker = True
+        Dim Tabelle As New List(Of String)
+        Dim Bilanz As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Assert.True(F.ZockerToolStripMenuItem.Visible)
+                       Dim K As FSkin = ValteVio.My.MyProject.Forms.FSkin
+                       Antworte(Function() K.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In K.Grid1.Rows
+                                                              If Not Z.IsNewRow Then Tabelle.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                          Next
+                                                          K.Close()
+                                                      End Sub)
+                       F.SkinstabelleToolStripMenuItem.PerformClick()
+                       Dim B As FZockTurnier = ValteVio.My.MyProject.Forms.FZockTurnier
+                       Antworte(Function() B.Visible, Sub()
+                                                          B.Grid1.Rows(0).Cells(0).Value = True
+                                                          B.Command1.PerformClick()
+                                                      End Sub)
+                       F.SkinsDiesesTurniersToolStripMenuItem.PerformClick()
+                       Antworte(Function() B.Visible, Sub()
+                                                          Bilanz.Add(B.Label1.Text)
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In B.Grid1.Rows
+                                                              Bilanz.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)).Where(Function(t, i) i <> 1)))
+                                                          Next
+                                                          B.Close()
+                                                      End Sub)
+                       F.SkinsDiesesTurniersToolStripMenuItem.PerformClick()
+                   End Sub)
+        Zocker = False
+        Assert.Equal(Werte("Select Anzahl From SkinTabelle order by Anzahl", "Anzahl").Count, Tabelle.Count)
+        Assert.Equal("4|3|1|0|0|0|0|300|300|300|1000", Tabelle(3))
+        ' Netto der ersten und zweiten Neun mit Rang, 18 Löcher mit Rang (Anton vor Bernd über die letzten neun)
+        Assert.Equal({"Zocker: 1 / 4",
+                      "True|Adler, Anton|36|4|36|1|72|1",
+                      "False|Berg, Bernd|31|1|41|2|72|2",
+                      "False|Christ, Clara|33|2|41|3|74|3",
+                      "False|Dorn, Dora|36|3|42|4|78|4"}, Bilanz.ToArray())
+        Assert.Empty(Meldungen)
+    End Sub
 End Class
