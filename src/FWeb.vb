@@ -155,7 +155,9 @@ fin:
 
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
         FStart.TopMost = False
-        Me.Dispose()
+        ' Close, not Dispose: a modal window disposed in its own loop leaves (under Mono) the windows
+        ' its ShowDialog disabled disabled; Closed releases the form.
+        Me.Close()
     End Sub
 
     Private Sub FWeb_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated

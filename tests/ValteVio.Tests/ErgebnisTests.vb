@@ -282,16 +282,18 @@ Public Class ErgebnisTests
 
     ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
     ' brutto; netto sind Anton und Bernd vorn, Bernd und Clara haben schon gewonnen: Anton, Dora.
-    ' Gedruckt (Vollversion): eine Seite.
+    ' Gedruckt (Vollversion): eine Seite; dann als HTML (FWeb): Siegerehrung.htm nennt die Sieger.
     <Fact>
-    Public Sub Siegerehrung_Sieger_je_Preis_und_drucken()
+    Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
         LegeTagAn()
         SchreibePreise(1, 2, 2, 2)
         DemoVers = False
         Dim Liste As New List(Of String)
         Dim Seiten As Integer = 0
+        Dim Html As String = ""
         ÖffneListe(Sub(F)
                        Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       Dim W As FWeb = ValteVio.My.MyProject.Forms.FWeb
                        AddHandler S.PD_Sieger.PrintPage, Sub(o, e) Seiten += 1
                        Antworte(Function() S.Visible, Sub()
                                                           Liste.Add(S.Label1.Text.Replace(vbCrLf, " / "))
@@ -300,13 +302,24 @@ Public Class ErgebnisTests
                                                           Next
                                                           Liste.Add("Drucken " & S.Command1.Enabled)
                                                           S.Command1.PerformClick()
-                                                          S.Command2.PerformClick()
+                                                          ' HTML: FSiegNeu schließt, FVierer gibt die Siegerehrung an FWeb
+                                                          Antworte(Function() W.Visible, Sub()
+                                                                                             Html = System.IO.File.ReadAllText(TempO.Replace("\", "/") & "/HTML/Siegerehrung.htm")
+                                                                                             W.Command1.PerformClick()
+                                                                                         End Sub)
+                                                          S.Command3.PerformClick()
                                                       End Sub)
                        F.Mnu_Sieger.PerformClick()
+                       ' Nach FWeb (mit seinem Knopf geschlossen) ist die Liste wieder da und bedienbar
+                       Liste.Add("Liste " & F.Visible & " " & F.Enabled)
                    End Sub)
         Assert.Equal({"Brutto", "1|1|Clara Christ", "2|2|Bernd Berg", "Netto", "1|1|Anton Adler", "|2|Bernd Berg", "|3|Clara Christ", "2|4|Dora Dorn", "Drucken True"},
                      Liste.Where(Function(z) z.StartsWith("Brutto") Or z.StartsWith("Netto") Or z.Contains("|GC ") Or z.StartsWith("Drucken")).Select(Function(z) If(z.Contains("|GC "), String.Join("|", z.Split("|"c).Take(3)), z.Split("|"c)(0).Trim())).ToArray())
         Assert.Equal(1, Seiten)
+        Assert.Contains("Liste True True", Liste)
+        For Each Sieger As String In {"Clara Christ", "Bernd Berg", "Anton Adler", "Dora Dorn"}
+            Assert.Contains(Sieger, Html)
+        Next
         Assert.Empty(Meldungen)
     End Sub
 
@@ -344,10 +357,10 @@ Public Class ErgebnisTests
                                                           For Each Z As System.Windows.Forms.DataGridViewRow In C.Grid1.Rows
                                                               Zeilen.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Take(8).Select(Function(c2) Convert.ToString(c2.Value))).TrimEnd("|"c))
                                                           Next
-                                                          ' FWeb zeigt die Datei, solange es offen ist (beim Schließen löscht es TempO\HTML)
+                                                          ' FWeb zeigt die Datei, solange es offen ist (beim Schließen löscht es TempO\HTML); der Benutzer schließt es mit seinem Knopf
                                                           Antworte(Function() W.Visible, Sub()
                                                                                              Html = System.IO.File.ReadAllText(TempO.Replace("\", "/") & "/HTML/Pufferzonenanpassung (CBA).htm")
-                                                                                             W.Close()
+                                                                                             W.Command1.PerformClick()
                                                                                          End Sub)
                                                           C.Command1.PerformClick()
                                                           C.Command2.PerformClick()
