@@ -16,7 +16,9 @@ Public Class ErgebnisTests
         {"Berg, Bernd", 0, "GC Süd", 10.0!, New Short() {4, 4, 4, 4, 4, 5, 5, 5, 5, 5, 5, 5, 5, 4, 4, 5, 5, 4}},
         {"Adler, Anton", 0, "GC Nord", 18.0!, New Short() {4, 4, 4, 4, 9, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5, 5}}}
 
-    Private Sub LegeTagAn()
+    ' Weitere: mehr Spieler wie in Spieler; Tag: ein Datum (yyyyMMdd) statt heute, mit CSA/CBA
+    ' (für das Feld ab zehn Spielern, das CBA vor 2016 braucht)
+    Private Sub LegeTagAn(Optional ByVal Weitere As Object(,) = Nothing, Optional ByVal Tag As String = "")
         Dim D As DatumTyp
         Dim P As PlatzZuordnungsTyp
         Dim i As Short
@@ -29,6 +31,7 @@ Public Class ErgebnisTests
         D.Teilnehmer = 1
         D.Stechen_Renamed = 1
         D.CSA = -1000
+        If Tag <> "" Then D.Datum = Tag : D.CSA = 0
         D.SpArt_0 = "Z" : D.SpArt_1 = "Z" : D.SpArt_2 = "Z" : D.SpArt_3 = "Z" : D.SpArt_4 = "Z" : D.SpArt_5 = "Z"
         D.SpArtE_0 = "Z" : D.SpArtE_1 = "Z" : D.SpArtE_2 = "Z" : D.SpArtE_3 = "Z" : D.SpArtE_4 = "Z" : D.SpArtE_5 = "Z"
         D.Klasse = 3
@@ -61,13 +64,15 @@ Public Class ErgebnisTests
         Call New Dateienmanager().Speicher_PlatzOrd()
         Programm.ÖffneTurnier(CShort(Val(MODULE1.File)), TNr)
 
-        For i = 0 To Spieler.GetUpperBound(0)
-            Dim S As New SpielerTyp With {.Name = Spieler(i, 0), .Geschlecht = Spieler(i, 1), .Club = Spieler(i, 2), .Stamm = Spieler(i, 3), .Alter = 40, .Jahrgang = 1986}
-            Dim Nr As Short = 0
-            AktualisierePoolfile(S, Now, Nr)
-            AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
-            AktualisierePool(S, Now, "")
-            SchreibeKarte(Nr, S, Spieler(i, 4))
+        For Each Feld As Object(,) In {Spieler, If(Weitere, New Object(-1, 4) {})}
+            For i = 0 To Feld.GetUpperBound(0)
+                Dim S As New SpielerTyp With {.Name = Feld(i, 0), .Geschlecht = Feld(i, 1), .Club = Feld(i, 2), .Stamm = Feld(i, 3), .Alter = 40, .Jahrgang = 1986}
+                Dim Nr As Short = 0
+                AktualisierePoolfile(S, Now, Nr)
+                AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
+                AktualisierePool(S, Now, "")
+                SchreibeKarte(Nr, S, Feld(i, 4))
+            Next
         Next
         ' Wie nach dem Verlassen der Scoreeingabe: Rangliste neu, die Runde gespeichert (Jahr)
         Call New Stechen().ErstelleRangdat(MODULE1.File)
@@ -277,16 +282,18 @@ Public Class ErgebnisTests
 
     ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
     ' brutto; netto sind Anton und Bernd vorn, Bernd und Clara haben schon gewonnen: Anton, Dora.
-    ' Gedruckt (Vollversion): eine Seite.
+    ' Gedruckt (Vollversion): eine Seite; dann als HTML (FWeb): Siegerehrung.htm nennt die Sieger.
     <Fact>
-    Public Sub Siegerehrung_Sieger_je_Preis_und_drucken()
+    Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
         LegeTagAn()
         SchreibePreise(1, 2, 2, 2)
         DemoVers = False
         Dim Liste As New List(Of String)
         Dim Seiten As Integer = 0
+        Dim Html As String = ""
         ÖffneListe(Sub(F)
                        Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       Dim W As FWeb = ValteVio.My.MyProject.Forms.FWeb
                        AddHandler S.PD_Sieger.PrintPage, Sub(o, e) Seiten += 1
                        Antworte(Function() S.Visible, Sub()
                                                           Liste.Add(S.Label1.Text.Replace(vbCrLf, " / "))
@@ -295,13 +302,154 @@ Public Class ErgebnisTests
                                                           Next
                                                           Liste.Add("Drucken " & S.Command1.Enabled)
                                                           S.Command1.PerformClick()
-                                                          S.Command2.PerformClick()
+                                                          ' HTML: FSiegNeu schließt, FVierer gibt die Siegerehrung an FWeb
+                                                          Antworte(Function() W.Visible, Sub()
+                                                                                             Html = System.IO.File.ReadAllText(TempO.Replace("\", "/") & "/HTML/Siegerehrung.htm")
+                                                                                             W.Command1.PerformClick()
+                                                                                         End Sub)
+                                                          S.Command3.PerformClick()
                                                       End Sub)
                        F.Mnu_Sieger.PerformClick()
+                       ' Nach FWeb (mit seinem Knopf geschlossen) ist die Liste wieder da und bedienbar
+                       Liste.Add("Liste " & F.Visible & " " & F.Enabled)
                    End Sub)
         Assert.Equal({"Brutto", "1|1|Clara Christ", "2|2|Bernd Berg", "Netto", "1|1|Anton Adler", "|2|Bernd Berg", "|3|Clara Christ", "2|4|Dora Dorn", "Drucken True"},
                      Liste.Where(Function(z) z.StartsWith("Brutto") Or z.StartsWith("Netto") Or z.Contains("|GC ") Or z.StartsWith("Drucken")).Select(Function(z) If(z.Contains("|GC "), String.Join("|", z.Split("|"c).Take(3)), z.Split("|"c)(0).Trim())).ToArray())
         Assert.Equal(1, Seiten)
+        Assert.Contains("Liste True True", Liste)
+        For Each Sieger As String In {"Clara Christ", "Bernd Berg", "Anton Adler", "Dora Dorn"}
+            Assert.Contains(Sieger, Html)
+        Next
+        Assert.Empty(Meldungen)
+    End Sub
+
+    ' Schläge je Loch: alle gleich
+    Private Shared Function Runde(ByVal Schlag As Short) As Short()
+        Return Enumerable.Repeat(Schlag, 18).ToArray()
+    End Function
+
+    ' CBA (Regel ab 2014 bis 2015, der Tag ist der 15.6.2015) über das Menü von FVierer, angezeigt in FCSA, als HTML
+    ' geschrieben. Von Hand nach CBA_Berechnung2014: gezählt werden Stammvorgaben bis 26,4 (Dora
+    ' nicht); Klasse 1 (bis 4,4, Pufferzone ab 35 Punkten): Clara 34, Kurt 21; Klasse 2 (bis 11,4,
+    ' ab 34): Bernd 36, Ida 26, Jan 26; Klasse 3 (bis 18,4, ab 33): Anton 38; Klasse 4 (bis 26,4,
+    ' ab 32): Emil 38, Fritz, Gerd, Hans je 20. 10 Spieler, 3 in der Pufferzone.
+    ' KF = (2 * 0,43 + 3 * 0,35 + 1 * 0,35 + 4 * 0,41) / 10 = 0,39; M = 3,9; Sigma = Wurzel(10 * 0,39
+    ' * 0,61) = 1,5424. CSA1 = M - 0,53 Sigma - 0,73 M = 0,24 → 0; CSA2 = M - 0,88 Sigma - 0,55 M =
+    ' 0,40 → 0; CSA3 = M - 1,37 Sigma - 0,3 M = 0,62 → 1; CSA4 = M - 1,96 Sigma + 1 = 1,88 → 2;
+    ' CSA5 = M + 3,5 Sigma = 9,30 → 9. Grenzen steigen um mindestens 1: 0, 1, 2, 3, 9. 3 Spieler
+    ' in der Pufferzone: CBA -1.
+    <Fact>
+    Public Sub CBA_auf_bekanntem_Feld_anzeigen_und_HTML()
+        LegeTagAn(New Object(,) {
+            {"Eck, Emil", 0, "GC Süd", 20.0!, Runde(5)},
+            {"Fink, Fritz", 0, "GC Süd", 20.0!, Runde(6)},
+            {"Gans, Gerd", 0, "GC Süd", 20.0!, Runde(6)},
+            {"Hahn, Hans", 0, "GC Süd", 20.0!, Runde(6)},
+            {"Igel, Ida", 1, "GC Nord", 8.0!, Runde(5)},
+            {"Jung, Jan", 0, "GC Nord", 8.0!, Runde(5)},
+            {"Kauz, Kurt", 0, "GC Nord", 3.0!, Runde(5)}}, "20150615")
+        Dim Zeilen As New List(Of String)
+        Dim Html As String = ""
+        ÖffneListe(Sub(F)
+                       Dim C As FCSA = ValteVio.My.MyProject.Forms.FCSA
+                       Dim W As FWeb = ValteVio.My.MyProject.Forms.FWeb
+                       Antworte(Function() C.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In C.Grid1.Rows
+                                                              Zeilen.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Take(8).Select(Function(c2) Convert.ToString(c2.Value))).TrimEnd("|"c))
+                                                          Next
+                                                          ' FWeb zeigt die Datei, solange es offen ist (beim Schließen löscht es TempO\HTML); der Benutzer schließt es mit seinem Knopf
+                                                          Antworte(Function() W.Visible, Sub()
+                                                                                             Html = System.IO.File.ReadAllText(TempO.Replace("\", "/") & "/HTML/Pufferzonenanpassung (CBA).htm")
+                                                                                             W.Command1.PerformClick()
+                                                                                         End Sub)
+                                                          C.Command1.PerformClick()
+                                                          C.Command2.PerformClick()
+                                                      End Sub)
+                       F.Mnu_CSA.PerformClick()
+                   End Sub)
+        Assert.Contains("Spieler Klasse 1 bis 4||||||10", Zeilen)
+        Assert.Contains("Pufferzone erreicht gesamt||||||3", Zeilen)
+        Assert.Contains("Spieler in der Pufferzone||0 - 0|1 - 1|2 - 2|3 - 3|4 - 8|9 - 10", Zeilen)
+        Assert.Contains("CBA: -1", Zeilen)
+        Assert.Empty(Meldungen)
+        Assert.Contains("CBA: -1", Html)
+        Assert.Contains("4 - 8", Html)
+    End Sub
+
+    ' Sonderpreise: in FSonder eingetragen (Sieger mit Nummer, wie der Benutzer sie tippt) und
+    ' gespeichert; beim nächsten Öffnen steht der Preis mit dem Namen des Siegers da.
+    <Fact>
+    Public Sub Sonderpreise_speichern_und_anzeigen()
+        LegeTagAn()
+        Dim Nr As Short = CShort(Werte("Select Nr From Poolfile where Name like 'Christ%'", "Nr")(0))
+        Dim Zeilen As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim S As FSonder = ValteVio.My.MyProject.Forms.FSonder
+                       Antworte(Function() S.Visible, Sub()
+                                                          Dim Z As Integer = S.Grid1.Rows.Add()
+                                                          S.Grid1.Rows(Z).Cells(0).Value = "Nearest to the Pin"
+                                                          S.Grid1.Rows(Z).Cells(1).Value = "7"
+                                                          S.Grid1.Rows(Z).Cells(2).Value = DirectCast(S.Grid1.Columns(2), System.Windows.Forms.DataGridViewComboBoxColumn).Items(1)
+                                                          S.Grid1.Rows(Z).Cells(3).Value = CStr(Nr)
+                                                          S.Grid1.Rows(Z).Cells(5).Value = "2,10 m"
+                                                          S.Command1.PerformClick()
+                                                      End Sub)
+                       F.Mnu_Sonder.PerformClick()
+                       Antworte(Function() S.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
+                                                              If Not Z.IsNewRow Then Zeilen.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                          Next
+                                                          S.Close()
+                                                      End Sub)
+                       F.Mnu_Sonder.PerformClick()
+                   End Sub)
+        Assert.Equal({"Nearest to the Pin|7|" & res(144) & "|" & Nr & "|Christ, Clara|2,10 m"}, Zeilen.ToArray())
+        Assert.Empty(Meldungen)
+    End Sub
+
+    ' Skins (Zocker gesetzt, wie FStart es für den Zocker-Eigner tut): die Skintabelle zeigt die
+    ' Zeilen der Tabelle SkinTabelle; die Bilanz des Tages (ErstelleRangdatZ) zeigt die vier
+    ' Spieler nach dem Rang über 18 Löcher, angehakte Zocker bleiben nach OK gespeichert.
+    <Fact>
+    Public Sub Skins_Tabelle_und_Bilanz()
+        LegeTagAn()
+        Zocker = True
+        Dim Tabelle As New List(Of String)
+        Dim Bilanz As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Assert.True(F.ZockerToolStripMenuItem.Visible)
+                       Dim K As FSkin = ValteVio.My.MyProject.Forms.FSkin
+                       Antworte(Function() K.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In K.Grid1.Rows
+                                                              If Not Z.IsNewRow Then Tabelle.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                          Next
+                                                          K.Close()
+                                                      End Sub)
+                       F.SkinstabelleToolStripMenuItem.PerformClick()
+                       Dim B As FZockTurnier = ValteVio.My.MyProject.Forms.FZockTurnier
+                       Antworte(Function() B.Visible, Sub()
+                                                          B.Grid1.Rows(0).Cells(0).Value = True
+                                                          B.Command1.PerformClick()
+                                                      End Sub)
+                       F.SkinsDiesesTurniersToolStripMenuItem.PerformClick()
+                       Antworte(Function() B.Visible, Sub()
+                                                          Bilanz.Add(B.Label1.Text)
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In B.Grid1.Rows
+                                                              Bilanz.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value)).Where(Function(t, i) i <> 1)))
+                                                          Next
+                                                          B.Close()
+                                                      End Sub)
+                       F.SkinsDiesesTurniersToolStripMenuItem.PerformClick()
+                   End Sub)
+        Zocker = False
+        Assert.Equal(Werte("Select Anzahl From SkinTabelle order by Anzahl", "Anzahl").Count, Tabelle.Count)
+        Assert.Equal("4|3|1|0|0|0|0|300|300|300|1000", Tabelle(3))
+        ' Netto der ersten und zweiten Neun mit Rang, 18 Löcher mit Rang (Anton vor Bernd über die letzten neun)
+        Assert.Equal({"Zocker: 1 / 4",
+                      "True|Adler, Anton|36|4|36|1|72|1",
+                      "False|Berg, Bernd|31|1|41|2|72|2",
+                      "False|Christ, Clara|33|2|41|3|74|3",
+                      "False|Dorn, Dora|36|3|42|4|78|4"}, Bilanz.ToArray())
         Assert.Empty(Meldungen)
     End Sub
 End Class
