@@ -349,6 +349,7 @@ Partial Friend Class FStartliste
             End If
         End If
 
+        DStartArt = Replace(DStartArt, "&", "")  ' ohne das Zugriffszeichen der Option
         D_vw = CStr(IIf(Tage.vw, res("48"), res("49")))
 
         'DB-Fnr und Grid zurücksetzen

@@ -164,6 +164,7 @@ Schluss:
         If StartKanone.Checked Then DStartArt = res("417")
         If Start2Tees.Checked Then DStartArt = res("418")
 
+        DStartArt = Replace(DStartArt, "&", "")  ' ohne das Zugriffszeichen der Option
         D_vw = CStr(IIf(Tage.vw, res("48"), res("49")))
 
         Schreibe_Txt("w")

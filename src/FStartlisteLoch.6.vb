@@ -316,6 +316,7 @@ Partial Friend Class FStartlisteLoch
 			End If
 		End If
 
+		DStartArt = Replace(DStartArt, "&", "")  ' ohne das Zugriffszeichen der Option
 		D_vw = IIf(Tage.vw, res(48), res(49))
 		Schreibe_Txt()
 

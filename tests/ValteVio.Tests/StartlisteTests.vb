@@ -272,14 +272,9 @@ Public Class StartlisteTests
         Assert.Equal("09:50", stringTimeadd(Zeit, "09:50"))         ' 24-Stunden-Uhr: ohne Zusatz
         Assert.Equal("10:02", DateAdd(DateInterval.Minute, 12, Zeit).ToString("HH:mm", myDTFI))
     End Sub
-    ' Die Startliste, mit allen acht in zwei Flights, gedruckt (PDF-Warteschlange) und als HTML geschrieben.
-    <Fact>
-    Public Sub Startliste_drucken_und_als_HTML()
-        DemoVers = False
-        TagMitAcht()
-        Dim N As New Nutzer
-        Dim Seiten As Integer = 0
-        Dim HTMLDateien As New List(Of String)
+    ' "Drucken": erst auf den Drucker, dann als HTML (FHTMFrage beantwortet); HTMLDateien bekommt die Texte
+    ' der .htm-Dateien in TempO/HTML, sobald FWeb sie zeigt.
+    Private Shared Sub DruckenUndHTML(ByVal N As Nutzer, ByVal Drucken As ToolStripMenuItem, ByVal HTMLDateien As List(Of String))
         Dim Ausgabe As Boolean = False          ' False: Drucker, True: HTML
         N.Dialoge("FHTMFrage") = Sub(Fm)
                                      Dim Frage = DirectCast(Fm, FHTMFrage)
@@ -291,15 +286,26 @@ Public Class StartlisteTests
                                 HTMLDateien.AddRange(IO.Directory.GetFiles(TempO.Replace("\", "/") & "/HTML", "*.htm").Select(Function(d) IO.File.ReadAllText(d)))
                                 Fm.Close()
                             End Sub
+        Assert.True(Drucken.Enabled)
+        Drucken.PerformClick()
+        Ausgabe = True
+        Drucken.PerformClick()
+    End Sub
+
+    ' Die Startliste, mit allen acht in zwei Flights, gedruckt (PDF-Warteschlange) und als HTML geschrieben.
+    <Fact>
+    Public Sub Startliste_drucken_und_als_HTML()
+        DemoVers = False
+        TagMitAcht()
+        Dim N As New Nutzer
+        Dim Seiten As Integer = 0
+        Dim HTMLDateien As New List(Of String)
         N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
         N.Wenn(Function() Offen(Of FStartliste)(), Sub()
                                                      Dim F = Offen(Of FStartliste)()
                                                      F.Command3.PerformClick()
                                                      AddHandler F.PD_Druck.PrintPage, Sub(s, e) Seiten += 1
-                                                     Assert.True(F.Mnu_Druck.Enabled)
-                                                     F.Mnu_Druck.PerformClick()
-                                                     Ausgabe = True
-                                                     F.Mnu_Druck.PerformClick()
+                                                     DruckenUndHTML(N, F.Mnu_Druck, HTMLDateien)
                                                      F.Command10.PerformClick()
                                                  End Sub, AddressOf Geladen)
         N.Starte()
@@ -422,5 +428,55 @@ Public Class StartlisteTests
         N2.Starte()
         Programm.MnuStartlisteLoch.PerformClick()
         N2.Fertig()
+    End Sub
+
+    ' Die Lochspiel-Startliste, alle Paarungen in zwei Flights, gedruckt (PDF-Warteschlange) und als HTML geschrieben.
+    <Fact>
+    Public Sub Lochspiel_Startliste_drucken_und_als_HTML()
+        DemoVers = False
+        TagMitAcht(True)
+        VierPaarungen()
+        Dim N As New Nutzer
+        Dim Seiten As Integer = 0
+        Dim HTMLDateien As New List(Of String)
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
+                                                         Dim F = Offen(Of FStartlisteLoch)()
+                                                         F.Command3.PerformClick()
+                                                         AddHandler F.PD_Druck.PrintPage, Sub(s, e) Seiten += 1
+                                                         DruckenUndHTML(N, F.Mnu_Druck, HTMLDateien)
+                                                         F.Command10.PerformClick()
+                                                     End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
+        N.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N.Fertig()
+        Assert.Equal(1, Seiten)
+        Assert.Single(HTMLDateien)
+        For i As Integer = 1 To 8
+            Assert.Contains("Spieler " & Chr(64 + i), HTMLDateien(0))
+        Next
+        Assert.Empty(N.Fragen)
+    End Sub
+
+    ' Flightgröße nach Datum.dat: Einzel 2 bis 4 (Schritt 1), Paare und Lochspiel 2 oder 4, größere Teams fest;
+    ' die Flightzahl folgt daraus für die acht Teilnehmer.
+    <Fact>
+    Public Sub Flightgröße_folgt_den_Teilnehmern_des_Tages()
+        TagMitAcht()
+        Dim Tage As DatumTyp
+        For Each Fall In {(1, False, 2, 4, True, 1, "2"), (2, False, 2, 4, True, 2, "2"), (3, False, 2, 3, False, 1, "3"), (1, True, 2, 4, True, 2, "2")}
+            FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+            FileGet(1, Tage, 1)
+            Tage.Teilnehmer = Fall.Item1
+            Tage.Lochspiel = Fall.Item2
+            FilePut(1, Tage, 1)
+            FileClose(1)
+            Vor.F_Load()
+            Assert.Equal(Fall.Item3, CInt(Vor.UpDown1.Minimum))
+            Assert.Equal(Fall.Item4, CInt(Vor.UpDown1.Value))
+            Assert.Equal(Fall.Item5, Vor.UpDown1.Enabled)
+            If Fall.Item5 Then Assert.Equal(Fall.Item6, CInt(Vor.UpDown1.Increment))
+            Assert.Equal(Fall.Item7, Vor.TFlightzahl.Text)
+        Next
     End Sub
 End Class
