@@ -60,6 +60,8 @@ Partial Class FVorStartliste
 		End With
 
 		With UpDowmAMPM
+			' Mono: ein gewählter Eintrag überlebt Clear und lässt das nächste SelectedIndex scheitern (zweites Öffnen)
+			.SelectedIndex = -1
 			.Items.Clear()
 			.Items.Add("AM")
 			.Items.Add("PM")
@@ -84,6 +86,8 @@ Partial Class FVorStartliste
 			FileClose(Flag)
 		End If
 
+		TTee.SelectedIndex = -1
+		TTee2.SelectedIndex = -1
 		TTee.Items.Clear()
 		TTee2.Items.Clear()
 		If PlatzWechsel = False Then
