@@ -149,7 +149,7 @@
         Me.List3.Name = "List3"
         Me.List3.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.List3.Size = New System.Drawing.Size(204, 170)
-        Me.List3.Sorted = True
+        Me.List3.Sorted = False
         Me.List3.TabIndex = 71
         '
         'ComboGeschlecht

@@ -52,6 +52,8 @@ Public Class JahreswertungTests
         Tage.Datum = Format(New Date(2024, 5, 1 + 7 * Tag), "dd.MM.yy")
         Tage.Turnierart = 0
         Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
+        Tage.RG(1) = 1 : Tage.RG(2) = 1
         Tage.Gespielt = True
         FilePut(1, Tage, 1)
         FileClose(1)
@@ -92,8 +94,13 @@ Public Class JahreswertungTests
             R.Status = 0
             R.GesBrutto = Summe(Sp, Tag)
             R.GesNettostamm = R.GesBrutto - 18
+            For L As Integer = 0 To 17
+                R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(L))
+                R.GesPktNetto += Math.Max(0, 6 - R.Netto(L))
+            Next
             R.Geschlecht = 0 : R.TurnierNr = TNr : R.SpArt = "Z" : R.PNr = 1 : R.Farbe = 3
             R.NR = Nr : R.TeamNr(0) = Nr : R.TeamHandi(0) = 18 : R.Stamm = 18
+            R.GewNettoPkt = Stabelford_Pkt(R, Tage)
             Dim Cr As Single
             Berechne_crErgebnis(Tage._9Lochturnier, Tage.CrAusgleich, R, Cr)
             R.CrErgebnis = Cr
@@ -109,7 +116,7 @@ Public Class JahreswertungTests
     Private Sub Jahreswertung(ByVal Stellen As Action(Of FRunden), ByVal Prüfen As Action(Of FJahreswertung))
         Dim Fehler As Exception = Nothing
         Dim T As New Timer With {.Interval = 50}
-        Dim Gestellt As Boolean
+        Dim Gestellt, Aktiviert As Boolean
         AddHandler T.Tick, Sub()
                                Try
                                    Dim R = ValteVio.My.MyProject.Forms.FRunden
@@ -122,6 +129,14 @@ Public Class JahreswertungTests
                                    If Not Gestellt Then Exit Sub
                                    Dim J = ValteVio.My.MyProject.Forms.FJahreswertung
                                    If Not J.Visible Then Exit Sub
+                                   ' Ohne Fenstermanager (xvfb) kommt kein Activated: der Test löst es aus,
+                                   ' FJahreswertung startet Timer1, dessen Tick die Wertung rechnet.
+                                   If Not Aktiviert Then
+                                       Aktiviert = True
+                                       GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(J, {EventArgs.Empty})
+                                       Exit Sub
+                                   End If
+                                   If J.Timer1.Enabled Then Exit Sub
                                    T.Stop()
                                    Prüfen(J)
                                    J.Close()
@@ -139,8 +154,45 @@ Public Class JahreswertungTests
         If Fehler IsNot Nothing Then Throw New Exception("Jahreswertung", Fehler)
     End Sub
 
+    ' Rang, Name, Runden, Ergebnisse und Gesamt je Zeile des Gitters
+    Private Shared Function Zeilen(ByVal J As FJahreswertung) As String()
+        Return J.Grid1.Rows.Cast(Of DataGridViewRow).Select(Function(z) String.Join(" ", {0, 1, 3, 4, 5}.Select(Function(c) Convert.ToString(z.Cells(c).Value).Trim()))).ToArray()
+    End Function
+
+    ' Beantwortet einen modalen Dialog: Tu läuft einmal, sobald Sichtbar gilt.
+    Private Shared Sub Antworte(ByVal Sichtbar As Func(Of Boolean), ByVal Tu As Action)
+        Dim Uhr As New Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 If Not Sichtbar() Then Return
+                                 Uhr.Stop()
+                                 Tu()
+                             End Sub
+        Uhr.Start()
+    End Sub
+
+    ' Alle Tage zählen, alle Runden (Brutto, Zählspiel): Berta 78+74+84 = 236, Anton 81+90+72 = 243;
+    ' Carl fehlte am zweiten Tag und steht ohne Gesamt am Ende.
+    <Fact>
+    Public Sub Einzelwertung_über_alle_Tage()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Berta 3 78+74+84 236/78.7", "2 Anton 3 81+90+72 243/81.0", "3 Carl 2 71+Ø+80 " & res("616")}, Liste)
+    End Sub
+
+    ' Die besten zwei Runden zählen, die dritte wird gestrichen: Carl 71+80 = 151, Berta 74+78 = 152
+    ' (84 fällt weg), Anton 72+81 = 153 (90 fällt weg); Carl zählt auch ohne den zweiten Tag.
+    <Fact>
+    Public Sub Beste_Runden_streichen_die_schlechteren()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R) R.SpinRunden.Value = 2,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Berta 2 74+78 152/76.0", "3 Anton 2 72+81 153/76.5"}, Liste)
+    End Sub
+
     ' Zwei von drei Tagen gewählt, die besten zwei Runden: FRunden setzt die Globalen und schreibt
-    ' die gewählten Tage nach KopyDat, FJahreswertung öffnet darauf; beim Schließen ist KopyDat fort.
+    ' die gewählten Tage nach KopyDat, FJahreswertung rechnet nur über sie; beim Schließen ist KopyDat fort.
     <Fact>
     Public Sub Runden_gewählte_Tage_öffnen_die_Jahreswertung()
         Dim Kopie As String = "KopyDat." & MODULE1.File
@@ -171,6 +223,8 @@ Public Class JahreswertungTests
                           FileClose(1)
                           Assert.Equal({1S, 3S}, Nrn.ToArray())
                           Assert.Contains("Saison", J.Text)
+                          ' Nur die Tage 1 und 3 zählen, die Runden nach Güte: Carl 71+80, Anton 72+81, Berta 78+84
+                          Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Anton 2 72+81 153/76.5", "3 Berta 2 78+84 162/81.0"}, Zeilen(J))
                       End Sub)
         Assert.False(System.IO.File.Exists(Kopie))
     End Sub
