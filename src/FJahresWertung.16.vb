@@ -312,9 +312,10 @@ Partial Friend Class FJahreswertung
                 Exit For
             End If
         Next I
-        ' PrintableArea is in hundredths of an inch, and 0.254 converts it to millimetres.
-        Sek = e.PageSettings.PrintableArea.Width * 0.254F
-        Din4Höhe = e.PageSettings.PrintableArea.Height * 0.254F
+        ' PrintableArea is in hundredths of an inch, and 0.254 converts it to millimetres; where
+        ' the printer reports none (Mono), the paper size stands for it.
+        Sek = IIf(e.PageSettings.PrintableArea.Width > 0, e.PageSettings.PrintableArea.Width, e.PageSettings.PaperSize.Width) * 0.254F
+        Din4Höhe = IIf(e.PageSettings.PrintableArea.Height > 0, e.PageSettings.PrintableArea.Height, e.PageSettings.PaperSize.Height) * 0.254F
 
         With e.PageSettings.Margins
             ' Max * TxtL = 186 is the content width, and the left margin is half the rest, for

@@ -94,6 +94,7 @@ Public Class JahreswertungTests
             R.Status = 0
             R.GesBrutto = Summe(Sp, Tag)
             R.GesNettostamm = R.GesBrutto - 18
+            R.GesPktBrutto = 0 : R.GesPktNetto = 0
             For L As Integer = 0 To 17
                 R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(L))
                 R.GesPktNetto += Math.Max(0, 6 - R.Netto(L))
@@ -189,6 +190,72 @@ Public Class JahreswertungTests
         Jahreswertung(Sub(R) R.SpinRunden.Value = 2,
                       Sub(J) Liste = Zeilen(J))
         Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Berta 2 74+78 152/76.0", "3 Anton 2 72+81 153/76.5"}, Liste)
+    End Sub
+
+    ' Eclectic nach Schlägen: je Loch der beste Schlag der Saison. Anton 4 auf 17 Löchern, 3 auf der 18
+    ' (Tag 3) = 71; Carl 3 auf der 1 (Tag 1) = 71; Berta überall 4 = 72. Ohne Stechen teilen Anton
+    ' und Carl den ersten Platz (*).
+    <Fact>
+    Public Sub Eclectic_bester_Schlag_je_Loch_und_Gleichstand()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R)
+                          R.CheckEclectic.Checked = True
+                          R.Option3.Checked = True
+                      End Sub,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Anton 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 3 71",
+                      "* Carl 14.4 3 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 71",
+                      "3 Berta 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 72"}, Liste)
+    End Sub
+
+    ' Scorekarten der Saison: Zeile Berta, Menü Scorekarten → Einzelwertung (wie Popup_mnu1 und
+    ' Toolbar): FScore18_9 zeigt ihre drei Runden, die erste Karte mit 78 Schlägen (30 Punkte brutto, 48 netto).
+    <Fact>
+    Public Sub Scorekarten_eines_Spielers_über_die_Saison()
+        Dim Runden As Integer
+        Dim Karte As New List(Of String)
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J)
+                          Dim K As FScore18_9 = ValteVio.My.MyProject.Forms.FScore18_9
+                          Antworte(Function() K.Visible, Sub()
+                                                             Runden = K.Combo2.Items.Count
+                                                             Karte.Add(K.Label1.Text)
+                                                             For Each Z As DataGridViewRow In K.Grid1.Rows
+                                                                 Karte.Add(String.Join(" ", Z.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                             Next
+                                                             K.Command2.PerformClick()
+                                                         End Sub)
+                          J.Grid1.CurrentCell = J.Grid1(1, 0)
+                          J.Mnu_22.PerformClick()
+                      End Sub)
+        Assert.Equal(3, Runden)
+        Assert.Equal({"Tag 1   01.05.24   Hcp 18",
+                      "Brutto 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 78 30",
+                      "Netto 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 60 48"}, Karte)
+    End Sub
+
+    ' Drucken (Vollversion; der Drucker statt der Vorschau): FHTMFrage "Drucken", die Jahreswertung
+    ' geht als eine Seite an PD_Woche.
+    <Fact>
+    Public Sub Jahreswertung_drucken()
+        DemoVers = False
+        PrinterTrue = True
+        Dim Seiten As Integer
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J)
+                          AddHandler J.PD_Woche.PrintPage, Sub(o, e) Seiten += 1
+                          Dim H As FHTMFrage = ValteVio.My.MyProject.Forms.FHTMFrage
+                          Antworte(Function() H.Visible, Sub()
+                                                             H.Option1.Checked = True
+                                                             H.CommandOK.PerformClick()
+                                                         End Sub)
+                          Assert.True(J.Mnu_30.Enabled)
+                          J.Mnu_30.PerformClick()
+                      End Sub)
+        PrinterTrue = False
+        Assert.Equal(1, Seiten)
     End Sub
 
     ' Zwei von drei Tagen gewählt, die besten zwei Runden: FRunden setzt die Globalen und schreibt
