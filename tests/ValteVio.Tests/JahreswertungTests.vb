@@ -52,6 +52,8 @@ Public Class JahreswertungTests
         Tage.Datum = Format(New Date(2024, 5, 1 + 7 * Tag), "dd.MM.yy")
         Tage.Turnierart = 0
         Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
+        Tage.RG(1) = 1 : Tage.RG(2) = 1
         Tage.Gespielt = True
         FilePut(1, Tage, 1)
         FileClose(1)
@@ -92,8 +94,14 @@ Public Class JahreswertungTests
             R.Status = 0
             R.GesBrutto = Summe(Sp, Tag)
             R.GesNettostamm = R.GesBrutto - 18
+            R.GesPktBrutto = 0 : R.GesPktNetto = 0
+            For L As Integer = 0 To 17
+                R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(L))
+                R.GesPktNetto += Math.Max(0, 6 - R.Netto(L))
+            Next
             R.Geschlecht = 0 : R.TurnierNr = TNr : R.SpArt = "Z" : R.PNr = 1 : R.Farbe = 3
             R.NR = Nr : R.TeamNr(0) = Nr : R.TeamHandi(0) = 18 : R.Stamm = 18
+            R.GewNettoPkt = Stabelford_Pkt(R, Tage)
             Dim Cr As Single
             Berechne_crErgebnis(Tage._9Lochturnier, Tage.CrAusgleich, R, Cr)
             R.CrErgebnis = Cr
@@ -109,7 +117,7 @@ Public Class JahreswertungTests
     Private Sub Jahreswertung(ByVal Stellen As Action(Of FRunden), ByVal Prüfen As Action(Of FJahreswertung))
         Dim Fehler As Exception = Nothing
         Dim T As New Timer With {.Interval = 50}
-        Dim Gestellt As Boolean
+        Dim Gestellt, Aktiviert As Boolean
         AddHandler T.Tick, Sub()
                                Try
                                    Dim R = ValteVio.My.MyProject.Forms.FRunden
@@ -122,6 +130,14 @@ Public Class JahreswertungTests
                                    If Not Gestellt Then Exit Sub
                                    Dim J = ValteVio.My.MyProject.Forms.FJahreswertung
                                    If Not J.Visible Then Exit Sub
+                                   ' Ohne Fenstermanager (xvfb) kommt kein Activated: der Test löst es aus,
+                                   ' FJahreswertung startet Timer1, dessen Tick die Wertung rechnet.
+                                   If Not Aktiviert Then
+                                       Aktiviert = True
+                                       GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(J, {EventArgs.Empty})
+                                       Exit Sub
+                                   End If
+                                   If J.Timer1.Enabled Then Exit Sub
                                    T.Stop()
                                    Prüfen(J)
                                    J.Close()
@@ -139,8 +155,111 @@ Public Class JahreswertungTests
         If Fehler IsNot Nothing Then Throw New Exception("Jahreswertung", Fehler)
     End Sub
 
+    ' Rang, Name, Runden, Ergebnisse und Gesamt je Zeile des Gitters
+    Private Shared Function Zeilen(ByVal J As FJahreswertung) As String()
+        Return J.Grid1.Rows.Cast(Of DataGridViewRow).Select(Function(z) String.Join(" ", {0, 1, 3, 4, 5}.Select(Function(c) Convert.ToString(z.Cells(c).Value).Trim()))).ToArray()
+    End Function
+
+    ' Beantwortet einen modalen Dialog: Tu läuft einmal, sobald Sichtbar gilt.
+    Private Shared Sub Antworte(ByVal Sichtbar As Func(Of Boolean), ByVal Tu As Action)
+        Dim Uhr As New Timer With {.Interval = 100}
+        AddHandler Uhr.Tick, Sub()
+                                 If Not Sichtbar() Then Return
+                                 Uhr.Stop()
+                                 Tu()
+                             End Sub
+        Uhr.Start()
+    End Sub
+
+    ' Alle Tage zählen, alle Runden (Brutto, Zählspiel): Berta 78+74+84 = 236, Anton 81+90+72 = 243;
+    ' Carl fehlte am zweiten Tag und steht ohne Gesamt am Ende.
+    <Fact>
+    Public Sub Einzelwertung_über_alle_Tage()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Berta 3 78+74+84 236/78.7", "2 Anton 3 81+90+72 243/81.0", "3 Carl 2 71+Ø+80 " & res("616")}, Liste)
+    End Sub
+
+    ' Die besten zwei Runden zählen, die dritte wird gestrichen: Carl 71+80 = 151, Berta 74+78 = 152
+    ' (84 fällt weg), Anton 72+81 = 153 (90 fällt weg); Carl zählt auch ohne den zweiten Tag.
+    <Fact>
+    Public Sub Beste_Runden_streichen_die_schlechteren()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R) R.SpinRunden.Value = 2,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Berta 2 74+78 152/76.0", "3 Anton 2 72+81 153/76.5"}, Liste)
+    End Sub
+
+    ' Eclectic nach Schlägen: je Loch der beste Schlag der Saison. Anton 4 auf 17 Löchern, 3 auf der 18
+    ' (Tag 3) = 71; Carl 3 auf der 1 (Tag 1) = 71; Berta überall 4 = 72. Ohne Stechen teilen Anton
+    ' und Carl den ersten Platz (*).
+    <Fact>
+    Public Sub Eclectic_bester_Schlag_je_Loch_und_Gleichstand()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R)
+                          R.CheckEclectic.Checked = True
+                          R.Option3.Checked = True
+                      End Sub,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Anton 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 3 71",
+                      "* Carl 14.4 3 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 71",
+                      "3 Berta 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 72"}, Liste)
+    End Sub
+
+    ' Scorekarten der Saison: Zeile Berta, Menü Scorekarten → Einzelwertung (wie Popup_mnu1 und
+    ' Toolbar): FScore18_9 zeigt ihre drei Runden, die erste Karte mit 78 Schlägen (30 Punkte brutto, 48 netto).
+    <Fact>
+    Public Sub Scorekarten_eines_Spielers_über_die_Saison()
+        Dim Runden As Integer
+        Dim Karte As New List(Of String)
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J)
+                          Dim K As FScore18_9 = ValteVio.My.MyProject.Forms.FScore18_9
+                          Antworte(Function() K.Visible, Sub()
+                                                             Runden = K.Combo2.Items.Count
+                                                             Karte.Add(K.Label1.Text)
+                                                             For Each Z As DataGridViewRow In K.Grid1.Rows
+                                                                 Karte.Add(String.Join(" ", Z.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                             Next
+                                                             K.Command2.PerformClick()
+                                                         End Sub)
+                          J.Grid1.CurrentCell = J.Grid1(1, 0)
+                          J.Mnu_22.PerformClick()
+                      End Sub)
+        Assert.Equal(3, Runden)
+        Assert.Equal({"Tag 1   01.05.24   Hcp 18",
+                      "Brutto 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 78 30",
+                      "Netto 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 60 48"}, Karte)
+    End Sub
+
+    ' Drucken (Vollversion; der Drucker statt der Vorschau): FHTMFrage "Drucken", die Jahreswertung
+    ' geht als eine Seite an PD_Woche.
+    <Fact>
+    Public Sub Jahreswertung_drucken()
+        DemoVers = False
+        PrinterTrue = True
+        Dim Seiten As Integer
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J)
+                          AddHandler J.PD_Woche.PrintPage, Sub(o, e) Seiten += 1
+                          Dim H As FHTMFrage = ValteVio.My.MyProject.Forms.FHTMFrage
+                          Antworte(Function() H.Visible, Sub()
+                                                             H.Option1.Checked = True
+                                                             H.CommandOK.PerformClick()
+                                                         End Sub)
+                          Assert.True(J.Mnu_30.Enabled)
+                          J.Mnu_30.PerformClick()
+                      End Sub)
+        PrinterTrue = False
+        Assert.Equal(1, Seiten)
+    End Sub
+
     ' Zwei von drei Tagen gewählt, die besten zwei Runden: FRunden setzt die Globalen und schreibt
-    ' die gewählten Tage nach KopyDat, FJahreswertung öffnet darauf; beim Schließen ist KopyDat fort.
+    ' die gewählten Tage nach KopyDat, FJahreswertung rechnet nur über sie; beim Schließen ist KopyDat fort.
     <Fact>
     Public Sub Runden_gewählte_Tage_öffnen_die_Jahreswertung()
         Dim Kopie As String = "KopyDat." & MODULE1.File
@@ -171,6 +290,8 @@ Public Class JahreswertungTests
                           FileClose(1)
                           Assert.Equal({1S, 3S}, Nrn.ToArray())
                           Assert.Contains("Saison", J.Text)
+                          ' Nur die Tage 1 und 3 zählen, die Runden nach Güte: Carl 71+80, Anton 72+81, Berta 78+84
+                          Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Anton 2 72+81 153/76.5", "3 Berta 2 78+84 162/81.0"}, Zeilen(J))
                       End Sub)
         Assert.False(System.IO.File.Exists(Kopie))
     End Sub
