@@ -372,7 +372,7 @@ Partial Friend Class FKlasse
         SortiereDiff(1, Turnierspielerzahl, TurnierStamm, Sex, 1)
     End Sub
 
-    Private Sub Check1_CheckStateChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check1.CheckStateChanged
+    Private Sub Check1_CheckStateChanged1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Check1.CheckedChanged
         If Check1.CheckState = System.Windows.Forms.CheckState.Unchecked Then 'Einzel
             With Option2
                 .Enabled = True
