@@ -97,7 +97,7 @@ Partial Public Class FEinstellungen
               ", Australien_low = " & Convert.ToInt32(Me.SpAustralien_low.Value * 100D) & _
               ", Australien_high = " & Convert.ToInt32(Me.SpAustralien_High.Value * 100D) & _
         " WHERE FileNr = -1 and TurnierNr = 0"
-        ' If this throws, the reload, the Tag and the Hide below never run, and the dialog stays
+        ' If this throws, the reload, the Tag and the DialogResult below never run, and the dialog stays
         ' open.
         command.ExecuteNonQuery()
         ' The FileNr and TurnierNr arguments, -1 and 0, must match the WHERE clause above, or the
@@ -105,9 +105,9 @@ Partial Public Class FEinstellungen
         ' held in memory are the ones just saved.
         i.holeEinstellungen("20160101", -1, 0, TurnAktuellNr)
         FStart.TopMost = False
-        ' Tag is set before Hide. Hiding instead of closing keeps the form instance alive, so Tag
-        ' can still be read as "OK" after the dialog returns.
+        ' Tag is set before the dialog ends. DialogResult hides instead of closing and keeps the form
+        ' instance alive, so Tag can still be read as "OK"; under Mono Hide would leave FTag disabled.
         Me.Tag = "OK"
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 End Class

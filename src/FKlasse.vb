@@ -115,6 +115,8 @@ Partial Friend Class FKlasse
     ''' Klasse and SpArt_*. Group 2 (all players) goes into _m with Klasse 3, groups 0 and 1 into
     ''' _m and _f with Klasse 1 or 2 for the group shown. Only the upper limits of all classes but
     ''' the last are stored; NettoKl adds the last one.
+    ''' The dialog ends through DialogResult, not Hide: under Mono a nested modal dialog ended by
+    ''' Hide leaves its owner (FTag) disabled.
     ''' </summary>
     Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
         Dim Datum As DatumTyp
@@ -149,7 +151,7 @@ Partial Friend Class FKlasse
         FileClose(nDatei)
         Tag = "OK"
         UnloadperCommand = True
-        Hide()
+        DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     ''' <summary>
@@ -158,7 +160,7 @@ Partial Friend Class FKlasse
     Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
         Tag = ""
         UnloadperCommand = True
-        Hide()
+        DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Private Sub Command8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command8.Click

@@ -170,42 +170,48 @@ Public Class TurniertagTests
     <Fact>
     Public Sub Klassen_werden_berechnet_gespeichert_und_Abbrechen_laesst_sie()
         LegeTagAn("Klassenturnier", 0)
-        ' Sieben Spieler mit Stammvorgabe 2, 4 … 14 (aufsteigend gleich große Klassen: 3, 2, 2)
+        ' Sieben Spieler mit Stammvorgabe 2, 4 … 14: drei Klassen zu 3, 2 und 2 Spielern, Grenzen 6 und 10
         For i As Integer = 1 To 7
             command.CommandText = "INSERT INTO Namelist (FileNr, TurnierNr, Name, NR, Geschlecht, Stamm, Pro, Club, XAlter, Jahrgang) VALUES (" & Val(File) & ", 1, 'Spieler " & i & "', " & i & ", " & (i Mod 2) & ", " & (2 * i) & ", False, 'GC', 40, 1984)"
             command.ExecuteNonQuery()
         Next
-        Dim Gezeigt As String = ""
-        Dim K As FKlasse
-        ' Wie FTags Command6 "Einzelwertung" den Dialog öffnet
-        ValteVio.My.MyProject.Forms.FTag.Command6.Tag = "E"
-        Antworte("FKlasse", Sub()
-                                K = ValteVio.My.MyProject.Forms.FKlasse
-                                K.Check1.Checked = True          ' alle Spieler zusammen
-                                K._Klasse_2.Checked = True       ' drei Klassen
-                                K.Command3.PerformClick()        ' Berechnen
-                                K.Command1.PerformClick()        ' Speichern
-                            End Sub)
-        ValteVio.My.MyProject.Forms.FKlasse.ShowDialog()
-        Assert.Equal("OK", ValteVio.My.MyProject.Forms.FKlasse.Tag)
-        ValteVio.My.MyProject.Forms.FKlasse.Dispose()
-        ' Noch einmal: die Klassen sind wieder da; geändert und abgebrochen
-        Antworte("FKlasse", Sub()
-                                K = ValteVio.My.MyProject.Forms.FKlasse
-                                Gezeigt = K._Zehner_0.Text & "," & K._Einser_0.Text & "/" & K._Zehner_1.Text & "," & K._Einser_1.Text
-                                K._Zehner_0.SelectedIndex = 2
-                                K.Command2.PerformClick()
-                            End Sub)
-        ValteVio.My.MyProject.Forms.FKlasse.ShowDialog()
-        ValteVio.My.MyProject.Forms.FKlasse.Dispose()
-        ' FTag speichert den Tag mit Speicher_Datum in die Datenbank
-        Call New Dateienmanager().Speicher_Datum()
-        Assert.Equal("6,0/10,0", Gezeigt)
+        ' Menü "Turniertag", "Einzelwertung" (Command6): berechnen, speichern; danach speichert FTag den Tag.
+        Antworte("FTag", Sub()
+                     Dim F = ValteVio.My.MyProject.Forms.FTag
+                     Antworte("FKlasse", Sub()
+                                             Dim K = ValteVio.My.MyProject.Forms.FKlasse
+                                             K.Check1.Checked = True          ' alle Spieler zusammen
+                                             K._Klasse_2.Checked = True       ' drei Klassen
+                                             K.Command3.PerformClick()        ' Berechnen
+                                             K.Command1.PerformClick()        ' Speichern
+                                         End Sub)
+                     F.Command6.PerformClick()
+                     F.Command1.PerformClick()
+                 End Sub)
+        Programm.MnuTag.PerformClick()
         Dim Zeile As String = "SELECT * FROM Datum WHERE FileNr = " & Val(File) & " AND TurnierNr = 1"
         Assert.Equal(3L, CLng(Werte(Zeile, "KlasseMe")(0)))
         Assert.Equal(6.0, CDbl(Werte(Zeile, "KlHandiME_0")(0)))
         Assert.Equal(10.0, CDbl(Werte(Zeile, "KlHandiME_1")(0)))
         Assert.Equal(0.0, CDbl(Werte(Zeile, "KlHandiME_2")(0)))
+        ' Noch einmal: FTag zeigt die Klassen wieder; geändert und abgebrochen bleibt der Tag, wie er war.
+        Dim Gezeigt As String = ""
+        Antworte("FTag", Sub()
+                     Dim F = ValteVio.My.MyProject.Forms.FTag
+                     Antworte("FKlasse", Sub()
+                                             Dim K = ValteVio.My.MyProject.Forms.FKlasse
+                                             Gezeigt = K._Zehner_0.Text & "," & K._Einser_0.Text & "/" & K._Zehner_1.Text & "," & K._Einser_1.Text
+                                             K._Zehner_0.SelectedIndex = 2
+                                             K.Command2.PerformClick()
+                                         End Sub)
+                     F.Command6.PerformClick()
+                     F.Command1.PerformClick()
+                 End Sub)
+        Programm.MnuTag.PerformClick()
+        Assert.Equal("6,0/10,0", Gezeigt)
+        Assert.Equal(3, CInt(Tag1().KlasseE))
+        Assert.Equal(6.0!, Tag1().KlHandiE_m(0))
+        Assert.Equal(10.0, CDbl(Werte(Zeile, "KlHandiME_1")(0)))
     End Sub
 
 End Class
