@@ -370,7 +370,9 @@ ErrorHandler:
                 ' Path.GetRandomFileName returns an 8.3 name; cutting the last three characters
                 ' keeps the dot, so "abcdefgh.xyz" with suffix "png" becomes "abcdefgh.png".
                 LogoName = Left$(RandomLogoName, Len(RandomLogoName) - 3)
-                File = Path.Combine(TempO, LogoName & suffix)
+                ' TempO ends in "\TMO": Image.FromFile (libgdiplus) knows no MONO_IOMAP and reports a
+                ' path with "\" as OutOfMemory, so the separators become the system's own.
+                File = Path.Combine(TempO, LogoName & suffix).Replace("\"c, Path.DirectorySeparatorChar)
                 LogoName = File
                 Call Tod(File)
             End If

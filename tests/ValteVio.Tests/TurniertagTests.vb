@@ -166,6 +166,10 @@ Public Class TurniertagTests
         Assert.True(System.IO.File.Exists(Heraus))
         Assert.EndsWith(".png", Heraus)
         Assert.Equal(System.IO.File.ReadAllBytes(Bild), System.IO.File.ReadAllBytes(Heraus))
+        ' Wie FTag das geholte Logo prüft: das Bild lässt sich laden
+        Using Geladen As Image = Image.FromFile(Heraus)
+            Assert.Equal(16, Geladen.Width)
+        End Using
     End Sub
     <Fact>
     Public Sub Klassen_werden_berechnet_gespeichert_und_Abbrechen_laesst_sie()
