@@ -57,9 +57,13 @@ Partial Friend Class FWeb
 
         Dim cwert As String = LCase(res("187"))
 
+        ' Datum.dat (the open day) is read only for the note below: a list over the series (season
+        ' ranking) may have no day open.
+        If InStr(LCase(Wertung), cwert) Then
         FileOpen(Datei, "Datum.dat", OpenMode.Random, , , Len(Dat))
         FileGet(Datei, Dat, 1)
         FileClose(Datei)
+        End If
         ' The note needs both Dat.CrAusgleich > 0 and a Wertung containing res("187") in any
         ' letter case. Otherwise DeltaLine stays 0 and no extra row is added.
         If Dat.CrAusgleich > 0 And InStr(LCase(Wertung), cwert) Then

@@ -236,12 +236,13 @@ Public Class JahreswertungTests
     End Sub
 
     ' Drucken (Vollversion; der Drucker statt der Vorschau): FHTMFrage "Drucken", die Jahreswertung
-    ' geht als eine Seite an PD_Woche.
+    ' geht als eine Seite an PD_Woche; die PDF-Seite zeigt die Rangliste.
     <Fact>
     Public Sub Jahreswertung_drucken()
         DemoVers = False
         PrinterTrue = True
         Dim Seiten As Integer
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
         Jahreswertung(Sub(R)
                       End Sub,
                       Sub(J)
@@ -256,6 +257,47 @@ Public Class JahreswertungTests
                       End Sub)
         PrinterTrue = False
         Assert.Equal(1, Seiten)
+        Dim Seite As String = MannschaftTests.NeuesPdf(Beginn, "Saison - Gewinner")
+        Assert.Matches("1 +Berta +18 +3 +78\+74\+84 +236/78\.7", Seite)
+        Assert.Matches("2 +Anton +18 +3 +81\+90\+72 +243/81\.0", Seite)
+    End Sub
+
+    ' Als HTML (FHTMFrage "HTML"), nur die Serie geöffnet: FWeb.Vierer_HTML schreibt die Rangliste,
+    ' FWeb zeigt sie; keine Meldung.
+    <Fact>
+    Public Sub Jahreswertung_als_HTML()
+        DemoVers = False
+        Dim Seite As String = ""
+        Dim Meldungen As New List(Of String)
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J)
+                          Dim H As FHTMFrage = ValteVio.My.MyProject.Forms.FHTMFrage
+                          Antworte(Function() H.Visible, Sub()
+                                                             H.Option2.Checked = True
+                                                             H.CommandOK.PerformClick()
+                                                         End Sub)
+                          Dim Uhr As New Timer With {.Interval = 100}
+                          AddHandler Uhr.Tick, Sub()
+                                                   For Each F As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                                       If F.Visible AndAlso F.GetType().Name = "MessageBoxForm" Then
+                                                           Meldungen.Add(CStr(F.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(F)))
+                                                           F.Close()
+                                                       ElseIf F.Visible AndAlso TypeOf F Is FWeb Then
+                                                           Uhr.Stop()
+                                                           Seite = MannschaftTests.NeuesHTML(Now.AddMinutes(-1))
+                                                           F.Close()
+                                                       End If
+                                                   Next
+                                               End Sub
+                          Uhr.Start()
+                          J.Mnu_30.PerformClick()
+                          Uhr.Stop()
+                      End Sub)
+        Assert.Empty(Meldungen)
+        Assert.Contains("Berta", Seite)
+        Assert.Contains("236/78.7", Seite)
+        Assert.True(Seite.IndexOf("Berta") < Seite.IndexOf("Anton") AndAlso Seite.IndexOf("Anton") < Seite.IndexOf("Carl"))
     End Sub
 
     ' Zwei von drei Tagen gewählt, die besten zwei Runden: FRunden setzt die Globalen und schreibt

@@ -334,7 +334,7 @@ Public Class MannschaftTests
     End Sub
 
     ' Text der PDF-Seiten, die nach Beginn in der PDF-Warteschlange ankamen und Wort enthalten.
-    Private Shared Function NeuesPdf(ByVal Beginn As DateTime, ByVal Wort As String) As String
+    Friend Shared Function NeuesPdf(ByVal Beginn As DateTime, ByVal Wort As String) As String
         Dim Ordner As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         For Versuch As Integer = 1 To 40
             If IO.Directory.Exists(Ordner) Then
@@ -353,7 +353,7 @@ Public Class MannschaftTests
     End Function
 
     ' Text der neuesten HTML-Datei in TempO\HTML, die nach Beginn geschrieben wurde.
-    Private Shared Function NeuesHTML(ByVal Beginn As DateTime) As String
+    Friend Shared Function NeuesHTML(ByVal Beginn As DateTime) As String
         Dim Neu = IO.Directory.GetFiles(TempO.Replace("\", "/") & "/HTML").Where(Function(D) IO.File.GetLastWriteTime(D) >= Beginn).OrderBy(Function(D) IO.File.GetLastWriteTime(D)).LastOrDefault()
         Return If(Neu Is Nothing, "", IO.File.ReadAllText(Neu))
     End Function
