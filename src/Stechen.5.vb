@@ -39,9 +39,9 @@ Partial Class Stechen
         Weiter = False
         l = FreeFile()
         Dim Tage As DatumTyp
-        ' Record 1 of Datum.dat supplies the short-course flag and the short-hole table used when
-        ' reading scores.
-        FileOpen(l, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        ' Record 1 of the series' Datum file (its first day) supplies the short-course flag and the
+        ' short-hole table used when reading scores; the Eclectic spans the series, no day need be open.
+        FileOpen(l, "Datum." & File, OpenMode.Random, , , Len(Tage))
         FileGet(l, Tage, 1)
         FileClose(l)
         ' StechLoch holds the last index of each stage. For 18 holes the stages compare the first

@@ -208,6 +208,22 @@ Public Class JahreswertungTests
                       "3 Berta 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 72"}, Liste)
     End Sub
 
+    ' Stechen "letzte Löcher": Anton und Carl (71) vergleichen die letzten neun Löcher, Anton
+    ' 8 × 4 + 3 = 35 gegen Carl 9 × 4 = 36: Anton vor Carl.
+    <Fact>
+    Public Sub Eclectic_Stechen_über_die_letzten_Löcher()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R)
+                          R.CheckEclectic.Checked = True
+                          R.Option3.Checked = True
+                          R.RB_StechLetzte.Checked = True
+                      End Sub,
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Anton 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 3 71",
+                      "2 Carl 14.4 3 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 71",
+                      "3 Berta 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 72"}, Liste)
+    End Sub
+
     ' Scorekarten der Saison: Zeile Berta, Menü Scorekarten → Einzelwertung (wie Popup_mnu1 und
     ' Toolbar): FScore18_9 zeigt ihre drei Runden, die erste Karte mit 78 Schlägen (30 Punkte brutto, 48 netto).
     <Fact>
