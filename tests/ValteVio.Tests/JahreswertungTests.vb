@@ -43,18 +43,21 @@ Public Class JahreswertungTests
         Programm.ÖffneSerie(FileNr)
     End Sub
 
-    Private Sub LegeTagAn(ByVal Tag As Integer)
+    ' Ein Mannschaftstag (Mannschaft): je Mannschaft zwei Flights, das schlechtere Ergebnis
+    ' gestrichen; die Karten kommen dann über die Scoreeingabe.
+    Private Sub LegeTagAn(ByVal Tag As Integer, Optional ByVal Mannschaft As Boolean = False)
         Dim TNr As Short = Programm.NeuerTag()
         Dim Tage As DatumTyp
         FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
         FileGet(1, Tage, 1)
         Tage.Turnier = "Tag " & (Tag + 1)
-        Tage.Datum = Format(New Date(2024, 5, 1 + 7 * Tag), "dd.MM.yy")
+        Tage.Datum = Format(New Date(2024, 5, 1 + 7 * Tag), DatumRück)
         Tage.Turnierart = 0
         Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
         Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
         Tage.RG(1) = 1 : Tage.RG(2) = 1
         Tage.Gespielt = True
+        If Mannschaft Then Tage.Mannschaft = True : Tage.MannGrösse = 2 : Tage.MannStreich = 1 : Tage.Teilnehmer = 1
         FilePut(1, Tage, 1)
         FileClose(1)
 
@@ -83,7 +86,7 @@ Public Class JahreswertungTests
             Spielernummern()
             AktualisierePoolfile(S, Now, Nr)
             AktualisiereNamelist(S, TNr, Nr, True)
-            If Karten(Sp, Tag) = "" Then Continue For
+            If Karten(Sp, Tag) = "" Or Mannschaft Then Continue For
             ' Die Karte, wie FScore.Command1 sie schreibt (MFlag 1, Einzel)
             Dim R As Rangtyp
             R.Initialize()
@@ -224,6 +227,62 @@ Public Class JahreswertungTests
                       "3 Berta 14.4 4 4 4 4 4 4 4 4 4 - 4 4 4 4 4 4 4 4 4 72"}, Liste)
     End Sub
 
+    ' Mannschaftswertung über drei Mannschaftstage einer neuen Serie: Nord (Anton, Berta) und Süd
+    ' (Carl), in FMannschaft je Tag aufgestellt, die Karten über die Scoreeingabe. Je Tag zählt die
+    ' bessere Karte: Nord 78 + 74 + 72 = 224; Süd 71 und 80, am zweiten Tag ohne Karte.
+    <Fact>
+    Public Sub Mannschaftswertung_über_die_Saison()
+        Programm.NeueSerie("Liga")
+        Dim Liga As Short = CShort(Val(File))
+        For Tag As Integer = 0 To 2
+            LegeTagAn(Tag, True)
+        Next
+        MannschaftTests.NenneMannschaften("Nord", "Süd")
+        For Tag As Integer = 0 To 2
+            Programm.ÖffneTurnier(Liga, CShort(Tag + 1))
+            TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() MannschaftTests.Mann,
+                    Sub()
+                        If Tag = 0 Then
+                            If MannschaftTests.Mann.ComboBox1.Items.Count = 0 Then MannschaftTests.NeueMannschaft()
+                            MannschaftTests.NeueMannschaft()
+                        End If
+                        MannschaftTests.WähleMannschaft("Nord")
+                        MannschaftTests.Teile("Anton", 0) : MannschaftTests.Teile("Berta", 1)
+                        MannschaftTests.WähleMannschaft("Süd")
+                        MannschaftTests.Teile("Carl", 0)
+                        MannschaftTests.Mann.Command10.PerformClick()
+                    End Sub)
+            Dim T As Integer = Tag
+            ScoreTests.Eingabe(Programm.MnuScoreNeu, Enumerable.Range(0, 3).Where(Function(Sp) Karten(Sp, T) <> "").Select(Function(Sp) New ScoreTests.Karte With {.Name = Spieler(Sp), .Schläge = Enumerable.Range(0, 18).Select(Function(L) CInt(Brutto(Sp, T, L))).ToArray()}).ToArray())
+        Next
+        Programm.ÖffneSerie(Liga)
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R)
+                      End Sub,
+                      Sub(J)
+                          Assert.True(TageMannschaft)
+                          Liste = J.Grid1.Rows.Cast(Of DataGridViewRow).Select(Function(z) String.Join(" ", z.Cells.Cast(Of DataGridViewCell).Select(Function(c) Convert.ToString(c.Value).Trim()))).ToArray()
+                      End Sub)
+        ' Je Mannschaft die Summe, darunter je Tag die gewertete Karte, die gestrichene in Klammern;
+        ' Süd ohne Ergebnis am zweiten Tag steht mit DQ am Ende.
+        Assert.Equal({"1 Nord    224   114 0 0",
+                      " Tag 1 - 01.05.2024   Einzel   78   1 113 1 0",
+                      "  Berta 18 78   1 0 1 1 0",
+                      "  Anton 18 (81)   1 0 1 2 0",
+                      " Tag 2 - 08.05.2024   Einzel   74   1 113 1 0",
+                      "  Berta 18 74   1 0 1 1 0",
+                      "  Anton 18 (90)   1 0 1 2 0",
+                      " Tag 3 - 15.05.2024   Einzel   72   1 113 1 0",
+                      "  Anton 18 72   1 0 1 1 0",
+                      "  Berta 18 (84)   1 0 2 2 0",
+                      "2 Süd    DQ   114 0 0",
+                      " Tag 1 - 01.05.2024   Einzel   71   1 113 1 0",
+                      "  Carl 18 71   1 0 1 2 0",
+                      " Tag 2 - 08.05.2024   Einzel   -   1 113 1 0",
+                      " Tag 3 - 15.05.2024   Einzel   80   1 113 1 0",
+                      "  Carl 18 80   1 0 2 2 0"}, Liste.Select(Function(z) z.TrimEnd()).ToArray())
+    End Sub
+
     ' Scorekarten der Saison: Zeile Berta, Menü Scorekarten → Einzelwertung (wie Popup_mnu1 und
     ' Toolbar): FScore18_9 zeigt ihre drei Runden, die erste Karte mit 78 Schlägen (30 Punkte brutto, 48 netto).
     <Fact>
@@ -246,7 +305,7 @@ Public Class JahreswertungTests
                           J.Mnu_22.PerformClick()
                       End Sub)
         Assert.Equal(3, Runden)
-        Assert.Equal({"Tag 1   01.05.24   Hcp 18",
+        Assert.Equal({"Tag 1   20240501   Hcp 18",
                       "Brutto 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 78 30",
                       "Netto 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 60 48"}, Karte)
     End Sub

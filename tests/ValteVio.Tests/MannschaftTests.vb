@@ -48,7 +48,7 @@ Public Class MannschaftTests
     ' Beantwortet den Namensdialog FTurnier mit den Namen der Reihe nach, solange der Test läuft.
     Private Shared ReadOnly Namen As New Queue(Of String)
     Private Shared Antworter As Timer
-    Private Shared Sub NenneMannschaften(ByVal ParamArray N As String())
+    Friend Shared Sub NenneMannschaften(ByVal ParamArray N As String())
         For Each x In N : Namen.Enqueue(x) : Next
         If Antworter IsNot Nothing Then Exit Sub
         Antworter = New Timer With {.Interval = 50}
@@ -94,7 +94,7 @@ Public Class MannschaftTests
         M.Start()
     End Sub
 
-    Private Shared ReadOnly Property Mann As FMannschaft
+    Friend Shared ReadOnly Property Mann As FMannschaft
         Get
             Return ValteVio.My.MyProject.Forms.FMannschaft
         End Get
@@ -105,18 +105,18 @@ Public Class MannschaftTests
         GetType(Control).GetMethod(Ereignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(C, {New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)})
     End Sub
 
-    Private Shared Sub NeueMannschaft()
+    Friend Shared Sub NeueMannschaft()
         Maus(Mann.B_NeueMannschaft, "OnMouseDown")
         Mann.B_NeueMannschaft.PerformClick()
     End Sub
 
-    Private Shared Sub WähleMannschaft(ByVal Name As String)
+    Friend Shared Sub WähleMannschaft(ByVal Name As String)
         Maus(Mann.ComboBox1, "OnMouseClick")
         Mann.ComboBox1.SelectedIndex = Mann.ComboBox1.Items.Cast(Of Object).Select(Function(x) RTrim(x)).ToList().IndexOf(Name)
     End Sub
 
     ' Spieler aus der Namensliste auf den nächsten freien Platz (Knopf "<")
-    Private Shared Sub Teile(ByVal Spieler As String, ByVal Platz As Integer)
+    Friend Shared Sub Teile(ByVal Spieler As String, ByVal Platz As Integer)
         For Each R As DataGridViewRow In Mann.GridNamen.Rows
             R.Selected = (CStr(R.Cells(0).Value) = Spieler)
         Next
