@@ -42,6 +42,34 @@ Public MustInherit Class ProgrammTest
         connection.Close()
     End Sub
 
+    ' Der Platz eines Testtags, wie ihn FPLatzzuordnung in PlatzOrd.dat schreibt: 18 Löcher Par 4,
+    ' Vorgabe je Loch = Lochnummer, CR 72, Slope 113, gelb, für alle.
+    Friend Shared Sub SchreibeTestplatz(ByVal TNr As Short)
+        Dim P As PlatzZuordnungsTyp
+        Dim i As Integer
+        P.Initialize()
+        P.TurnierNr = TNr
+        P.Name = "Testplatz"
+        P.PNr = 1
+        P.CR = 72
+        P.Slope = 113
+        P.Farbe = 3
+        P.AbschlagGeschlecht = 0
+        P.Geschlecht = 2
+        P.Platzfolge = "1. Neun·2. Neun"
+        P.Altersklassen = ""
+        P.NettoKlassen = ""
+        For i = 0 To 17
+            P.Par(i) = 4
+            P.Vor(i) = i + 1
+            P.NR(i) = i + 1
+            P.PPar += 4
+        Next
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
+        FilePut(1, P, 1)
+        FileClose(1)
+    End Sub
+
     ' Die Werte einer Spalte, alle Zeilen.
     Protected Shared Function Werte(ByVal Anweisung As String, ByVal Spalte As String) As List(Of Object)
         Dim Liste As New List(Of Object)

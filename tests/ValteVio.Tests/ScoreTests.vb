@@ -20,7 +20,6 @@ Public Class ScoreTests
     ' FPLatzzuordnung schreibt) und Teilnehmer (wie FNaListe sie anlegt) an.
     Private Sub LegeTagAn(ByVal Turnierart As Short, ByVal vw As Boolean, ByVal Stechen As Short, ByVal Resultonly As Boolean, ByVal ParamArray Spieler As Object())
         Dim D As DatumTyp
-        Dim P As PlatzZuordnungsTyp
         Dim i As Short
         Programm.NeueSerie("Testserie")
         Dim TNr As Short = Programm.NeuerTag()
@@ -40,27 +39,7 @@ Public Class ScoreTests
         FilePut(1, D, 1)
         FileClose(1)
 
-        P.Initialize()
-        P.TurnierNr = TNr
-        P.Name = "Testplatz"
-        P.PNr = 1
-        P.CR = 72
-        P.Slope = 113
-        P.Farbe = 3
-        P.AbschlagGeschlecht = 0
-        P.Geschlecht = 2
-        P.Platzfolge = "1. Neun·2. Neun"
-        P.Altersklassen = ""
-        P.NettoKlassen = ""
-        For i = 0 To 17
-            P.Par(i) = 4
-            P.Vor(i) = i + 1
-            P.NR(i) = i + 1
-            P.PPar += 4
-        Next
-        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
-        FilePut(1, P, 1)
-        FileClose(1)
+        SchreibeTestplatz(TNr)
         ' Wie FTag speichert und FStart den Tag danach öffnet
         Call New Dateienmanager().Speicher_Datum()
         Call New Dateienmanager().Speicher_PlatzOrd()
