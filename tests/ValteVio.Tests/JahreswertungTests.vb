@@ -332,7 +332,7 @@ Public Class JahreswertungTests
                       End Sub)
         PrinterTrue = False
         Assert.Equal(1, Seiten)
-        Dim Seite As String = MannschaftTests.NeuesPdf(Beginn, "Saison - Gewinner")
+        Dim Seite As String = NeuesPdf(Beginn, "Saison - Gewinner")
         Assert.Matches("1 +Berta +18 +3 +78\+74\+84 +236/78\.7", Seite)
         Assert.Matches("2 +Anton +18 +3 +81\+90\+72 +243/81\.0", Seite)
     End Sub

@@ -8,7 +8,6 @@ Public Class LabelTests
     Inherits ProgrammTest
 
     Private Shared ReadOnly Spieler() As String = {"Adler, Anna", "Berger, Bernd", "Conrad, Clara", "Dietrich, Dora"}
-    Private Shared ReadOnly PdfOrdner As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
     Private ReadOnly Property Fl As FLabel
         Get
@@ -136,26 +135,6 @@ Public Class LabelTests
         End If
     End Sub
 
-    ' Text der PDF-Seiten, die nach Beginn in der Warteschlange ankamen und Wort enthalten.
-    Private Shared Function NeuesPdf(ByVal Beginn As DateTime, ByVal Wort As String) As String
-        For Versuch As Integer = 1 To 40
-            For Each Datei In Directory.GetFiles(PdfOrdner, "*.pdf")
-                If System.IO.File.GetLastWriteTime(Datei) >= Beginn Then
-                    Dim Text As String = PdfText(Datei)
-                    If Text.Contains(Wort) Then Return Text
-                End If
-            Next
-            Threading.Thread.Sleep(500)
-        Next
-        Return ""
-    End Function
-
-    Private Shared Function PdfText(ByVal Datei As String) As String
-        Dim Pr = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & Datei & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim Text As String = Pr.StandardOutput.ReadToEnd()
-        Pr.WaitForExit()
-        Return Text
-    End Function
 
     ' Ein Mausklick auf das Etikettenbild (Startlabel) bzw. auf eine Zeile der Startliste.
     Private Sub KlickeLabel(ByVal Zeile As Integer, ByVal Spalte As Integer)

@@ -333,24 +333,6 @@ Public Class MannschaftTests
         Ausgabe.Start()
     End Sub
 
-    ' Text der PDF-Seiten, die nach Beginn in der PDF-Warteschlange ankamen und Wort enthalten.
-    Friend Shared Function NeuesPdf(ByVal Beginn As DateTime, ByVal Wort As String) As String
-        Dim Ordner As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        For Versuch As Integer = 1 To 40
-            If IO.Directory.Exists(Ordner) Then
-                For Each Datei In IO.Directory.GetFiles(Ordner, "*.pdf")
-                    If IO.File.GetLastWriteTime(Datei) >= Beginn Then
-                        Dim Pr = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & Datei & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-                        Dim Text As String = Pr.StandardOutput.ReadToEnd()
-                        Pr.WaitForExit()
-                        If Text.Contains(Wort) Then Return Text
-                    End If
-                Next
-            End If
-            Threading.Thread.Sleep(500)
-        Next
-        Return ""
-    End Function
 
     ' Text der neuesten HTML-Datei in TempO\HTML, die nach Beginn geschrieben wurde.
     Friend Shared Function NeuesHTML(ByVal Beginn As DateTime) As String
