@@ -1,33 +1,24 @@
 Imports Xunit
 Imports ValteVio
 
-' The database through the OleDb stand-in (stubs/OleDb.vb). Each test makes its own fresh database:
-' UrPfad is a new folder, DATEN/ValteVio.mdb in it is made from ValteVio.sql (shipped beside the
-' program) through the stand-in, and the MODULE1 globals are set as the start sets them.
+' The database through the OleDb stand-in (stubs/OleDb.vb). Each test makes its own fresh database from
+' ValteVio.sql (ProgrammTest.MacheDatenbank) and sets the MODULE1 globals as the start sets them, without
+' the start itself: Initialisiere is one of the routines under test.
 <Collection("Programm")>
 Public Class DatenbankTests
     Implements IDisposable
 
     Public Sub New()
-        UrPfad = System.IO.Path.Combine(System.IO.Path.GetTempPath(), "ValteVioDB_" & Guid.NewGuid().ToString("N")) & "/"
-        System.IO.Directory.CreateDirectory(UrPfad & "DATEN")
-        ' SQLite takes an empty file as an empty database.
-        System.IO.File.WriteAllBytes(UrPfad & "DATEN/" & DBMaster, New Byte() {})
+        ProgrammTest.MacheDatenbank()
         MODULE1.File = "1"
         Sprache = "D"
         reader = New System.Resources.ResXResourceSet(System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ValteVio.resx"))
         TurnAktuellNr = 1
         ÖffneDB()
-        Dim Schema As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ValteVio.sql")
-        Dim Zeilen = System.IO.File.ReadAllLines(Schema).Where(Function(z) Not z.TrimStart().StartsWith("--"))
-        For Each Anweisung As String In String.Join(vbLf, Zeilen).Split(";"c)
-            If Anweisung.Trim() <> "" Then Sql(Anweisung)
-        Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         connection.Close()
-        System.IO.Directory.Delete(UrPfad, True)
     End Sub
 
     Private Shared Sub Sql(ByVal Anweisung As String)
@@ -35,16 +26,8 @@ Public Class DatenbankTests
         command.ExecuteNonQuery()
     End Sub
 
-    ' The values of one column, all rows.
     Private Shared Function Werte(ByVal Anweisung As String, ByVal Spalte As String) As List(Of Object)
-        Dim Liste As New List(Of Object)
-        command.CommandText = Anweisung
-        Dim R = command.ExecuteReader()
-        While R.Read()
-            Liste.Add(R(Spalte))
-        End While
-        R.Close()
-        Return Liste
+        Return ProgrammTest.Werte(Anweisung, Spalte)
     End Function
 
     <Fact>

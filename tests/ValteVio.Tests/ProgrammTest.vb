@@ -90,7 +90,7 @@ Public MustInherit Class ProgrammTest
     End Function
 
     ' Die Werte einer Spalte, alle Zeilen.
-    Protected Shared Function Werte(ByVal Anweisung As String, ByVal Spalte As String) As List(Of Object)
+    Friend Shared Function Werte(ByVal Anweisung As String, ByVal Spalte As String) As List(Of Object)
         Dim Liste As New List(Of Object)
         command.CommandText = Anweisung
         Dim R = command.ExecuteReader()
