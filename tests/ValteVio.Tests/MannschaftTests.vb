@@ -130,11 +130,6 @@ Public Class MannschaftTests
         Return String.Join(",", Mann.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(R) Trim(CStr(R.Cells(1).Value & ""))))
     End Function
 
-    Private Shared Sub Bild(ByVal Name As String)
-        Application.DoEvents()
-        Diagnostics.Process.Start("import", "-window root /tmp/w10/" & Name & ".png").WaitForExit()
-    End Sub
-
     <Fact>
     Public Sub Zwei_Mannschaften_Spieler_zugeteilt_eine_umbenannt_eine_gelöscht_und_wieder_geöffnet()
         TagMitSpielern(4, 2, 0)
@@ -148,7 +143,6 @@ Public Class MannschaftTests
                     NeueMannschaft()
                     Teile("Spieler C", 0)
                     Teile("Spieler D", 1)
-                    Bild("m1")
                     WähleMannschaft("Alpha")
                     Assert.Equal("Spieler A,Spieler B", Aufstellung())
                     WähleMannschaft("Beta")
@@ -159,7 +153,6 @@ Public Class MannschaftTests
                     Mann.B_lösch.PerformClick()
                     Assert.Equal(New Object() {"Gamma"}, Mann.ComboBox1.Items.Cast(Of Object).Select(Function(x) CObj(RTrim(x))).ToArray())
                     Mann.TStreichergebnis.Text = "1"
-                    Bild("m2")
                     Mann.Command10.PerformClick()
                 End Sub)
         Assert.Equal(0, Namen.Count)
@@ -291,7 +284,6 @@ Public Class MannschaftTests
                     Next
                     Loch.T_MannschaftA.Text = "Nord"
                     Loch.T_MannschaftB.Text = "Süd"
-                    Bild("l1")
                     Assert.Equal("Spieler A-Spieler E,Spieler B-Spieler F,Spieler C-Spieler G,Spieler D-Spieler H", Paarungen())
                     Loch.Command10.PerformClick()
                 End Sub)
