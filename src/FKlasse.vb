@@ -458,7 +458,8 @@ Partial Friend Class FKlasse
 
     Private Sub HoleWerte()
         ' Shows the stored limits of the current group and class count; Sperre keeps the
-        ' SelectedIndexChanged handlers from adjusting while the boxes are set.
+        ' SelectedIndexChanged handlers from adjusting while the boxes are set, so the player
+        ' counts are refreshed here once the limits stand.
         Dim k As Short, j As Single, AltSperre As Boolean
         AltSperre = Sperre
         Sperre = True
@@ -471,6 +472,7 @@ Partial Friend Class FKlasse
             End If
         Next k
         Sperre = AltSperre
+        Spielerzahl()
     End Sub
 
     Private Sub HoleLetzteWerte()

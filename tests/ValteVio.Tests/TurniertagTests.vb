@@ -180,19 +180,26 @@ Public Class TurniertagTests
             command.ExecuteNonQuery()
         Next
         ' Menü "Turniertag", "Einzelwertung" (Command6): berechnen, speichern; danach speichert FTag den Tag.
+        ' Die Spielerzahlen folgen dem Wechsel Damen/Herren und der Berechnung.
+        Dim Herren As String = "", Gezaehlt As String = ""
         Antworte("FTag", Sub()
                      Dim F = ValteVio.My.MyProject.Forms.FTag
                      Antworte("FKlasse", Sub()
                                              Dim K = ValteVio.My.MyProject.Forms.FKlasse
+                                             K.Option2.Checked = True         ' Herren, wie die Damen eine Klasse
+                                             Herren = K._TSpieler_0.Text
                                              K.Check1.Checked = True          ' alle Spieler zusammen
                                              K._Klasse_2.Checked = True       ' drei Klassen
                                              K.Command3.PerformClick()        ' Berechnen
+                                             Gezaehlt = K._TSpieler_0.Text & "," & K._TSpieler_1.Text & "," & K._TSpieler_2.Text
                                              K.Command1.PerformClick()        ' Speichern
                                          End Sub)
                      F.Command6.PerformClick()
                      F.Command1.PerformClick()
                  End Sub)
         Programm.MnuTag.PerformClick()
+        Assert.Equal("3", Herren)
+        Assert.Equal("3,2,2", Gezaehlt)
         Dim Zeile As String = "SELECT * FROM Datum WHERE FileNr = " & Val(File) & " AND TurnierNr = 1"
         Assert.Equal(3L, CLng(Werte(Zeile, "KlasseMe")(0)))
         Assert.Equal(6.0, CDbl(Werte(Zeile, "KlHandiME_0")(0)))
