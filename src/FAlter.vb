@@ -54,8 +54,9 @@ Partial Class FAlter
 		command.Parameters.AddWithValue("@TurnierNr", TurnAktuellNr)
 		command.ExecuteNonQuery()
 		command.Parameters.Clear()
+		' Only rows that are saved (with a Langform) count towards the numbering.
 		For Each Reihe As DataGridViewRow In Grid1.Rows
-			If Not Reihe.IsNewRow Then MaxKlasse = Math.Max(MaxKlasse, Zahl(Reihe.Cells(0).Value))
+			If Not Reihe.IsNewRow AndAlso Trim(CStr(Reihe.Cells(1).Value & "")) <> "" Then MaxKlasse = Math.Max(MaxKlasse, Zahl(Reihe.Cells(0).Value))
 		Next
 		For Each Reihe As DataGridViewRow In Grid1.Rows
 			If Reihe.IsNewRow Then Continue For

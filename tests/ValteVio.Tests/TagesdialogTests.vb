@@ -76,11 +76,13 @@ Public Class TagesdialogTests
         Assert.Equal(78, Herren.PPar)
     End Sub
 
+    ' Eine Zeile ohne Langform wird nicht gespeichert und zählt nicht in die Nummerierung.
     <Fact>
     Public Sub Zwei_Altersklassen_erscheinen_im_Klassenfilter_der_Ergebnisse()
         Dim F = ValteVio.My.MyProject.Forms.FAlter
         Bediene(F, Sub()
                        F.Grid1.Rows.Clear()
+                       F.Grid1.Rows.Add(New Object() {120, "", "", 0, 0, 0})
                        F.Grid1.Rows.Add(New Object() {Nothing, "Jugend", "Jug", 2, 0, 18})
                        F.Grid1.Rows.Add(New Object() {Nothing, "Senioren", "Sen", 2, 50, 99})
                        F.Command1.PerformClick()
