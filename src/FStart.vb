@@ -226,6 +226,10 @@ Friend Class FStart
         TNr = TurnAktuellNr
         Tage.Initialize()
         Tage.Turnier = ""
+        ' Vorgaben, wie FTag und FKlasse sie zeigen: Teilfaktor 1/1, Spielart Z
+        Tage.RG(1) = 1 : Tage.RG(2) = 1
+        Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
         ' Ein Folgetag übernimmt die Turnierdaten des letzten Tages (Turnierart usw.)
         If Vorher > 0 And Exists("Datum." & File) Then
             Dim Alt As DatumTyp, i As Short
@@ -255,8 +259,8 @@ Friend Class FStart
         FileClose(1)
 
         NeuesTurnier = True
+        ' Die Turnierart des ersten Tages hat FUmBlatt in TurnierCombo gelegt
         ErstesTurnier = (Vorher = 0)
-        TurnierCombo = 0
         DtMng = Nothing
         NeuerTag = TurnAktuellNr
     End Function
@@ -460,8 +464,14 @@ Friend Class FStart
 #Region "Menü Turnier"
     Private Sub MnuNeuerTag_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuNeuerTag.Click
         Dim TNr As Short
-        TNr = NeuerTag()
         Me.TopMost = False
+        ' Der erste Tag einer Serie wählt zuerst die Turnierart der Serie
+        If AnzahlTage() = 0 Then
+            Dim Art As System.Windows.Forms.DialogResult = FUmBlatt.ShowDialog()
+            My.Forms.FUmBlatt = Nothing
+            If Art <> System.Windows.Forms.DialogResult.OK Then Exit Sub
+        End If
+        TNr = NeuerTag()
         FTag.ShowDialog()
         My.Forms.FTag = Nothing
         ' FTag hat gespeichert, wenn der Tag in der Datenbank steht

@@ -8,7 +8,7 @@ Public Class TurniertagTests
     Inherits ProgrammTest
 
     ' Führt Aktion aus, sobald der Dialog Fenster sichtbar ist (ein Timer tickt in dessen Schleife).
-    Private Shared Sub Antworte(ByVal Fenster As String, ByVal Aktion As Action)
+    Private Shared Function Antworte(ByVal Fenster As String, ByVal Aktion As Action) As System.Windows.Forms.Timer
         Dim T As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler T.Tick, Sub()
                                For Each F As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
@@ -21,7 +21,8 @@ Public Class TurniertagTests
                                Next
                            End Sub
         T.Start()
-    End Sub
+        Return T
+    End Function
 
     ' Die Platzzuordnung des Tages, wie FPLatzzuordnung sie schreibt: ein Platz, zwei Neunen.
     Private Shared Sub SchreibePlatzOrd()
@@ -43,6 +44,21 @@ Public Class TurniertagTests
         FileClose(9)
     End Sub
 
+    ' Speichert den Tag (Command1). Lehnt FTag mit einer Meldung ab, wird sie beantwortet, der Tag
+    ' verworfen (Command2) und der Titel der Meldung zurückgegeben.
+    Private Shared Function Speichere(ByVal F As FTag) As String
+        Dim Meldung As String = ""
+        Dim Frage = Antworte("MessageBoxForm", Sub()
+                                                   For Each M As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                                       If M.GetType().Name = "MessageBoxForm" Then Meldung = M.Text : M.DialogResult = System.Windows.Forms.DialogResult.OK : Exit For
+                                                   Next
+                                               End Sub)
+        F.Command1.PerformClick()
+        Frage.Dispose()
+        If Meldung <> "" Then F.Command2.PerformClick()
+        Return Meldung
+    End Function
+
     Private Shared Function Tag1() As DatumTyp
         Dim Tage As DatumTyp
         FileOpen(9, "Datum.dat", OpenMode.Random, , , Len(Tage))
@@ -51,14 +67,18 @@ Public Class TurniertagTests
         Return Tage
     End Function
 
-    ' Neuer Tag aus dem Menü "Neuer Tag": Name, Datum, Turnierart, Stechregel, Rundenbegrenzung.
+    ' Neuer Tag aus dem Menü "Neuer Tag": die Turnierart der neuen Serie in FUmBlatt, dann in FTag
+    ' Name, Datum, Stechregel, Rundenbegrenzung.
     Private Shared Sub LegeTagAn(ByVal Name As String, Optional ByVal Art As Integer = 2)
         Programm.NeueSerie("Serie " & Name)
+        Antworte("FUmBlatt", Sub()
+                                 ValteVio.My.MyProject.Forms.FUmBlatt.List1.SelectedIndex = Art
+                                 ValteVio.My.MyProject.Forms.FUmBlatt.Command1.PerformClick()
+                             End Sub)
         Antworte("FTag", Sub()
                      Dim F = ValteVio.My.MyProject.Forms.FTag
                      F.Text1.Text = Name
                      F.DatumP.Value = New Date(2024, 5, 18)
-                     F.Combo2.SelectedIndex = Art
                      F.RBStechenSchwer.Checked = True
                      F._Text5_0.Text = "3"
                      F._Text5_1.Text = "4"
@@ -98,6 +118,7 @@ Public Class TurniertagTests
     Public Sub Neuer_Tag_nimmt_kein_Datum_vor_2016()
         Programm.NeueSerie("Alt")
         Dim Abgelehnt As Boolean
+        Antworte("FUmBlatt", Sub() ValteVio.My.MyProject.Forms.FUmBlatt.Command1.PerformClick())
         Antworte("FTag", Sub()
                      Dim F = ValteVio.My.MyProject.Forms.FTag
                      Try
@@ -111,6 +132,73 @@ Public Class TurniertagTests
         Assert.True(Abgelehnt)
         ' Abgebrochen: kein Tag in der Datenbank
         Assert.Empty(Werte("SELECT TurnierNr FROM Datum WHERE FileNr = " & Val(File), "TurnierNr"))
+    End Sub
+
+    ' Der erste Tag einer neuen Serie fragt nach der Turnierart (Abbrechen legt keinen Tag an); FTag
+    ' zeigt sie und speichert den Tag mit dem Teilfaktor, den NeuerTag vorgibt. Ein Folgetag fragt
+    ' nicht und behält die Art der Serie.
+    <Fact>
+    Public Sub Erster_Tag_waehlt_die_Turnierart_Folgetag_behaelt_sie()
+        Programm.NeueSerie("Vierer-Serie")
+        Antworte("FUmBlatt", Sub() ValteVio.My.MyProject.Forms.FUmBlatt.Command2.PerformClick())
+        Dim TagOffen As Boolean
+        Dim Ohne = Antworte("FTag", Sub()
+                                        TagOffen = True
+                                        ValteVio.My.MyProject.Forms.FTag.Command2.PerformClick()
+                                    End Sub)
+        Programm.MnuNeuerTag.PerformClick()
+        Ohne.Dispose()
+        Assert.False(TagOffen)
+        Assert.Empty(Werte("SELECT TurnierNr FROM Datum WHERE FileNr = " & Val(File), "TurnierNr"))
+        Assert.Equal(0, TurnAktuellNr)
+
+        Dim Gezeigt As String = "", Meldung As String = ""
+        Antworte("FUmBlatt", Sub()
+                                 ValteVio.My.MyProject.Forms.FUmBlatt.List1.SelectedIndex = 3
+                                 ValteVio.My.MyProject.Forms.FUmBlatt.Command1.PerformClick()
+                             End Sub)
+        Antworte("FTag", Sub()
+                     Dim F = ValteVio.My.MyProject.Forms.FTag
+                     Gezeigt = F.Label14.Text & " " & F._Text5_0.Text & "/" & F._Text5_1.Text
+                     F.Text1.Text = "Vierer-Preis"
+                     SchreibePlatzOrd()
+                     Meldung = Speichere(F)
+                 End Sub)
+        Programm.MnuNeuerTag.PerformClick()
+        Assert.Equal("Vierer 1/1", Gezeigt)
+        Assert.Equal("", Meldung)
+        Dim Zeile As String = "SELECT * FROM Datum WHERE FileNr = " & Val(File) & " AND TurnierNr = 1"
+        Assert.Equal({3L, 2L, 1L, 1L}, {"Turnierart", "Teilnehmer", "RG_1", "RG_2"}.Select(Function(S) CLng(Werte(Zeile, S)(0))).ToArray())
+
+        Dim Art As Integer = -1, Frei As Boolean = True
+        Antworte("FTag", Sub()
+                     Dim F = ValteVio.My.MyProject.Forms.FTag
+                     Art = F.Combo2.SelectedIndex : Frei = F.Combo2.Enabled
+                     F.Command2.PerformClick()
+                 End Sub)
+        Programm.MnuNeuerTag.PerformClick()
+        Assert.Equal(3, Art)
+        Assert.False(Frei)
+    End Sub
+
+    ' Ein Einzeltag speichert den CR-Ausgleich "in den Brutto-Unterschied einrechnen": FTag verlangt
+    ' dafür die Spielart Z in allen Klassen, die NeuerTag vorgibt.
+    <Fact>
+    Public Sub Einzeltag_speichert_CR_Ausgleich_im_Brutto_Unterschied()
+        Programm.NeueSerie("Einzelserie")
+        Dim Meldung As String = ""
+        Antworte("FUmBlatt", Sub() ValteVio.My.MyProject.Forms.FUmBlatt.Command1.PerformClick())
+        Antworte("FTag", Sub()
+                     Dim F = ValteVio.My.MyProject.Forms.FTag
+                     F.Text1.Text = "Monatspreis"
+                     F.CheckCRAusgleich.Checked = True
+                     F.OptBruttounterschied.Checked = True
+                     SchreibePlatzOrd()
+                     Meldung = Speichere(F)
+                 End Sub)
+        Programm.MnuNeuerTag.PerformClick()
+        Assert.Equal("", Meldung)
+        Assert.Equal(2L, CLng(Werte("SELECT CrAusgleich FROM Datum WHERE FileNr = " & Val(File) & " AND TurnierNr = 1", "CrAusgleich")(0)))
     End Sub
 
     <Fact>
