@@ -232,7 +232,7 @@ Partial Friend Class FJahreswertung
 			Case System.Windows.Forms.Keys.Escape
 				' TopMost on FStart is cleared before this form is disposed.
 				FStart.TopMost = False
-				Me.Dispose()
+				Me.Close()
 		End Select
 	End Sub
 	

@@ -243,7 +243,7 @@ Partial Friend Class FJahreswertung
                     Next i
                 Case 4
                     ' Tag 4 closes the form.
-                    Dispose()
+                    Close()
             End Select
         End With
     End Sub

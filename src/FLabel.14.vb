@@ -73,7 +73,7 @@ Partial Class FLabel
 
 		FStart.TopMost = False
 		FStartliste.Dispose()
-		Me.Dispose()
+		Me.Close()
 	End Sub
 
 	Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click

@@ -279,7 +279,7 @@ Partial Friend Class FLochMannschaft
 		UnloadperCommand = True
 		If GChange Then speicherTeams()
 		FStart.TopMost = False
-		Dispose()
+		Close()
 		Renamed = Nothing
 	End Sub
 	

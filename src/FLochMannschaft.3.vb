@@ -259,18 +259,18 @@ Partial Friend Class FLochMannschaft
         End While
         dataReader.Close()
         ITErfolg = False
-        ' Both failure paths dispose the form and leave at once. Nothing after this may run on a
-        ' disposed form.
+        ' Both failure paths close the form and leave at once. Nothing after this may run on a
+        ' closed form.
         If Not Initialisiere(ITErfolg, False) Then
             Tag = "1"
-            Me.Dispose()
+            Me.Close()
             Exit Sub
         End If
 
         If Not ITErfolg Then
             Tag = "1"
             System.Windows.Forms.Cursor.Current = Cursors.Default
-            Me.Dispose()
+            Me.Close()
             Exit Sub
         End If
 

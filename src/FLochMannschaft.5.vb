@@ -204,14 +204,13 @@ ende:
     End Function
 
     ''' <summary>
-    ''' When ITErfolg is set and the close did not come from a command, closing is cancelled and
-    ''' routed through Command10 instead.
+    ''' When ITErfolg is set and the close did not come from a command, closing is routed through
+    ''' Command10.
     ''' </summary>
     Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim Cancel As Short = e.Cancel
         If UnloadperCommand = False Then
             If ITErfolg Then
-                e.Cancel = True
                 Command10.PerformClick()
             End If
         End If

@@ -89,16 +89,16 @@ Partial Friend Class FMannschaft
         ITErfolg = False
 
         ' If Initialisiere returns False, or leaves ITErfolg False, the form sets Tag to "1" and
-        ' disposes itself, and the rest of the setup is skipped.
+        ' closes itself, and the rest of the setup is skipped.
         If Initialisiere(ITErfolg, False) = False Then
             Me.Tag = "1"
-            Me.Dispose()
+            Me.Close()
         Else
             If ITErfolg = False Then
 
                 Me.Tag = "1"
                 Cursor.Current = Cursors.Default
-                Me.Dispose()
+                Me.Close()
                 Exit Sub
             End If
 

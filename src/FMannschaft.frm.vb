@@ -500,10 +500,9 @@ Partial Friend Class FMannschaft
 
     Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim x As Short = CShort(e.Cancel)
-        ' A close that does not come from a command is cancelled and sent through Command10, so
-        ' closing takes the same path as that button.
+        ' A close that does not come from a command is sent through Command10, so closing takes the
+        ' same path as that button.
         If UnloadperCommand = False And ITErfolg Then
-            e.Cancel = True
             Command10.PerformClick()
         End If
     End Sub

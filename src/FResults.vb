@@ -150,7 +150,7 @@ Partial Class FResults
 		FileClose(n)
 
 		DatenChange = True
-		Me.Hide()
+		Me.Close()
 		Call FSucheingabe.LoeschEintrag()
 	End Sub
 End Class

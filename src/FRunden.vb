@@ -115,7 +115,7 @@ Partial Class FRunden
 	End Function
 
 	Private Sub Command2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command2.Click
-		Me.Hide()
+		Me.Close()
 	End Sub
 
 End Class

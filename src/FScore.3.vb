@@ -246,7 +246,7 @@ Partial Friend Class FScore
         Stechen = Nothing
         Me.Tag = "1"
         FStart.TopMost = False
-        Me.Hide()
+        Me.Close()
         Me.Refresh()
 
         Call LeereFScore()
@@ -279,7 +279,7 @@ Partial Friend Class FScore
     ''' </summary>
     Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
         FStart.TopMost = False
-        Me.Hide()
+        Me.Close()
         Call LeereFScore()
         Call FSucheingabe.LoeschEintrag()
     End Sub

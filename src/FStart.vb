@@ -319,6 +319,8 @@ Friend Class FStart
     Public Sub PruefToolbar()
         Dim Serie As Boolean = (File <> "")
         Dim Tag As Boolean = Serie And TurnAktuellNr > 0
+        ' Die Ergebnisliste wertet die Scorekarten des Tages aus (Spiel.dat)
+        Dim Karten As Boolean = Tag AndAlso Exists("Spiel.dat")
         MnuNeuerTag.Enabled = Serie
         MnuKille.Enabled = Serie
         MnuJahr.Enabled = Serie
@@ -335,12 +337,12 @@ Friend Class FStart
         MnuScoreNeu.Enabled = Tag
         MnuScoreKorr.Enabled = Tag
         MnuScoreLösch.Enabled = Tag
-        MnuVierer.Enabled = Tag
+        MnuVierer.Enabled = Karten
         TB_Tag.Enabled = Tag
         TB_Teilnehmer.Enabled = Tag
         TB_Startliste.Enabled = Tag
         TB_Score.Enabled = Tag
-        TB_Vierer.Enabled = Tag
+        TB_Vierer.Enabled = Karten
     End Sub
 
     ''' <summary>
@@ -569,6 +571,7 @@ Friend Class FStart
         ChDir(TempO)
         MFlag = Flag
         ErzeugeFScore(IIf(TagDaten()._9Lochturnier, 9, 18))
+        PruefToolbar()
     End Sub
 
     Private Sub MnuScoreNeu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuScoreNeu.Click, TB_Score.Click

@@ -440,16 +440,16 @@ Partial Class FStartliste
 
         If Initialisiere(ITErfolg, False) = False Then
 
-            ' Tag "1" marks that the form was disposed during loading.
+            ' Tag "1" marks that the form was closed during loading.
             Me.Tag = "1"
-            Me.Dispose()
+            Me.Close()
             Exit Sub
         End If
         If ITErfolg = False Then
 
             Me.Tag = "1"
             System.Windows.Forms.Cursor.Current = Cursors.Default
-            Me.Dispose()
+            Me.Close()
             Exit Sub
         End If
 

@@ -71,10 +71,8 @@ Partial Friend Class FStartliste
   End Sub
   Private Sub FStartliste_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
     Dim Cancel As Short = eventArgs.Cancel
-    ' A close that did not come from a command, once ITErfolg is set, is cancelled and sent
-    ' through Command10 instead.
+    ' A close that did not come from a command, once ITErfolg is set, is sent through Command10.
     If Not UnloadperCommand And ITErfolg Then
-      eventArgs.Cancel = True
       Command10.PerformClick()
     End If
   End Sub

@@ -529,7 +529,7 @@ nextDR:
 		' The list is saved only when it was changed and not deleted.
 		If GChange And Not Gelöscht Then Call speicherStartliste()
 		FStart.TopMost = False
-		Me.Hide()
+		Me.Close()
 	End Sub
     Private Sub Command11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command11.Click
         Dim Antwort As String

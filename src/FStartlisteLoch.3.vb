@@ -308,14 +308,13 @@ TeilStart:
     End Sub
     Private Sub Command10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command10.Click
         UnloadperCommand = True
-        ' Saves only when something changed and the list was not deleted. The form is hidden, not
-        ' closed.
+        ' Saves only when something changed and the list was not deleted.
         If GChange And Not Gelöscht Then
             speicherStartliste()
         End If
 
         FStart.TopMost = False
-        Me.Hide()
+        Me.Close()
 
     End Sub
     Public Sub speicherStartliste()

@@ -375,10 +375,9 @@ Partial Friend Class FStartlisteLoch
 	Private Sub FStartlisteLoch_Closing(ByVal eventSender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 		Dim CListe_Cancel As Short
 		CListe_Cancel = e.Cancel
-		' While ITErfolg is set, an ordinary close is cancelled and goes through Command10. Only
-		' UnloadperCommand lets the form close directly.
+		' While ITErfolg is set, an ordinary close goes through Command10. Only UnloadperCommand
+		' lets the form close directly.
 		If UnloadperCommand Or Not (ITErfolg) Then Exit Sub
-		e.Cancel = True
 		Command10.PerformClick()
 	End Sub
 

@@ -606,7 +606,7 @@ Partial Friend Class FTag
         '
         NeuesTurnier = False
         My.Forms.FStart.TopMost = False
-        Me.Hide()
+        UnloadperCommandTag = True : Me.Close()
         Mannschaftserz = Nothing
         File10 = Nothing
 

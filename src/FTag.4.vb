@@ -262,7 +262,7 @@ Partial Friend Class FTag
 		Tag = "Abbruch"
 		NeuesTurnier = False
 		FStart.TopMost = True
-		Hide()
+		Close()
 	End Sub
 	
 	Private Sub FTag_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
@@ -520,14 +520,14 @@ Partial Friend Class FTag
 	End Sub
 	
 	''' <summary>
-	''' A close not started by Command2 is cancelled and sent through Command2, so the discard
-	''' question is asked on every path.
+	''' A close not started by Command2 is sent through Command2, so the discard question is asked
+	''' on every path; it is cancelled only when Command2 keeps the form open.
 	''' </summary>
 	Private Sub FTag_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
 		Dim Cancel As Short = e.Cancel
 		If Not UnloadperCommandTag Then
-			e.Cancel = True
 			Command2.PerformClick()
+			e.Cancel = Not UnloadperCommandTag
 		Else
 			NeuesTurnier = False
 		End If

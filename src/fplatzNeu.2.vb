@@ -406,7 +406,7 @@ Partial Class fplatzNeu
             ' Otherwise the form is reset for the next entry.
             If MODULE1.MFlag = 12 Then
                 Me.Tag = RTrim(Platz.Name)
-                Me.Hide()
+                Me.Close()
             Else
                 Mnu_Neu.PerformClick() 'Neuen / Abgeänderten Platz aufnehmen
             End If

@@ -330,9 +330,6 @@ Partial Friend Class fplatzNeu
         If MFlag <> 12 Then
             FStart.TopMost = False
             Me.Dispose()
-        Else
-            e.Cancel = True
-            Me.Hide()
         End If
     End Sub
 

@@ -679,10 +679,10 @@ Partial Friend Class fplatzNeu
 		' it. Otherwise it is disposed.
 		If MFlag = 12 Then
 			Me.Tag = ""
-			Me.Hide()
+			Me.Close()
 		Else
 			My.Forms.FStart.TopMost = False
-			Me.Dispose()
+			Me.Close()
 		End If
 		
 	End Sub

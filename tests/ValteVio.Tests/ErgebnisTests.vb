@@ -138,6 +138,8 @@ Public Class ErgebnisTests
         AddHandler System.Windows.Forms.Application.ThreadException, H
         Uhr.Start()
         Melder.Start()
+        ' Die Karten schrieb der Test selbst: das Menü prüft sie, wie beim Aktivieren des Hauptfensters
+        Programm.PruefToolbar()
         Programm.MnuVierer.PerformClick()
         Uhr.Stop()
         Melder.Stop()

@@ -18,6 +18,56 @@ Public Class StartTests
         Assert.False(System.IO.File.Exists(TempO & "/Datum.dat"))
         Assert.True(System.IO.File.Exists(TempO & "/SiegerNeu.docx"))
     End Sub
+    ' Die Dialoge aus FStarts Menü (echtes ShowDialog über dem sichtbaren Hauptfenster) enden mit
+    ' ihrem eigenen Knopf; danach ist das Hauptfenster wieder bedienbar. Unter Mono bleibt es
+    ' gesperrt, wenn ein Dialog sich versteckt oder verwirft, statt sich zu schließen.
+    <Fact>
+    Public Sub Dialoge_aus_dem_Menü_geben_das_Hauptfenster_wieder_frei()
+        Dim Meldung As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler Meldung.Tick, Sub()
+                                     For Each F As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                         If F.GetType().Name = "MessageBoxForm" Then F.DialogResult = System.Windows.Forms.DialogResult.OK : Exit For
+                                     Next
+                                 End Sub
+        Meldung.Start()
+        Try
+            Programm.Show()     ' Load startet das Programm, Shown zeigt die Demo-Meldung
+            Programm.NeueSerie("Dialogende")
+            Bediene(Programm.MnuNeuerTag, Function() ValteVio.My.MyProject.Forms.FTag,
+                    Sub()
+                        Dim F = ValteVio.My.MyProject.Forms.FTag
+                        F.Text1.Text = "Erster Tag"
+                        F._Text5_0.Text = "3"
+                        F._Text5_1.Text = "4"
+                        SchreibeTestplatz(TurnAktuellNr)
+                        F.Command1.PerformClick()    ' Speichern
+                    End Sub)
+            Assert.True(Programm.Enabled)
+            Assert.Equal("Erster Tag", RTrim(Werte("SELECT Turnier FROM Datum WHERE FileNr = " & Val(File), "Turnier")(0)))
+            Assert.False(Programm.MnuVierer.Enabled)    ' die Ergebnisliste erst mit Scorekarten (Spiel.dat)
+            Bediene(Programm.MnuTag, Function() ValteVio.My.MyProject.Forms.FTag, Sub() ValteVio.My.MyProject.Forms.FTag.Command2.PerformClick())   ' Abbrechen
+            Assert.True(Programm.Enabled)
+            Bediene(Programm.MnuPlätze, Function() ValteVio.My.MyProject.Forms.fplatzNeu, Sub() ValteVio.My.MyProject.Forms.fplatzNeu.Button1.PerformClick())   ' Zurück
+            Assert.True(Programm.Enabled)
+        Finally
+            Meldung.Dispose()
+            Programm.Hide()
+        End Try
+    End Sub
+
+    ' Öffnet den Dialog über den Menüpunkt und bedient ihn, sobald er sichtbar ist.
+    Private Shared Sub Bediene(ByVal Menü As System.Windows.Forms.ToolStripMenuItem, ByVal Dialog As Func(Of System.Windows.Forms.Form), ByVal Tu As Action)
+        Dim T As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler T.Tick, Sub()
+                               If Not Dialog().Visible Then Exit Sub
+                               T.Stop()
+                               Tu()
+                           End Sub
+        T.Start()
+        Menü.PerformClick()
+        T.Dispose()
+    End Sub
+
     ' Eine neue Serie und ein neuer Tag wie über das Menü, gespeichert wie FTag speichert
     ' (Speicher_Datum); geschlossen und wieder geöffnet nennt die Titelzeile beide.
     <Fact>
