@@ -27,6 +27,7 @@ Public Class StartTests
         AddHandler Meldung.Tick, Sub()
                                      For Each F As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
                                          If F.GetType().Name = "MessageBoxForm" Then F.DialogResult = System.Windows.Forms.DialogResult.OK : Exit For
+                                         If TypeOf F Is FUmBlatt AndAlso F.Visible Then CType(F, FUmBlatt).Command1.PerformClick() : Exit For   ' Turnierart Einzel
                                      Next
                                  End Sub
         Meldung.Start()
