@@ -153,7 +153,7 @@ Partial Friend Class FLabel
 				druck.PrinterSettings.PrinterName = PrinterName
 			End If
 			' Die Ausrichtung der Seite gilt für den ganzen Druck (Mono legt sie beim Druckbeginn fest)
-			druck.DefaultPageSettings.Landscape = RB_A4.Checked
+			DruckFormat(druck, RB_A4.Checked)
 			If PrinterTrue = True Then
 				druck.Print()
 			Else

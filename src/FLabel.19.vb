@@ -95,7 +95,7 @@ Paperdruck:
         On Error GoTo Err_Print
         If PrinterName <> "" Then PD_Erfassung.PrinterSettings.PrinterName = PrinterName
         ' Die Ausrichtung der Seite gilt für den ganzen Druck (Mono legt sie beim Druckbeginn fest)
-        PD_Erfassung.DefaultPageSettings.Landscape = RB_ErfassA4.Checked
+        DruckFormat(PD_Erfassung, RB_ErfassA4.Checked)
         ' Without a direct print, the document is shown in the preview form instead.
         If PrinterTrue Then
             PD_Erfassung.Print()

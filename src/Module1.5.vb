@@ -304,12 +304,26 @@ Partial Module MODULE1
     End Sub
 
     ' Unter Mono bleibt PageSettings.PrintableArea leer (0 × 0): dann ist es das ganze Blatt im gewählten
-    ' Format, in 1/100 Zoll, hochkant gemessen (quer ist Height die lange Seite, wie FLabels Querseiten sie lesen). Aufruf in QueryPageSettings nach der Papierwahl.
+    ' Format, in 1/100 Zoll, hochkant gemessen (quer ist Height die lange Seite, wie FLabels Querseiten sie lesen, auch
+    ' beim gedrehten Blatt aus DruckFormat). Aufruf in QueryPageSettings nach der Papierwahl.
     Public Sub Druckbereich(ByVal Seite As System.Drawing.Printing.PageSettings)
         If Not Seite.PrintableArea.IsEmpty Then Exit Sub
         Dim B As System.Drawing.Printing.PaperSize = Seite.PaperSize
-        Dim Bereich As New System.Drawing.RectangleF(0, 0, B.Width, B.Height)
+        Dim Bereich As New System.Drawing.RectangleF(0, 0, Math.Min(B.Width, B.Height), Math.Max(B.Width, B.Height))
         GetType(System.Drawing.Printing.PageSettings).GetField("printableArea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(Seite, Bereich)
+    End Sub
+
+    ' Hoch- oder Querformat für den ganzen Druck. Mono legt die Seite beim Druckbeginn nach DefaultPageSettings fest
+    ' und gibt Landscape an CUPS weiter, das dann jede Seite nach der ersten um 90° gedreht ablegt; unter Mono ist das
+    ' Querformat darum ein Blatt mit getauschter Breite und Höhe, ohne Landscape.
+    Public Sub DruckFormat(ByVal Druck As System.Drawing.Printing.PrintDocument, ByVal Quer As Boolean)
+        Dim B As System.Drawing.Printing.PaperSize = Druck.DefaultPageSettings.PaperSize
+        If Not UnterMono Then
+            Druck.DefaultPageSettings.Landscape = Quer
+            Exit Sub
+        End If
+        Druck.DefaultPageSettings.Landscape = False
+        If Quer <> (B.Width > B.Height) Then Druck.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize(B.PaperName, B.Height, B.Width)
     End Sub
 
     ' Text auf einer Druckseite. Unter Mono (libgdiplus) setzt DrawString den Text in Geräteeinheiten, gleich welche
