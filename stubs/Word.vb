@@ -3,8 +3,8 @@
 ' A document holds its paragraphs, tables (with cells) and shapes (text boxes, pictures) and their
 ' text. Open reads a .docx (WordprocessingML: paragraphs, tables, text boxes) or an HTML file this
 ' stand-in wrote; SaveAs writes HTML (format 8) or .docx (format 0); PrintOut prints the text plainly
-' on the default printer. Formatting (font, colour, borders, widths) is only stored, except bold and
-' paragraph alignment, which the HTML and the printout show.
+' on the default printer. Formatting (font, colour, borders) is only stored; bold, paragraph alignment
+' and column widths show in the HTML and the printout, the left margin in the printout.
 Option Strict Off
 Option Explicit On
 
@@ -1050,6 +1050,9 @@ Namespace Global.Microsoft.Office.Interop.Word
                 Else
                     Dim Tab As Table = DirectCast(O, Table)
                     Dim E As New XElement("table")
+                    If Tab.Breiten.Exists(Function(B) B > 0) Then
+                        E.Add(New XElement("colgroup", Tab.Breiten.Select(Function(B) New XElement("col", If(B > 0, New XAttribute("style", "width: " & Str(B).Trim() & "pt"), Nothing)))))
+                    End If
                     For Each Zeile As Row In Tab.Zeilen
                         Dim Tr As New XElement("tr")
                         For Each Z As Cell In Zeile.Zellen
@@ -1140,7 +1143,10 @@ Namespace Global.Microsoft.Office.Interop.Word
                         End While
                         Spalten = Math.Max(Spalten, Zeile.Zellen.Count)
                     Next
-                    For i As Integer = 1 To Spalten : Tab.Breiten.Add(0) : Next
+                    Dim Cols As List(Of XElement) = E.Elements("colgroup").Elements("col").ToList()
+                    For i As Integer = 1 To Spalten
+                        Tab.Breiten.Add(If(i <= Cols.Count AndAlso Cols(i - 1).Attribute("style") IsNot Nothing, CSng(Val(Cols(i - 1).Attribute("style").Value.Replace("width:", ""))), 0))
+                    Next
                     Behälter.Add(Tab)
                 End If
             Next
@@ -1152,10 +1158,12 @@ Namespace Global.Microsoft.Office.Interop.Word
         Private ReadOnly mZeilen As New List(Of Object)   ' Paragraph, or Row with its table
         Private ReadOnly mTabelleVon As New Dictionary(Of Row, Table)
         Private ReadOnly mNurErsteSeite As Boolean
+        Private ReadOnly mLinks As Single               ' the document's left margin in points
         Private mNächste As Integer
 
         Friend Sub New(Doc As Document, NurErsteSeite As Boolean)
             mNurErsteSeite = NurErsteSeite
+            mLinks = Doc.PageSetup.LeftMargin
             For Each S As Shape In Doc.ShapeListe
                 If S.Bild Is Nothing Then Sammle(S.TextFrame.Inhalt)
             Next
@@ -1197,10 +1205,11 @@ Namespace Global.Microsoft.Office.Interop.Word
         End Sub
 
         Private Sub Seite(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs)
-            ' Drawn in points: under Mono a printout places text in points whatever the page unit.
+            ' Drawn in points, from the document's left margin, as wide as the page less both margins; text
+            ' is drawn and measured through the program's print mends (DruckText, DruckMass).
             e.Graphics.PageUnit = System.Drawing.GraphicsUnit.Point
             Dim M As System.Drawing.Rectangle = e.MarginBounds
-            Dim Rand As New System.Drawing.RectangleF(M.Left * 0.72F, M.Top * 0.72F, M.Width * 0.72F, M.Height * 0.72F)
+            Dim Rand As New System.Drawing.RectangleF(mLinks, M.Top * 0.72F, e.PageBounds.Width * 0.72F - 2 * mLinks, M.Height * 0.72F)
             Dim Y As Single = Rand.Top
             While mNächste < mZeilen.Count
                 Dim Höhe As Single = Zeichne(e.Graphics, mZeilen(mNächste), Rand.Left, Y, Rand.Width, False)
@@ -1220,7 +1229,7 @@ Namespace Global.Microsoft.Office.Interop.Word
         ' Text is drawn line by line at a point and cut to the width (no StringFormat, no measuring
         ' with a width: under Mono a printout then draws no more text into rectangles).
         Private Shared Function Passend(G As System.Drawing.Graphics, Text As String, F As System.Drawing.Font, Breite As Single) As String
-            While Text.Length > 0 AndAlso G.MeasureString(Text, F).Width > Breite
+            While Text.Length > 0 AndAlso Global.ValteVio.MODULE1.DruckMass(G, Text, F).Width > Breite
                 Text = Text.Substring(0, Text.Length - 1)
             End While
             Return Text
@@ -1234,8 +1243,8 @@ Namespace Global.Microsoft.Office.Interop.Word
                 Dim Text As String = Passend(G, P.Text.Replace(vbTab, "    "), PF, Breite)
                 Dim H As Single = Zeilenhöhe(PF)
                 Dim Start As Single = X
-                If P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter Then Start = X + (Breite - G.MeasureString(Text, PF).Width) / 2
-                If Malen Then G.DrawString(Text, PF, System.Drawing.Brushes.Black, Start, Y)
+                If P.Alignment = WdParagraphAlignment.wdAlignParagraphCenter Then Start = X + (Breite - Global.ValteVio.MODULE1.DruckMass(G, Text, PF).Width) / 2
+                If Malen Then Global.ValteVio.MODULE1.DruckText(G, Text, PF, System.Drawing.Brushes.Black, Start, Y)
                 Return H
             End If
             Dim Zeile As Row = DirectCast(O, Row)
@@ -1263,7 +1272,7 @@ Namespace Global.Microsoft.Office.Interop.Word
                     Höhe = Math.Max(Höhe, Zeilenhöhe(F) * Absätze.Count + 2)
                     If Malen Then
                         For k As Integer = 0 To Absätze.Count - 1
-                            G.DrawString(Passend(G, Absätze(k).Text.Replace(vbTab, " "), F, W - 4), F, System.Drawing.Brushes.Black, Links + 2, Y + 1 + k * Zeilenhöhe(F))
+                            Global.ValteVio.MODULE1.DruckText(G, Passend(G, Absätze(k).Text.Replace(vbTab, " "), F, W - 4), F, System.Drawing.Brushes.Black, Links + 2, Y + 1 + k * Zeilenhöhe(F))
                         Next
                     End If
                 End If
