@@ -276,10 +276,16 @@ Public Class LabelTests
                      Fl.Tabstrip1.SelectedTab = Fl.TabPage2
                      Fl.Command6.PerformClick()
                  End Sub)
-        Dim Text As String = NeuesPdf(Beginn, "Anna Adler ·")
-        For Each N In {"Anna Adler", "Bernd Berger", "Clara Conrad", "Dora Dietrich", "Waldplatz"}
-            Assert.Contains(N, Text)
+        ' zwei Karten je A4-Seite quer, auch auf Seite 2 beide ganz (Kopf bis Slope)
+        Dim Seiten() As String = NeuesPdf(Beginn, "Anna Adler ·").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
+        Assert.Equal(2, Seiten.Length)
+        For Each N In {"Anna Adler · Stammvorgabe 10 · SpV 10", "Bernd Berger · Stammvorgabe 11 · SpV 11"}
+            Assert.Contains(N, Seiten(0))
         Next
+        For Each N In {"Clara Conrad · Stammvorgabe 12 · SpV 12", "Dora Dietrich · Stammvorgabe 13 · SpV 13"}
+            Assert.Contains(N, Seiten(1))
+        Next
+        Assert.All(Seiten, Sub(S) Assert.Equal(2, S.Split({"Waldplatz · Tee: Gelb · CR 72.0 · Slope 113"}, StringSplitOptions.None).Length - 1))
     End Sub
 
     <Fact>
@@ -300,11 +306,13 @@ Public Class LabelTests
         DemoVers = False : PrinterTrue = True
         Dim Beginn As DateTime = Now.AddSeconds(-1)
         InFLabel(Sub()
-                     Fl.ZahlBögen.Value = 3
+                     Fl.ZahlBögen.Value = 4
                      Fl.Button5.PerformClick()
                  End Sub, Menü:=Programm.MnuErfassung)
-        ' drei Bögen, zwei je A4-Seite: Seite 1 mit zweien, Seite 2 mit einem
+        ' vier Bögen, zwei je A4-Seite quer: auch auf Seite 2 beide ganz (bis zur Spalte Putts rechts,
+        ' zweimal je Bogen)
         Dim Seiten() As String = NeuesPdf(Beginn, "Musterclub Lindenau").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
-        Assert.Equal({2, 1}, Seiten.Select(Function(S) (S.Length - S.Replace("Musterclub Lindenau", "").Length) \ "Musterclub Lindenau".Length).ToArray())
+        Assert.Equal({2, 2}, Seiten.Select(Function(S) S.Split({"Musterclub Lindenau"}, StringSplitOptions.None).Length - 1).ToArray())
+        Assert.Equal({4, 4}, Seiten.Select(Function(S) S.Split({"Putts"}, StringSplitOptions.None).Length - 1).ToArray())
     End Sub
 End Class
