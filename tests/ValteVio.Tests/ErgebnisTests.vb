@@ -302,6 +302,43 @@ Public Class ErgebnisTests
         Assert.Empty(Meldungen)
     End Sub
 
+    ' Die Liste als HTML (FHTMFrage "HTML") in FWeb und dort gedruckt (Drucken, Druckdialog OK): Word
+    ' druckt das gespeicherte Dokument in den Spaltenbreiten, die FWeb setzt. Mit sechzig weiteren
+    ' Spielern geht die Liste auf eine zweite Seite; Namen und Clubs stehen ganz da.
+    <Fact>
+    Public Sub Ergebnisliste_aus_FWeb_gedruckt()
+        Dim Weitere(59, 4) As Object
+        For i As Integer = 0 To 59
+            Weitere(i, 0) = "Brandenburg" & (i + 10) & ", Maximilian" : Weitere(i, 1) = 0 : Weitere(i, 2) = "GC Schlossberg" : Weitere(i, 3) = 36.0! : Weitere(i, 4) = Runde(7)
+        Next
+        LegeTagAn(Weitere)
+        DemoVers = False
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        ÖffneListe(Sub(F)
+                       Dim H As FHTMFrage = ValteVio.My.MyProject.Forms.FHTMFrage
+                       Dim W As FWeb = ValteVio.My.MyProject.Forms.FWeb
+                       Antworte(Function() H.Visible, Sub()
+                                                          H.Option2.Checked = True
+                                                          H.CommandOK.PerformClick()
+                                                      End Sub)
+                       Antworte(Function() W.Visible, Sub()
+                                                          Dim Druckdialog As Func(Of System.Windows.Forms.Form) = Function() System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).FirstOrDefault(Function(D) D.Visible AndAlso D.GetType().Name = "DialogForm")
+                                                          Antworte(Function() Druckdialog() IsNot Nothing, Sub() Druckdialog().AcceptButton.PerformClick())
+                                                          W.Command2.PerformClick()
+                                                          W.Command1.PerformClick()
+                                                      End Sub)
+                       F.Mnu_20.PerformClick()
+                   End Sub)
+        Dim Seiten() As String = NeuesPdf(Beginn, "Clara Christ").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
+        Assert.Equal(2, Seiten.Length)
+        For Each Zeile As String In {"Clara Christ +GC Nord", "Bernd Berg +GC Süd", "Dora Dorn +GC Süd"}
+            Assert.Matches(Zeile, Seiten(0))
+        Next
+        Assert.Equal(60, Seiten.Sum(Function(S) System.Text.RegularExpressions.Regex.Matches(S, "Maximilian Brandenburg\d\d +GC Schlossberg +36\.0").Count))
+        Assert.Matches("Maximilian Brandenburg\d\d +GC Schlossberg", Seiten(1))
+        Assert.Empty(Meldungen)
+    End Sub
+
     ' Schläge je Loch: alle gleich
     Private Shared Function Runde(ByVal Schlag As Short) As Short()
         Return Enumerable.Repeat(Schlag, 18).ToArray()

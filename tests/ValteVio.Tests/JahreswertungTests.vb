@@ -1,3 +1,4 @@
+Imports System.Text.RegularExpressions
 Imports System.Windows.Forms
 Imports Xunit
 
@@ -18,12 +19,6 @@ Public Class JahreswertungTests
 
     Private Shared Function Brutto(ByVal Sp As Integer, ByVal Tag As Integer, ByVal Loch As Integer) As Short
         Return CShort(Karten(Sp, Tag).Substring(Loch, 1))
-    End Function
-
-    Private Shared Function Summe(ByVal Sp As Integer, ByVal Tag As Integer) As Short
-        Dim S As Short
-        For L As Integer = 0 To 17 : S += Brutto(Sp, Tag, L) : Next
-        Return S
     End Function
 
     Private FileNr As Short
@@ -80,39 +75,44 @@ Public Class JahreswertungTests
         FileGet(1, Tage, 1)
         FileClose(1)
         For Sp As Integer = 0 To 2
-            Dim S As SpielerTyp
-            S.Name = Spieler(Sp) : S.Club = "GC" : S.Stamm = 18 : S.Geschlecht = 0 : S.Alter = 40 : S.Jahrgang = 1984
-            Dim Nr As Short = 0
-            Spielernummern()
-            AktualisierePoolfile(S, Now, Nr)
-            AktualisiereNamelist(S, TNr, Nr, True)
-            If Karten(Sp, Tag) = "" Or Mannschaft Then Continue For
-            ' Die Karte, wie FScore.Command1 sie schreibt (MFlag 1, Einzel)
-            Dim R As Rangtyp
-            R.Initialize()
-            For L As Integer = 0 To 17
-                R.Brutto(L) = Brutto(Sp, Tag, L)
-                R.Netto(L) = R.Brutto(L) - 1
-            Next
-            R.Status = 0
-            R.GesBrutto = Summe(Sp, Tag)
-            R.GesNettostamm = R.GesBrutto - 18
-            R.GesPktBrutto = 0 : R.GesPktNetto = 0
-            For L As Integer = 0 To 17
-                R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(L))
-                R.GesPktNetto += Math.Max(0, 6 - R.Netto(L))
-            Next
-            R.Geschlecht = 0 : R.TurnierNr = TNr : R.SpArt = "Z" : R.PNr = 1 : R.Farbe = 3
-            R.NR = Nr : R.TeamNr(0) = Nr : R.TeamHandi(0) = 18 : R.Stamm = 18
-            R.GewNettoPkt = Stabelford_Pkt(R, Tage)
-            Dim Cr As Single
-            Berechne_crErgebnis(Tage._9Lochturnier, Tage.CrAusgleich, R, Cr)
-            R.CrErgebnis = Cr
-            FileOpen(1, "Spiel.dat", OpenMode.Random, , , Len(R))
-            FilePut(1, R, CInt(LOF(1) / Len(R) + 1))
-            FileClose(1)
+            Spielt(Spieler(Sp), If(Mannschaft, "", Karten(Sp, Tag)), TNr, Tage)
         Next
         DtMng.Speicher_Spiel()
+    End Sub
+
+    ' Ein Spieler des Tages TNr, wie FNaListe ihn einträgt, und seine Karte (Schläge der 18 Löcher,
+    ' "" = keine), wie FScore.Command1 sie schreibt (MFlag 1, Einzel).
+    Private Shared Sub Spielt(ByVal Name As String, ByVal Karte As String, ByVal TNr As Short, ByVal Tage As DatumTyp)
+        Dim S As SpielerTyp
+        S.Name = Name : S.Club = "GC" : S.Stamm = 18 : S.Geschlecht = 0 : S.Alter = 40 : S.Jahrgang = 1984
+        Dim Nr As Short = 0
+        Spielernummern()
+        AktualisierePoolfile(S, Now, Nr)
+        AktualisiereNamelist(S, TNr, Nr, True)
+        If Karte = "" Then Exit Sub
+        Dim R As Rangtyp
+        R.Initialize()
+        For L As Integer = 0 To 17
+            R.Brutto(L) = CShort(Karte.Substring(L, 1))
+            R.Netto(L) = R.Brutto(L) - 1
+            R.GesBrutto += R.Brutto(L)
+        Next
+        R.Status = 0
+        R.GesNettostamm = R.GesBrutto - 18
+        R.GesPktBrutto = 0 : R.GesPktNetto = 0
+        For L As Integer = 0 To 17
+            R.GesPktBrutto += Math.Max(0, 6 - R.Brutto(L))
+            R.GesPktNetto += Math.Max(0, 6 - R.Netto(L))
+        Next
+        R.Geschlecht = 0 : R.TurnierNr = TNr : R.SpArt = "Z" : R.PNr = 1 : R.Farbe = 3
+        R.NR = Nr : R.TeamNr(0) = Nr : R.TeamHandi(0) = 18 : R.Stamm = 18
+        R.GewNettoPkt = Stabelford_Pkt(R, Tage)
+        Dim Cr As Single
+        Berechne_crErgebnis(Tage._9Lochturnier, Tage.CrAusgleich, R, Cr)
+        R.CrErgebnis = Cr
+        FileOpen(1, "Spiel.dat", OpenMode.Random, , , Len(R))
+        FilePut(1, R, CInt(LOF(1) / Len(R) + 1))
+        FileClose(1)
     End Sub
 
     ' Öffnet über FStarts Menü FRunden, stellt es mit Stellen ein, bestätigt, und prüft mit Prüfen das
@@ -311,9 +311,20 @@ Public Class JahreswertungTests
     End Sub
 
     ' Drucken (Vollversion; der Drucker statt der Vorschau): FHTMFrage "Drucken", die Jahreswertung
-    ' geht als eine Seite an PD_Woche; die PDF-Seite zeigt die Rangliste.
+    ' geht an PD_Woche. Vierzig Gäste spielen nur den ersten Tag (ohne Gesamt am Ende der Liste): die
+    ' Liste braucht zwei Seiten, die zweite mit Kopf und Seitenzahl, zusammen jeder Gast einmal.
     <Fact>
     Public Sub Jahreswertung_drucken()
+        Programm.ÖffneTurnier(FileNr, CShort(Werte("SELECT TurnierNr FROM Datum WHERE FileNr = " & FileNr & " ORDER BY Datum", "TurnierNr")(0)))
+        Dim Tage As DatumTyp
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        FileClose(1)
+        For G As Integer = 1 To 40
+            Spielt("Gast " & G.ToString("00"), "666666666666666666", TurnAktuellNr, Tage)
+        Next
+        Call New Dateienmanager().Speicher_Spiel()
+        Programm.ÖffneSerie(FileNr)
         DemoVers = False
         PrinterTrue = True
         Dim Seiten As Integer
@@ -331,10 +342,14 @@ Public Class JahreswertungTests
                           J.Mnu_30.PerformClick()
                       End Sub)
         PrinterTrue = False
-        Assert.Equal(1, Seiten)
-        Dim Seite As String = NeuesPdf(Beginn, "Saison - Gewinner")
-        Assert.Matches("1 +Berta +18 +3 +78\+74\+84 +236/78\.7", Seite)
-        Assert.Matches("2 +Anton +18 +3 +81\+90\+72 +243/81\.0", Seite)
+        Assert.Equal(2, Seiten)
+        Dim Pdf() As String = NeuesPdf(Beginn, "Saison - Gewinner").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
+        Assert.Equal(2, Pdf.Length)
+        Assert.Matches("1 +Berta +18 +3 +78\+74\+84 +236/78\.7", Pdf(0))
+        Assert.Matches("2 +Anton +18 +3 +81\+90\+72 +243/81\.0", Pdf(0))
+        Assert.Matches(Regex.Escape(res("331")) & " 2", Pdf(1))
+        Assert.Matches("Gast \d\d +18 +1 +108\+Ø\+Ø", Pdf(1))
+        Assert.Equal(40, Pdf.Sum(Function(S) Regex.Matches(S, "Gast \d\d").Count))
     End Sub
 
     ' Als HTML (FHTMFrage "HTML"), nur die Serie geöffnet: FWeb.Vierer_HTML schreibt die Rangliste,
