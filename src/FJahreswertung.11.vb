@@ -55,7 +55,7 @@ Partial Friend Class FJahreswertung
 		Comb = True
 		' Vorbesetzen der Labels und Menüs		
 		_Label1_1.Text = res("151") & ":"
-		_Label1_6.Text = res("174") & ":"
+		_Label1_6.Text = res("165") & ":"
 		_Label1_3.Text = res("145") & ":"
 		
 		Mnu_10.Text = res("520") 'Einzelwertung

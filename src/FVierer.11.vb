@@ -28,7 +28,7 @@ Partial Friend Class FVierer
         If Zocker Then ZockerToolStripMenuItem.Visible = True
         _Label1_1.Text = res(151) & ":"
         Label2.Text = res(145) & ":"
-        _Label1_6.Text = res(174) & ":"
+        _Label1_6.Text = res(165) & ":"
         _Label1_0.Text = res(518)
         Mnu_10.Text = res(520)
         _Mnu_11_1.Text = res(187)
