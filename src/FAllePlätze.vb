@@ -6,6 +6,9 @@ Partial Class FAllePlätze
 
 	Private Sub FAllePlätze_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("260")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
 		Me.Tag = ""
 		List1.Items.Clear()
 		command.CommandText = "Select Name from Platzdat order by Name"

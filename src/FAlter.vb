@@ -6,19 +6,25 @@ Partial Class FAlter
 	' (holeAlterklassen); OK writes the grid back.
 
 	Private Sub FAlter_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadeKlassen()
+		If Not Me.Visible Then Exit Sub
+		Me.Text = res("145")
+		Label1.Text = res("2044")
+		Command3.Text = res("2045")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
+		LadeKlassen()
 	End Sub
 
 	Private Sub LadeKlassen()
 		With Grid1
 			.Rows.Clear()
 			.ColumnCount = 6
-			.Columns(0).HeaderText = "Klasse"
-			.Columns(1).HeaderText = "Langform"
-			.Columns(2).HeaderText = "Kurzform"
-			.Columns(3).HeaderText = "Geschlecht"
-			.Columns(4).HeaderText = "Alter von"
-			.Columns(5).HeaderText = "Alter bis"
+			.Columns(0).HeaderText = res("167")
+			.Columns(1).HeaderText = res("2046")
+			.Columns(2).HeaderText = res("2047")
+			.Columns(3).HeaderText = res("151")
+			.Columns(4).HeaderText = res("2048")
+			.Columns(5).HeaderText = res("2049")
 			.Columns(1).Width = 180
 		End With
 		command.Parameters.Clear()

@@ -13,7 +13,9 @@ Partial Class FCSA
 	Private Datum As String
 
 	Private Sub FCSA_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadeWerte()
+		If Not Me.Visible Then Exit Sub
+		Command2.Text = res("2042")
+		LadeWerte()
 	End Sub
 
 	Private Sub LadeWerte()
@@ -38,7 +40,7 @@ Partial Class FCSA
 		Command1.Enabled = False
 		Datum = ""
 		If Not Exists("Csa.txt") Then
-			Label1.Text = "Keine Werte: die Berechnung hat keine Csa.txt geschrieben."
+			Label1.Text = res("2062")
 			Exit Sub
 		End If
 
@@ -54,30 +56,20 @@ Partial Class FCSA
 
 		Select Case Datum
 			Case Is < "20120101"
-				Namen = Split("|Gültige Ergebnisse (Klasse 1 bis 3)|Spieler mit Pufferzonen-Ergebnis|Anteil (Frei)|Anteil in % (Klassenwert)|" & _
-					"Spieler Klasse 1|Spieler Klasse 2|Spieler Klasse 3|Anteil Klasse 1|Anteil Klasse 2|Anteil Klasse 3|" & _
-					"Prozent Klasse 1|Prozent Klasse 2|Prozent Klasse 3|CSA", "|")
+				Namen = Split(res("2065"), "|")
 			Case Is < "20140101"
-				Namen = Split("|Spieler Vorgabenklasse 1|Spieler Vorgabenklasse 2|Spieler Vorgabenklasse 3|Spieler Vorgabenklasse 4|Spieler Klasse 1 bis 4|" & _
-					"Pufferzone erreicht Klasse 1 (35 Pkt.)|Pufferzone erreicht Klasse 2 (34 Pkt.)|Pufferzone erreicht Klasse 3 (33 Pkt.)|Pufferzone erreicht Klasse 4 (32 Pkt.)|Pufferzone erreicht gesamt|" & _
-					"a1|a2|a3|a4|b0_2008|b0_2007|b0_2006|b0_2005|b0_2004|CBPI|CBPII|CBPIII|CBPIV|CBPV|" & _
-					"sigma1|sigma2|sigma3|sigma4|sigma5|mu|Sigma|CSA_04_1|CSA_04_2|CSA_04_3|CSA_04_4|CSA_04_5|" & _
-					"CSA_04_1_neu|CSA_04_2_neu|CSA_04_3_neu|CSA_04_4_neu|CSA_04_5_neu|Grenze 1|Grenze 2|Grenze 3|Grenze 4|Grenze 5|CBA", "|")
+				Namen = Split(res("2066"), "|")
 			Case Else
-				Namen = Split("|Spieler Vorgabenklasse 1|Spieler Vorgabenklasse 2|Spieler Vorgabenklasse 3|Spieler Vorgabenklasse 4|Spieler Klasse 1 bis 4|" & _
-					"Pufferzone erreicht Klasse 1 (35 Pkt.)|Pufferzone erreicht Klasse 2 (34 Pkt.)|Pufferzone erreicht Klasse 3 (33 Pkt.)|Pufferzone erreicht Klasse 4 (32 Pkt.)|Pufferzone erreicht gesamt|" & _
-					"AF1|AF2|AF3|AF4|S1|S2|S3|S4|S5|V1|V2|V3|V4|V5|B1|B2|B3|B4|B5|VS1|VS2|VS3|VS4|VS5|" & _
-					"KF1|KF2|KF3|KF4|KF|M|Sigma|CSA1|CSA2|CSA3|CSA4|CSA5|" & _
-					"CSA1_NEU|CSA2_NEU|CSA3_NEU|CSA4_NEU|CSA5_NEU|Grenze 1|Grenze 2|Grenze 3|Grenze 4|Grenze 5|CBA", "|")
+				Namen = Split(res("2067"), "|")
 		End Select
 		' A file from another rule (more or fewer values) is not shown.
 		If Werte.Count <> Namen.Length Then
-			Label1.Text = "Csa.txt passt nicht zur Regel des Turniertags."
+			Label1.Text = res("2063")
 			Exit Sub
 		End If
 
 		Label1.Text = TurnierName()
-		NeueZeile(IIf(Datum < "20120101", "Competition Stableford Adjustment (CSA)", "Pufferzonenanpassung (CBA)") & " · " & SchreibDat(Datum), "", 107)
+		NeueZeile(IIf(Datum < "20120101", "Competition Stableford Adjustment (CSA)", res("2064")) & " · " & SchreibDat(Datum), "", 107)
 		For i = 1 To Werte.Count - 2
 			NeueZeile(Namen(i), Werte(i), 105)
 		Next i
@@ -93,7 +85,7 @@ Partial Class FCSA
 			Dim Skala As New DataGridViewRow
 			Dim Bereich As New DataGridViewRow
 			Skala.CreateCells(Grid1, New Object() {"CBA", "", "-4", "-3", "-2", "-1", "0", "+1", "", 1})
-			Bereich.CreateCells(Grid1, New Object() {"Spieler in der Pufferzone", "", "0 - " & Grenze(1), Grenze(1) + 1 & " - " & Grenze(2), _
+			Bereich.CreateCells(Grid1, New Object() {res("2068"), "", "0 - " & Grenze(1), Grenze(1) + 1 & " - " & Grenze(2), _
 				Grenze(2) + 1 & " - " & Grenze(3), Grenze(3) + 1 & " - " & Grenze(4), Grenze(4) + 1 & " - " & Grenze(5) - 1, Grenze(5) & " - " & Werte(5), "", 1})
 			Skala.DefaultCellStyle.Font = New Font(Grid1.Font, FontStyle.Bold)
 			Grid1.Rows.Add(Skala)

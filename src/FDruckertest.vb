@@ -10,6 +10,8 @@ Partial Class FDruckertest
 	Private Sub FDruckertest_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
 		' The default instance is shown again for every list, so each one starts at its first page.
 		If Me.Visible Then
+			Me.Text = res("2069")
+			CommandSchließen.Text = res("2042")
 			PrintPreviewControl1.StartPage = 0
 			SchreibSeite()
 		End If
@@ -27,6 +29,6 @@ Partial Class FDruckertest
 	End Sub
 
 	Private Sub SchreibSeite()
-		LabelSeite.Text = "Seite " & (PrintPreviewControl1.StartPage + 1).ToString
+		LabelSeite.Text = res("331") & " " & (PrintPreviewControl1.StartPage + 1).ToString
 	End Sub
 End Class

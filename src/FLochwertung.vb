@@ -7,6 +7,12 @@ Partial Class FLochwertung
 
 	Private Sub FLochwertung_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2058")
+		Label1.Text = res("2059")
+		Label2.Text = res("2060")
+		Label3.Text = res("2061")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
 		SpinSieg.Value = 1
 		SpinNiederlage.Value = 0
 		SpinAllsquare.Value = 0.5D

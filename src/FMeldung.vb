@@ -8,6 +8,8 @@ Partial Class FMeldung
 	Private Sub FMeldung_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
 		Dim Fl As Integer
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2079")
+		CommandOK.Text = res("158")
 		Text1.Text = ""
 		If Exists(res(1135)) = False Then Exit Sub
 		' Read the way machMeldung wrote it (Binary FilePut of one string).

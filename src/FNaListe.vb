@@ -14,9 +14,20 @@ Partial Class FNaListe
 	''' </summary>
 	Public Sub Frm_Load()
 		Lädt = True
+		Me.Text = res("2027")
+		ToolStripLabel1.Text = res("392")
+		Frame1.Text = res("92")
+		Label2.Text = res("386") & ":"
+		Label4.Text = res("151") & ":"
+		Label5.Text = res("990") & ":"
+		Label6.Text = res("2040") & ":"
+		CmdNeu.Text = res("2041")
+		CmdSpeichern.Text = res("108")
+		CmdLöschen.Text = res("1038")
+		Command2.Text = res("2042")
 		If ToolStripComboBox1.Items.Count = 0 Then
-			ToolStripComboBox1.Items.Add("Name")
-			ToolStripComboBox1.Items.Add("Nummer")
+			ToolStripComboBox1.Items.Add(res("386"))
+			ToolStripComboBox1.Items.Add(res("385"))
 			ToolStripComboBox1.Items.Add("Club")
 			ToolStripComboBox1.SelectedIndex = 0
 		End If
@@ -56,13 +67,13 @@ Partial Class FNaListe
 		With Grid1
 			.Rows.Clear()
 			.ColumnCount = 7
-			.Columns(0).HeaderText = "Nr"
-			.Columns(1).HeaderText = "Name"
-			.Columns(2).HeaderText = "Geschlecht"
-			.Columns(3).HeaderText = "Handicap"
+			.Columns(0).HeaderText = res("1132")
+			.Columns(1).HeaderText = res("386")
+			.Columns(2).HeaderText = res("151")
+			.Columns(3).HeaderText = res("990")
 			.Columns(4).HeaderText = "Pro"
 			.Columns(5).HeaderText = "Club"
-			.Columns(6).HeaderText = "Jahrgang"
+			.Columns(6).HeaderText = res("2040")
 			.Columns(1).Width = 200
 			.Columns(5).Width = 180
 		End With
@@ -178,7 +189,7 @@ Partial Class FNaListe
 		dataReader.Close()
 		command.Parameters.Clear()
 		If Doppelt Then
-			MsgBox("""" & Spieler.Name & """ ist schon Teilnehmer.", MsgBoxStyle.Exclamation, Me.Text)
+			MsgBox("""" & Spieler.Name & """" & res("2043"), MsgBoxStyle.Exclamation, Me.Text)
 			Exit Sub
 		End If
 

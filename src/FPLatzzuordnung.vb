@@ -13,10 +13,24 @@ Partial Class FPLatzzuordnung
 	Private Folgen As New List(Of Short())
 	Private Geändert As Boolean
 	Private Lädt As Boolean
-	Private Geschlechter() As String = {"Herren", "Damen", "Alle"}
+	Private Geschlechter() As String
 
 	Private Sub FPLatzzuordnung_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadeZuordnung()
+		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2050")
+		Label1.Text = res("209") & ":"
+		Label2.Text = res("2051") & ":"
+		Label3.Text = res("2052") & ":"
+		Label4.Text = res("1032")
+		Label5.Text = res("145") & ":"
+		Label6.Text = res("165") & ":"
+		CmdNeu.Text = res("2053")
+		CmdÄndern.Text = res("249")
+		CmdLöschen.Text = res("2054")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
+		Geschlechter = New String() {res("171"), res("170"), res("142")}
+		LadeZuordnung()
 	End Sub
 
 	Private Sub LadeZuordnung()
@@ -68,13 +82,13 @@ Partial Class FPLatzzuordnung
 		With Grid1
 			.Rows.Clear()
 			.ColumnCount = 9
-			.Columns(0).HeaderText = "Nr"
-			.Columns(1).HeaderText = "Spieler"
-			.Columns(2).HeaderText = "Altersklassen"
-			.Columns(3).HeaderText = "Vorgabenklassen"
-			.Columns(4).HeaderText = "Platz"
-			.Columns(5).HeaderText = "Neunerfolge"
-			.Columns(6).HeaderText = "Abschlag"
+			.Columns(0).HeaderText = res("1132")
+			.Columns(1).HeaderText = res("92")
+			.Columns(2).HeaderText = res("145")
+			.Columns(3).HeaderText = res("165")
+			.Columns(4).HeaderText = res("209")
+			.Columns(5).HeaderText = res("2051")
+			.Columns(6).HeaderText = res("2052")
 			.Columns(7).HeaderText = "CR / Slope"
 			.Columns(8).HeaderText = "Par"
 			.Columns(4).Width = 160
@@ -185,7 +199,7 @@ Partial Class FPLatzzuordnung
 			Satz.Slope = AktPlatz.Slope_f(Kombi, Tee)
 		End If
 		If Satz.CR <= 0 Or Satz.Slope <= 0 Then
-			MsgBox("Für diesen Abschlag hat der Platz kein Course Rating / Slope.", 64, res("115"))
+			MsgBox(res("2055"), 64, res("115"))
 			Return False
 		End If
 		Satz.PPar = 0

@@ -7,6 +7,13 @@ Partial Class FPlatz9Loch
 
 	Private Sub FPlatz9Loch_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2080")
+		Option9.Text = res("2081")
+		Option18.Text = res("2082")
+		Label1.Text = res("209") & ":"
+		Label2.Text = res("253")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
 		Me.Tag = ""
 		List1.Items.Clear()
 		' Only courses of 18 (Bahnen 2) or 27 holes (Bahnen 3) can give nine holes.

@@ -17,7 +17,12 @@ Partial Class FResults
 		FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Datum))
 		FileGet(1, Datum, 1)
 		FileClose(1)
-		Me.Text = "[ " & TurnierName() & " ] Ergebnis"
+		Me.Text = "[ " & TurnierName() & " ] " & res("2084")
+		LabelBrutto.Text = res("2085")
+		LabelNetto.Text = res("2086")
+		LabelPktBrutto.Text = res("2087")
+		LabelPktNetto.Text = res("2088")
+		Command4.Text = res("2")
 		Nr = Val(FSucheingabe.Grid1.Rows(0).Cells(4).Value)
 		Label1.Text = FSucheingabe.Grid1.Rows(0).Cells(0).Value
 		If FSucheingabe.Grid1.RowCount > 1 Then Label1.Text = "Team: " & TeamName_TeamNr(Nr, ", ")

@@ -9,6 +9,22 @@ Partial Class FRunden
 
 	Private Sub FRunden_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("624")
+		Option1.Text = res("2089")
+		Option2.Text = res("2090")
+		Option3.Text = res("2091")
+		Option4.Text = res("2092")
+		Check1.Text = res("591")
+		Label1.Text = res("2093")
+		Label2.Text = res("1136") & ":"
+		Frame3.Text = res("51")
+		Frame4.Text = res("51") & " Eclectic"
+		RBStechenOhne.Text = res("1044")
+		RB_StechSchwLei.Text = res("2094")
+		RB_StechLetzte.Text = res("2095")
+		RBStechenSchwer.Text = res("2096")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
 		Stech0.Text = res("618")
 		Stech1.Text = res("620")
 		Stech2.Text = res("621")
@@ -26,11 +42,11 @@ Partial Class FRunden
 		With GridTurnier
 			.Rows.Clear()
 			.ColumnCount = 5
-			.Columns(0).HeaderText = "Datum"
-			.Columns(1).HeaderText = "Turnier"
-			.Columns(2).HeaderText = "9 Loch"
-			.Columns(3).HeaderText = "Gespielt"
-			.Columns(4).HeaderText = "Nr"
+			.Columns(0).HeaderText = res("66")
+			.Columns(1).HeaderText = res("64")
+			.Columns(2).HeaderText = "9 " & res("548")
+			.Columns(3).HeaderText = res("2097")
+			.Columns(4).HeaderText = res("1132")
 			.Columns(1).Width = 160
 		End With
 		If Not Exists("Datum." & File) Then Exit Sub

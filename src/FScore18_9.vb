@@ -10,6 +10,8 @@ Partial Class FScore18_9
 	''' </summary>
 	Public Sub FLoad()
 		Combo2.Visible = True
+		Me.Text = res("949")
+		Command2.Text = res("2042")
 		Label1.Text = ""
 		With Grid1
 			.Rows.Clear()
@@ -19,8 +21,8 @@ Partial Class FScore18_9
 				.Columns(i).HeaderText = CStr(i)
 				.Columns(i).Width = 30
 			Next i
-			.Columns(19).HeaderText = "Ges."
-			.Columns(20).HeaderText = "Pkt."
+			.Columns(19).HeaderText = res("2098")
+			.Columns(20).HeaderText = res("2099")
 		End With
 	End Sub
 
@@ -44,8 +46,8 @@ Partial Class FScore18_9
 		FileClose(Nr)
 		Label1.Text = RTrim(Karte.Turnier) & "   " & Karte.Datum & "   Hcp " & Karte.Handi
 		Löcher = IIf(Karte._9LochTurnier, 9, 18)
-		Brutto(0) = "Brutto"
-		Netto(0) = "Netto"
+		Brutto(0) = res("187")
+		Netto(0) = res("188")
 		For i = 1 To 18
 			If i <= Löcher Then
 				Brutto(i) = Karte.Brutto(i - 1)

@@ -10,6 +10,13 @@ Partial Class FSiegNeu
 	' runs the output once more through FWeb.
 
 	Private DruckZeile As Integer
+
+	Private Sub FSiegNeu_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+		Me.Text = res("514")
+		Command1.Text = res("307")
+		Command2.Text = res("2042")
+	End Sub
+
 	Private Sub SchreibZeile(ByVal Werte() As Object, ByVal Fett As Boolean)
 		Dim Nr As Integer = Grid1.Rows.Add(Werte)
 		If Fett Then Grid1.Rows(Nr).DefaultCellStyle.Font = New Font(Grid1.Font, FontStyle.Bold)

@@ -6,7 +6,11 @@ Partial Class FSkin
 	' nines and the round, and proSpieler. OK writes the grid back.
 
 	Private Sub FSkin_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadeTabelle()
+		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2100")
+		Command1.Text = res("158")
+		Command2.Text = res("2042")
+		LadeTabelle()
 	End Sub
 
 	Private Sub LadeTabelle()
@@ -14,14 +18,14 @@ Partial Class FSkin
 		With Grid1
 			.Rows.Clear()
 			.ColumnCount = 11
-			.Columns(0).HeaderText = "Anzahl"
+			.Columns(0).HeaderText = res("2101")
 			For i = 1 To 6
 				.Columns(i).HeaderText = "Skin " & i
 			Next i
 			.Columns(7).HeaderText = "Euro 1"
 			.Columns(8).HeaderText = "Euro 2"
 			.Columns(9).HeaderText = "Euro 18"
-			.Columns(10).HeaderText = "pro Spieler"
+			.Columns(10).HeaderText = res("2102")
 			For i = 0 To 10
 				.Columns(i).Width = 56
 			Next i

@@ -6,7 +6,11 @@ Partial Class FSonder
 	' TurnierNr = TurnAktuellNr. OK writes the grid back.
 
 	Private Sub FSonder_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadePreise()
+		If Not Me.Visible Then Exit Sub
+		Me.Text = res("1079")
+		Command1.Text = res("158")
+		Command2.Text = res("2042")
+		LadePreise()
 	End Sub
 
 	Private Sub LadePreise()
@@ -23,16 +27,16 @@ Partial Class FSonder
 			.Columns.Clear()
 			.ColumnCount = 5
 			.Columns.Insert(2, Geschlecht)
-			.Columns(0).HeaderText = "Preis"
+			.Columns(0).HeaderText = res("561")
 			.Columns(0).Width = 150
-			.Columns(1).HeaderText = "Loch"
+			.Columns(1).HeaderText = res("214")
 			.Columns(1).Width = 40
-			.Columns(3).HeaderText = "Nr"
+			.Columns(3).HeaderText = res("1132")
 			.Columns(3).Width = 50
-			.Columns(4).HeaderText = "Sieger"
+			.Columns(4).HeaderText = res("2103")
 			.Columns(4).Width = 150
 			.Columns(4).ReadOnly = True
-			.Columns(5).HeaderText = "Distanz"
+			.Columns(5).HeaderText = res("2104")
 			.Columns(5).Width = 60
 		End With
 		command.Parameters.Clear()

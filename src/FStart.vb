@@ -85,6 +85,39 @@ Friend Class FStart
     Private Sub FStart_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Ohne gültige Datenbank (RollBack ist gelaufen, die Verbindung zu) endet das Programm
         If Not StarteProgramm() Then End
+        ' Menü und Toolbar in der Sprache aus Divers.Kultur
+        MnuDatei.Text = res("2000")
+        MnuNeueSerie.Text = res("2001")
+        MnuÖffnen.Text = res("2002")
+        MnuSichern.Text = res("2003")
+        MnuRollBack.Text = res("2004")
+        MnuKille.Text = res("2005")
+        MnuEnde.Text = res("2006")
+        MnuTurnier.Text = res("2007")
+        MnuNeuerTag.Text = res("2008")
+        MnuTag.Text = res("2009")
+        MnuTeilnehmer.Text = res("2010")
+        MnuTeams.Text = res("2011")
+        MnuPlätze.Text = res("2012")
+        MnuMannschaft.Text = res("2013")
+        MnuLochMannschaft.Text = res("2014")
+        MnuStart.Text = res("2015")
+        MnuStartliste.Text = res("2016")
+        MnuStartlisteLoch.Text = res("2017")
+        MnuLabel.Text = res("2018")
+        MnuErfassung.Text = res("2019")
+        MnuErgebnis.Text = res("2020")
+        MnuScoreNeu.Text = res("2021")
+        MnuScoreKorr.Text = res("2022")
+        MnuScoreLösch.Text = res("2023")
+        MnuVierer.Text = res("2024")
+        MnuJahr.Text = res("2025")
+        TB_Tag.Text = res("2026")
+        TB_Teilnehmer.Text = res("2027")
+        TB_Startliste.Text = res("419")
+        TB_Score.Text = res("949")
+        TB_Vierer.Text = res("2028")
+        TB_Jahr.Text = res("624")
         ' Maximiert; die Größe gilt auch dort, wo kein Fenstermanager maximiert (xvfb)
         Me.Bounds = Screen.PrimaryScreen.WorkingArea
         toolstripLabel1.Text = ""
@@ -309,7 +342,7 @@ Friend Class FStart
             End If
             T = .Text
         End With
-        Me.Text = IIf(DemoVers, Testversion, TitelName)
+        Me.Text = IIf(DemoVers, TitelName & " - " & res("2029"), TitelName)
         If T <> "" Then Me.Text = Me.Text & " - [" & T & "]"
     End Sub
 
@@ -356,7 +389,7 @@ Friend Class FStart
 #Region "Menü Datei"
     Private Sub MnuNeueSerie_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuNeueSerie.Click
         Dim Name As String
-        Name = Trim(InputBox("Name der neuen Turnierserie:", TitelName))
+        Name = Trim(InputBox(res("2030"), TitelName))
         If Name = "" Then Exit Sub
         NeueSerie(Name)
     End Sub
@@ -392,7 +425,7 @@ Friend Class FStart
             command.Parameters.Clear()
             MnuÖffnen.DropDownItems.Add(S)
         Next
-        If MnuÖffnen.DropDownItems.Count = 0 Then MnuÖffnen.DropDownItems.Add("(keine)").Enabled = False
+        If MnuÖffnen.DropDownItems.Count = 0 Then MnuÖffnen.DropDownItems.Add(res("2031")).Enabled = False
     End Sub
 
     Private Sub Serie_Click(ByVal sender As Object, ByVal e As System.EventArgs)
@@ -415,7 +448,7 @@ Friend Class FStart
     End Sub
 
     Private Sub MnuRollBack_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuRollBack.Click
-        If MsgBox("Die Datenbank auf den Stand beim Programmstart zurücksetzen?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, TitelName) <> MsgBoxResult.Yes Then Exit Sub
+        If MsgBox(res("2032"), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, TitelName) <> MsgBoxResult.Yes Then Exit Sub
         Zurückholen()
     End Sub
 

@@ -65,7 +65,11 @@ Partial Class FSucheingabe
 		FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
 		FileGet(1, Tage, 1)
 		FileClose(1)
-		Me.Text = "[ " & TurnierName() & " ] " & IIf(Team(), "Team suchen", "Spieler suchen")
+		Me.Text = "[ " & TurnierName() & " ] " & IIf(Team(), res("2106"), res("2105"))
+		LabelSuche.Text = res("2107")
+		Check_AK.Text = res("2108")
+		CommandOK.Text = res("158")
+		CommandAbbrechen.Text = res("1")
 
 		ReDim R.TeamNr(3)
 		ReDim R.TeamHandi(3)
@@ -120,8 +124,8 @@ Partial Class FSucheingabe
 	Sub ZeigeListe()
 		Dim Such As String = LCase(Trim(Text1.Text))
 		GridAuswahl.RowCount = 0
-		GridAuswahl.Columns(0).HeaderText = "Nr."
-		GridAuswahl.Columns(1).HeaderText = "Name"
+		GridAuswahl.Columns(0).HeaderText = res("1132")
+		GridAuswahl.Columns(1).HeaderText = res("386")
 		GridAuswahl.Columns(2).HeaderText = "Club"
 		GridAuswahl.Columns(3).HeaderText = "Hcp"
 		For Each E As Object() In Liste
@@ -219,7 +223,7 @@ Partial Class FSucheingabe
 
 		V = TeamHcp2001(Erfolg, ZahlT, SpNr, Stamm, THcp, 0, Geschlecht, Alter, SpA, PNr, NK, AK, False, False, False)
 		If Not Erfolg Then
-			MsgBox("Für " & E(1) & " gibt es keine gültige Vorgabe / Platzzuordnung.", MsgBoxStyle.Exclamation, res(115))
+			MsgBox(res("315") & " " & E(1) & res("2109"), MsgBoxStyle.Exclamation, res(115))
 			Return False
 		End If
 		If RTrim(SpA) = "" Then SpA = "S"

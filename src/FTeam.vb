@@ -8,7 +8,11 @@ Partial Class FTeam
 	Private Tage As DatumTyp
 
 	Private Sub FTeam_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadeTeams()
+		If Not Me.Visible Then Exit Sub
+		Command1.Text = res("2110")
+		Command3.Text = res("2111")
+		Command2.Text = res("2042")
+		LadeTeams()
 	End Sub
 
 	Private Sub LadeTeams()
@@ -23,13 +27,13 @@ Partial Class FTeam
 		FileOpen(DateiNr, "Datum.dat", OpenMode.Random, , , Len(Tage))
 		FileGet(DateiNr, Tage, 1)
 		FileClose(DateiNr)
-		Label1.Text = "Spieler je Team: " & Tage.Teilnehmer.ToString
+		Label1.Text = res("79") & ": " & Tage.Teilnehmer.ToString
 
 		With Grid2
 			.Rows.Clear()
 			.ColumnCount = 2
 			.Columns(0).HeaderText = "Team"
-			.Columns(1).HeaderText = "Spieler"
+			.Columns(1).HeaderText = res("92")
 			.Columns(1).Width = 300
 		End With
 		ReDim Team.SpNr(3)
@@ -54,9 +58,9 @@ Partial Class FTeam
 		With Grid1
 			.Rows.Clear()
 			.ColumnCount = 3
-			.Columns(0).HeaderText = "Nr"
-			.Columns(1).HeaderText = "Name"
-			.Columns(2).HeaderText = "Handicap"
+			.Columns(0).HeaderText = res("1132")
+			.Columns(1).HeaderText = res("386")
+			.Columns(2).HeaderText = res("990")
 			.Columns(1).Width = 200
 		End With
 		command.Parameters.Clear()
@@ -127,7 +131,7 @@ Partial Class FTeam
 		Dim Groesse As Short = IIf(Tage.Teilnehmer < 2, 2, Tage.Teilnehmer)
 
 		If Grid1.SelectedRows.Count < 2 Or Grid1.SelectedRows.Count > Groesse Then
-			MsgBox("Bitte " & IIf(Groesse = 2, "2", "2 bis " & Groesse.ToString) & " Spieler wählen.", 64, res("115"))
+			MsgBox(res("2113") & " " & IIf(Groesse = 2, "2", "2 " & res("2115") & " " & Groesse.ToString) & " " & res("2114"), 64, res("115"))
 			Exit Sub
 		End If
 		ReDim Team.SpNr(3)

@@ -7,6 +7,10 @@ Partial Class FTeilnehmerLösch
 
 	Private Sub FTeilnehmerLösch_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2116")
+		Label1.Text = res("2117")
+		Command1.Text = res("1038")
+		Command2.Text = res("1")
 		Command1.Enabled = List2.SelectedIndices.Count > 0
 	End Sub
 

@@ -9,21 +9,24 @@ Partial Class FTurnier
 	Private Sub FTurnier_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
 		Dim F As System.Windows.Forms.Form
 		If Not Me.Visible Then Exit Sub
+		Me.Text = res("386")
+		CommandOK.Text = res("158")
+		CommandAbbrechen.Text = res("1")
 		Me.Tag = ""
 		Text1.Text = ""
 		' Team names are stored in 30 characters (MannschaftTyp.Mannschaftsname).
 		Text1.MaxLength = IIf(MFlag = 104 Or MFlag = 105, 30, 0)
 		Select Case MFlag
 			Case 101
-				Label1.Text = "Name des neuen Etiketten-Layouts:"
+				Label1.Text = res("2118")
 			Case 104
-				Label1.Text = "Name der neuen Mannschaft:"
+				Label1.Text = res("2119")
 			Case 105
-				Label1.Text = "Neuer Name der Mannschaft:"
+				Label1.Text = res("2120")
 				F = System.Windows.Forms.Application.OpenForms("FMannschaft")
 				If Not F Is Nothing Then Text1.Text = RTrim(CType(F, FMannschaft).ComboBox1.Text)
 			Case Else
-				Label1.Text = "Name:"
+				Label1.Text = res("386") & ":"
 		End Select
 		Text1.SelectAll()
 		Text1.Focus()

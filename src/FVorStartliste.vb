@@ -33,11 +33,22 @@ Partial Class FVorStartliste
 		FileClose(1)
 
 		Me.Text = "[ " & TurnierName() & " ] " & res("419")
-		LabelFlight.Text = res("411")
+		LabelFlight.Text = res("407")
+		LabelStartzeit.Text = res("2121")
+		LabelIntervall.Text = res("2122")
+		LabelFlightzahl.Text = res("2123")
+		FrameStart.Text = res("415")
 		StartNormal.Text = res("416")
 		StartKanone.Text = res("417")
 		Start2Tees.Text = res("418")
-		LabelTee.Text = res("392")
+		LabelTee.Text = res("688")
+		LabelTee2.Text = "2. " & res("688")
+		FrameTeilnehmer.Text = res("2027")
+		OptionAlle.Text = res("142")
+		OptionHerren.Text = res("171")
+		OptionDamen.Text = res("170")
+		CommandOK.Text = res("158")
+		CommandAbbrechen.Text = res("1")
 
 		' Flight sizes as FStartliste (single 2 to 4, pairs 2 or 4, teams fixed) and
 		' FStartlisteLoch (match play: pairs of players, 2 or 4).
@@ -165,7 +176,7 @@ Partial Class FVorStartliste
 		H = Val(TStartzeit_H.Text)
 		M = Val(TStartzeit_M.Text)
 		If H < 0 Or H > IIf(AMPM, 12, 23) Or M < 0 Or M > 59 Or Trim(TStartzeit_H.Text) = "" Then
-			MsgBox("Startzeit prüfen", MsgBoxStyle.Exclamation, res(115))
+			MsgBox(res("2124"), MsgBoxStyle.Exclamation, res(115))
 			TStartzeit_H.Focus()
 			Exit Sub
 		End If

@@ -4,4 +4,8 @@
 ''' </summary>
 Partial Class FWarte
 	Inherits System.Windows.Forms.Form
+
+	Private Sub FWarte_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+		Me.Text = res("2125")
+	End Sub
 End Class

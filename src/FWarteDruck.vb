@@ -4,4 +4,8 @@
 ''' </summary>
 Partial Class FWarteDruck
 	Inherits System.Windows.Forms.Form
+
+	Private Sub FWarteDruck_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+		Me.Text = res("2125")
+	End Sub
 End Class

@@ -162,7 +162,7 @@ fin:
 
     Private Sub FWeb_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
         Me.Refresh()
-        Text = "Dokument: " & DocName
+        Text = res(2126) & ": " & DocName
         Command2.Enabled = VB.IIf(DocNameDruck = "", False, True)
         Command2.Enabled = VB.IIf(DemoVers = True, False, True)
         Button1.Enabled = VB.IIf(DemoVers = True, False, True)

@@ -7,7 +7,11 @@ Partial Class FZockTurnier
 	' rebuild, and OK stores it.
 
 	Private Sub FZockTurnier_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadeBilanz()
+		If Not Me.Visible Then Exit Sub
+		Me.Text = res("2127")
+		Command1.Text = res("158")
+		Command2.Text = res("2042")
+		LadeBilanz()
 	End Sub
 
 	Private Sub LadeBilanz()
@@ -20,18 +24,18 @@ Partial Class FZockTurnier
 			.Columns.Clear()
 			.Columns.Add(New DataGridViewCheckBoxColumn)
 			.ColumnCount = 9
-			.Columns(0).HeaderText = "Zocker"
+			.Columns(0).HeaderText = res("2128")
 			.Columns(0).Width = 50
-			.Columns(1).HeaderText = "Nr"
+			.Columns(1).HeaderText = res("1132")
 			.Columns(1).Visible = False
-			.Columns(2).HeaderText = "Name"
+			.Columns(2).HeaderText = res("386")
 			.Columns(2).Width = 160
-			.Columns(3).HeaderText = "1. Neun"
-			.Columns(4).HeaderText = "Rang"
-			.Columns(5).HeaderText = "2. Neun"
-			.Columns(6).HeaderText = "Rang"
-			.Columns(7).HeaderText = "18 Loch"
-			.Columns(8).HeaderText = "Rang"
+			.Columns(3).HeaderText = "1. " & res("215")
+			.Columns(4).HeaderText = res("566")
+			.Columns(5).HeaderText = "2. " & res("215")
+			.Columns(6).HeaderText = res("566")
+			.Columns(7).HeaderText = "18 " & res("548")
+			.Columns(8).HeaderText = res("566")
 			For i As Short = 1 To 8
 				.Columns(i).ReadOnly = True
 				If i > 2 Then .Columns(i).Width = 50
@@ -60,7 +64,7 @@ Partial Class FZockTurnier
 		For Each Reihe As DataGridViewRow In Grid1.Rows
 			If CBool(Reihe.Cells(0).Value) Then Anzahl += 1
 		Next
-		Label1.Text = "Zocker: " & Anzahl & " / " & Grid1.Rows.Count
+		Label1.Text = res("2128") & ": " & Anzahl & " / " & Grid1.Rows.Count
 	End Sub
 
 	Private Sub Grid1_CurrentCellDirtyStateChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Grid1.CurrentCellDirtyStateChanged

@@ -39,6 +39,12 @@ Partial Friend Class FKlasse
 		_Label5_3.Text = MODULE1.res("168")
 		_Label5_4.Text = MODULE1.res("168")
 		_Label5_5.Text = MODULE1.res("168")
+		_Label1_0.Text = MODULE1.res("2115")
+		_Label1_1.Text = MODULE1.res("2115")
+		_Label1_2.Text = MODULE1.res("2115")
+		_Label1_3.Text = MODULE1.res("2115")
+		_Label1_4.Text = MODULE1.res("2115")
+		_Label1_5.Text = MODULE1.res("2115")
 
 		Check1.Text = MODULE1.res("169")
 		Option1.Text = MODULE1.res("170")

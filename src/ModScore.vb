@@ -393,7 +393,7 @@ Module ModScore
         FScore.Image1.Visible = False
         i = 307
         FScore.Command4.Visible = True
-        FScore.Command4.Text = "&Zurück"
+        FScore.Command4.Text = res("2")
         FScore.label5(1).Visible = True
         FScore.label5(9).Visible = False
         FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Dr))
