@@ -3,16 +3,21 @@ Partial Class FPreise
 
 	' Prizes of the open day, one PreisTyp record of Preise.dat per grid row: scoring
 	' (Spielgroup 2 = team/main scoring, 1 = single scoring), gross or net (Klasse 1/2), sex
-	' (Geschlecht 0 men, 1 women, 2 all), the net and age classes as comma lists ("1,2,"), the
-	' number of prizes (Anzahl), further places listed (Plazierung) and the gross-before-net
-	' flags. OK writes Preise.dat and saves it through Speicher_Preise.
+	' (Geschlecht 0 women, 1 men, 2 all, as the prize giving reads it), the net and age classes
+	' as comma lists ("1,2,"), the number of prizes (Anzahl), further places listed (Plazierung)
+	' and the gross-before-net flags. OK writes Preise.dat and saves it through Speicher_Preise.
 
 	Private Wertungen() As String
 	Private Klassen() As String
-	Private Geschlechter() As String = {"Herren", "Damen", "Alle"}
+	Private Geschlechter() As String
 
 	Private Sub FPreise_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
-		If Me.Visible Then LadePreise()
+		If Not Me.Visible Then Exit Sub
+		Me.Text = res("937")
+		Label1.Text = res("2056")
+		Command1.Text = res("158")
+		Command2.Text = res("1")
+		LadePreise()
 	End Sub
 
 	Private Function AuswahlSpalte(ByVal Titel As String, ByVal Werte() As String) As DataGridViewComboBoxColumn
@@ -38,17 +43,18 @@ Partial Class FPreise
 		' ComboWertung and ComboKlasse.
 		Wertungen = New String() {ExUndMenu(res("58")), ExUndMenu(res("57"))}
 		Klassen = New String() {res("187"), res("188")}
+		Geschlechter = New String() {res("143"), res("144"), res("142")}
 		With Grid1
 			.Rows.Clear()
 			.Columns.Clear()
-			.Columns.Add(AuswahlSpalte("Wertung", Wertungen))
-			.Columns.Add(AuswahlSpalte("Klasse", Klassen))
-			.Columns.Add(AuswahlSpalte("Geschlecht", Geschlechter))
-			.Columns.Add(TextSpalte("Vorgabenklassen"))
-			.Columns.Add(TextSpalte("Altersklassen"))
-			.Columns.Add(TextSpalte("Preise"))
-			.Columns.Add(TextSpalte("Plazierung"))
-			.Columns.Add(HakenSpalte("Brutto vor Netto"))
+			.Columns.Add(AuswahlSpalte(res("546"), Wertungen))
+			.Columns.Add(AuswahlSpalte(res("167"), Klassen))
+			.Columns.Add(AuswahlSpalte(res("151"), Geschlechter))
+			.Columns.Add(TextSpalte(res("165")))
+			.Columns.Add(TextSpalte(res("145")))
+			.Columns.Add(TextSpalte(res("937")))
+			.Columns.Add(TextSpalte(res("2057")))
+			.Columns.Add(HakenSpalte(res("180")))
 			.Columns.Add(HakenSpalte("Dionys"))
 		End With
 		If Not Exists("Preise.dat") Then Exit Sub
