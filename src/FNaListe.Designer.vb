@@ -11,6 +11,8 @@
 		Me.ComboPool = New System.Windows.Forms.ComboBox
 		Me.Label2 = New System.Windows.Forms.Label
 		Me.TextName = New System.Windows.Forms.TextBox
+		Me.Label7 = New System.Windows.Forms.Label
+		Me.TextVorname = New System.Windows.Forms.TextBox
 		Me.Label3 = New System.Windows.Forms.Label
 		Me.TextClub = New System.Windows.Forms.TextBox
 		Me.Label4 = New System.Windows.Forms.Label
@@ -67,6 +69,8 @@
 		Me.Frame1.Controls.Add(Me.ComboPool)
 		Me.Frame1.Controls.Add(Me.Label2)
 		Me.Frame1.Controls.Add(Me.TextName)
+		Me.Frame1.Controls.Add(Me.Label7)
+		Me.Frame1.Controls.Add(Me.TextVorname)
 		Me.Frame1.Controls.Add(Me.Label3)
 		Me.Frame1.Controls.Add(Me.TextClub)
 		Me.Frame1.Controls.Add(Me.Label4)
@@ -96,25 +100,37 @@
 		Me.Label2.Location = New System.Drawing.Point(10, 50)
 		Me.Label2.Size = New System.Drawing.Size(60, 18)
 		Me.Label2.Name = "Label2"
-		Me.Label2.Text = "Name:"
 		'
-		'TextName
+		'TextName (surname; with TextVorname at most 30 characters as "Nachname, Vorname")
 		'
 		Me.TextName.Location = New System.Drawing.Point(74, 48)
-		Me.TextName.Size = New System.Drawing.Size(260, 20)
+		Me.TextName.Size = New System.Drawing.Size(150, 20)
 		Me.TextName.Name = "TextName"
-		Me.TextName.MaxLength = 30
+		Me.TextName.MaxLength = 16
+		'
+		'Label7
+		'
+		Me.Label7.Location = New System.Drawing.Point(234, 50)
+		Me.Label7.Size = New System.Drawing.Size(60, 18)
+		Me.Label7.Name = "Label7"
+		'
+		'TextVorname
+		'
+		Me.TextVorname.Location = New System.Drawing.Point(298, 48)
+		Me.TextVorname.Size = New System.Drawing.Size(120, 20)
+		Me.TextVorname.Name = "TextVorname"
+		Me.TextVorname.MaxLength = 12
 		'
 		'Label3
 		'
-		Me.Label3.Location = New System.Drawing.Point(346, 50)
-		Me.Label3.Size = New System.Drawing.Size(60, 18)
+		Me.Label3.Location = New System.Drawing.Point(430, 50)
+		Me.Label3.Size = New System.Drawing.Size(40, 18)
 		Me.Label3.Name = "Label3"
 		Me.Label3.Text = "Club:"
 		'
 		'TextClub
 		'
-		Me.TextClub.Location = New System.Drawing.Point(410, 48)
+		Me.TextClub.Location = New System.Drawing.Point(474, 48)
 		Me.TextClub.Size = New System.Drawing.Size(200, 20)
 		Me.TextClub.Name = "TextClub"
 		Me.TextClub.MaxLength = 30
@@ -235,6 +251,8 @@
 	Friend WithEvents ComboPool As System.Windows.Forms.ComboBox
 	Friend WithEvents Label2 As System.Windows.Forms.Label
 	Friend WithEvents TextName As System.Windows.Forms.TextBox
+	Friend WithEvents Label7 As System.Windows.Forms.Label
+	Friend WithEvents TextVorname As System.Windows.Forms.TextBox
 	Friend WithEvents Label3 As System.Windows.Forms.Label
 	Friend WithEvents TextClub As System.Windows.Forms.TextBox
 	Friend WithEvents Label4 As System.Windows.Forms.Label

@@ -3,7 +3,8 @@ Partial Class FNaListe
 
 	' Participants of the open day (Namelist, FileNr = File, TurnierNr = TurnAktuellNr). A new
 	' participant is typed in or taken from the pool (Pooldat); numbers come from the file's
-	' player pool (Poolfile, Spielernummern / AktualisierePoolfile).
+	' player pool (Poolfile, Spielernummern / AktualisierePoolfile). Surname and first name are
+	' stored as "Nachname, Vorname", the form the lists, labels and cards read.
 
 	Private AktNr As Short ' Nr of the participant shown in the fields, 0 = new
 	Private AltName As String = ""
@@ -14,6 +15,8 @@ Partial Class FNaListe
 	''' </summary>
 	Public Sub Frm_Load()
 		Lädt = True
+		Label2.Text = res("3200")
+		Label7.Text = res("3201")
 		If ToolStripComboBox1.Items.Count = 0 Then
 			ToolStripComboBox1.Items.Add("Name")
 			ToolStripComboBox1.Items.Add("Nummer")
@@ -86,6 +89,7 @@ Partial Class FNaListe
 		AktNr = 0
 		AltName = ""
 		TextName.Text = ""
+		TextVorname.Text = ""
 		TextClub.Text = ""
 		TextStamm.Text = ""
 		TextJahrgang.Text = ""
@@ -105,7 +109,7 @@ Partial Class FNaListe
 		If dataReader.Read Then
 			ZeigeSpieler(dataReader)
 			AktNr = CShort(dataReader.Item("Nr"))
-			AltName = TextName.Text
+			AltName = RTrim(CStr(dataReader.Item("Name")))
 			CmdLöschen.Enabled = True
 		End If
 		dataReader.Close()
@@ -113,7 +117,15 @@ Partial Class FNaListe
 	End Sub
 
 	Private Sub ZeigeSpieler(ByVal dr As Object)
-		TextName.Text = RTrim(CStr(dr.Item("Name")))
+		Dim Name As String = RTrim(CStr(dr.Item("Name")))
+		Dim I As Integer = InStr(Name, ",")
+		If I > 0 Then
+			TextName.Text = Trim(Strings.Left(Name, I - 1))
+			TextVorname.Text = Trim(Mid(Name, I + 1))
+		Else
+			TextName.Text = Name
+			TextVorname.Text = ""
+		End If
 		TextClub.Text = RTrim(CStr(dr.Item("Club") & ""))
 		TextStamm.Text = CStr(dr.Item("Stamm"))
 		TextJahrgang.Text = IIf(System.DBNull.Value.Equals(dr.Item("Jahrgang")), "", CStr(dr.Item("Jahrgang")))
@@ -157,7 +169,11 @@ Partial Class FNaListe
 			TextName.Focus()
 			Exit Sub
 		End If
-		Spieler.Name = Trim(TextName.Text)
+		If Trim(TextVorname.Text) = "" Then
+			TextVorname.Focus()
+			Exit Sub
+		End If
+		Spieler.Name = Trim(TextName.Text) & ", " & Trim(TextVorname.Text)
 		Spieler.Club = Trim(TextClub.Text)
 		Spieler.Geschlecht = IIf(ComboGeschlecht.SelectedIndex = 1, 1, 0)
 		Spieler.Stamm = CSng(Val(Replace(TextStamm.Text, ",", ".")))

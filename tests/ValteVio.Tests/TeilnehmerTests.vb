@@ -67,9 +67,11 @@ Public Class TeilnehmerTests
         End Get
     End Property
 
+    ' Name wie "Nachname, Vorname": in die beiden Felder getippt
     Private Shared Sub Neu(ByVal Name As String, ByVal Stamm As String, ByVal Club As String)
         Liste.CmdNeu.PerformClick()
-        Liste.TextName.Text = Name
+        Liste.TextName.Text = Split(Name, ", ")(0)
+        Liste.TextVorname.Text = Split(Name, ", ")(1)
         Liste.TextStamm.Text = Stamm
         Liste.TextClub.Text = Club
         Liste.TextJahrgang.Text = "1970"
@@ -137,6 +139,29 @@ Public Class TeilnehmerTests
         Assert.Equal(1, Meldungen)
         Assert.Equal("1 Adler, Anton  12; 2 Berg, Bernd  20; 3 Cramer, Carl  25", Namen("Namelist"))
         Assert.Equal("1 Adler, Anton  12; 2 Berg, Bernd  20; 3 Cramer, Carl  25", Namen("Poolfile"))
+    End Sub
+
+    ' Nachname und Vorname ergeben den Namen "Nachname, Vorname", den die Ergebnisliste
+    ' (FVierer.SpielerDetails) als "Vorname Nachname" liest; ohne Vorname wird nichts gespeichert.
+    <Fact>
+    Public Sub Nachname_und_Vorname_ergeben_den_Namen_den_die_Listen_lesen()
+        NeuerTurniertag(T_Einzel, 1)
+        Bediene(AddressOf Programm.RufNamen, Function() Liste,
+                Sub()
+                    Liste.CmdNeu.PerformClick()
+                    Liste.TextName.Text = "Hans Müller"
+                    Liste.CmdSpeichern.PerformClick()
+                    Assert.Equal(0, Liste.Grid1.Rows.Count)
+                    Liste.TextName.Text = "Müller"
+                    Liste.TextVorname.Text = "Hans"
+                    Liste.CmdSpeichern.PerformClick()
+                    Wähle("Müller, Hans")
+                    Assert.Equal({"Müller", "Hans"}, {Liste.TextName.Text, Liste.TextVorname.Text})
+                End Sub)
+        Assert.Equal("1 Müller, Hans  0", Namen("Namelist"))
+        Dim Name As String = "", Club As String = "", Pro As Boolean
+        ValteVio.My.MyProject.Forms.FVierer.SpielerDetails(1, Name, Club, Pro)
+        Assert.Equal("Hans Müller", Name)
     End Sub
 
     <Fact>
