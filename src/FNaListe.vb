@@ -8,6 +8,7 @@ Partial Class FNaListe
 
 	Private AktNr As Short ' Nr of the participant shown in the fields, 0 = new
 	Private AltName As String = ""
+	Private AltStamm As String = "" ' the handicap as shown for AktNr
 	Private Lädt As Boolean
 
 	''' <summary>
@@ -88,6 +89,7 @@ Partial Class FNaListe
 	Private Sub LeereFelder()
 		AktNr = 0
 		AltName = ""
+		AltStamm = ""
 		TextName.Text = ""
 		TextVorname.Text = ""
 		TextClub.Text = ""
@@ -110,6 +112,7 @@ Partial Class FNaListe
 			ZeigeSpieler(dataReader)
 			AktNr = CShort(dataReader.Item("Nr"))
 			AltName = RTrim(CStr(dataReader.Item("Name")))
+			AltStamm = TextStamm.Text
 			CmdLöschen.Enabled = True
 		End If
 		dataReader.Close()
@@ -163,6 +166,7 @@ Partial Class FNaListe
 		Dim Spieler As SpielerTyp
 		Dim NeueNr As Short
 		Dim Doppelt As Boolean
+		Dim TagStamm As Single
 		Dim Jetzt As Date = Now
 
 		If Trim(TextName.Text) = "" Then
@@ -207,9 +211,31 @@ Partial Class FNaListe
 		Else
 			NeueNr = AktNr
 			Spieler.NR = AktNr
+			' The handicap shown is the day's. Left unchanged, the player's current one (Poolfile,
+			' which a qualifying round's handicap update writes) is handed on, and the day keeps its own.
+			TagStamm = Spieler.Stamm
+			If TextStamm.Text = AltStamm Then
+				command.Parameters.Clear()
+				command.CommandText = "Select Stamm from Poolfile where FileNr = ? and Nr = ?"
+				command.Parameters.AddWithValue("@FileNr", Val(File))
+				command.Parameters.AddWithValue("@Nr", AktNr)
+				dataReader = command.ExecuteReader
+				If dataReader.Read Then Spieler.Stamm = CSng(dataReader.Item("Stamm"))
+				dataReader.Close()
+				command.Parameters.Clear()
+			End If
 			AktualisierePoolfile(Spieler, Jetzt, NeueNr)
 			AktualisiereNamelist(Spieler, TurnAktuellNr, AktNr, False)
 			AktualisierePool(Spieler, Jetzt, AltName)
+			If Spieler.Stamm <> TagStamm Then
+				command.CommandText = "Update Namelist set Stamm = ? where FileNr = ? and TurnierNr = ? and Nr = ?"
+				command.Parameters.AddWithValue("@Stamm", CDec(TagStamm))
+				command.Parameters.AddWithValue("@FileNr", Val(File))
+				command.Parameters.AddWithValue("@TurnierNr", TurnAktuellNr)
+				command.Parameters.AddWithValue("@Nr", AktNr)
+				command.ExecuteNonQuery()
+				command.Parameters.Clear()
+			End If
 		End If
 		Frm_Load()
 	End Sub

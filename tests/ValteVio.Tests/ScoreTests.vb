@@ -165,6 +165,32 @@ Public Class ScoreTests
         Assert.Equal(4.1!, Stamm("Claus"), 1)
     End Sub
 
+    ' Nach der vorgabenwirksamen Runde (Anton 18.0 → 17.4) wird Anton in Teilnehmer (FNaListe)
+    ' gespeichert: mit unveränderter Vorgabe bleibt 17.4 im Pool und der Tag behält 18; eine
+    ' geänderte Vorgabe wird geschrieben.
+    <Fact>
+    Public Sub Teilnehmer_speichern_behält_die_neue_Vorgabe()
+        LegeTagAn(0, True, 1, False, "Adler, Anton", 18.0!)
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Adler", .Schläge = Anton})
+        Assert.Equal(17.4!, Stamm("Adler, Anton"), 1)
+        Dim Speichere = Sub(Club As String, Vorgabe As String)
+                            Dim Liste As FNaListe = ValteVio.My.MyProject.Forms.FNaListe
+                            TeilnehmerTests.Bediene(AddressOf Programm.RufNamen, Function() Liste,
+                                Sub()
+                                    Liste.Grid1.Rows(0).Selected = True
+                                    Liste.TextClub.Text = Club
+                                    If Vorgabe <> "" Then Liste.TextStamm.Text = Vorgabe
+                                    Liste.CmdSpeichern.PerformClick()
+                                End Sub)
+                        End Sub
+        Dim Vorgaben = Function() {"Poolfile", "Pooldat", "Namelist"}.Select(Function(T) CSng(Werte("SELECT Stamm FROM " & T, "Stamm").Single()).ToString(Globalization.CultureInfo.InvariantCulture)).ToArray()
+        Speichere("GC Berg", "")
+        Assert.Equal("GC Berg", RTrim(Werte("SELECT Club FROM Poolfile", "Club").Single()))
+        Assert.Equal({"17.4", "17.4", "18"}, Vorgaben())
+        Speichere("GC Berg", "16,9")
+        Assert.Equal({"16.9", "16.9", "16.9"}, Vorgaben())
+    End Sub
+
     <Fact>
     Public Sub Nur_Ergebnisse_über_FResults()
         LegeTagAn(0, False, 1, True, "Anton", 18.0!, "Bernd", 10.0!)
