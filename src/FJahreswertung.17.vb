@@ -275,6 +275,17 @@ Partial Friend Class FJahreswertung
         If e.RowIndex > -1 Then Grid1.Rows.Item(e.RowIndex).Selected = True
     End Sub
 
+    ' The right mouse button on a row opens the popup menu (Scorekarten) for that row, in a context
+    ' menu of its own: Mono can't paint the drop-down of the hidden Popup_mnu.
+    Private Popup As ContextMenuStrip
+    Private Sub Grid1_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles Grid1.CellMouseClick
+        If e.Button = MouseButtons.Right And e.RowIndex > -1 Then
+            Grid1.CurrentCell = Grid1(1, e.RowIndex)
+            If Popup Is Nothing Then Popup = New ContextMenuStrip : Popup.Items.Add(Popup_mnu1.Text, Nothing, AddressOf Mnu_22_Click)
+            Popup.Show(Cursor.Position)
+        End If
+    End Sub
+
     Private Sub Grid1_CellDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid1.CellDoubleClick
         ' Team events open single scores only when Einzelwertung is set.
         If Not MannschaftTeam(Tage.Mannschaft) Or Einzelwertung Then Einzelscores() : Grid1.Focus()

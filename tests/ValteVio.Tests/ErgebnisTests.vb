@@ -216,7 +216,7 @@ Public Class ErgebnisTests
         Return Uhr
     End Function
 
-    ' Die Karte eines Spielers: Zeile wählen, Toolbar "Scorekarte" (wie Doppelklick und Popup_mnu1 nach rechter Maustaste)
+    ' Die Karte eines Spielers: rechte Maustaste auf seine Zeile, "Scorekarte anzeigen" (wie Doppelklick und Toolbar)
     <Fact>
     Public Sub Scorekarte_eines_Spielers()
         LegeTagAn()
@@ -230,9 +230,8 @@ Public Class ErgebnisTests
                                                           Next
                                                           K.Command2.PerformClick()
                                                       End Sub)
-                       ' Doppelklick auf Anton (Zeile 3, brutto)
-                       F.Grid1.CurrentCell = F.Grid1(1, 2)
-                       GetType(System.Windows.Forms.DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.Grid1, {New System.Windows.Forms.DataGridViewCellEventArgs(1, 2)})
+                       ' Anton (Zeile 3, brutto)
+                       Rechtsklick(F, F.Grid1, 2)
                    End Sub)
         Assert.Equal({"Adler, Anton   Monatspreis   " & Format(Now, "yyyyMMdd") & "   Hcp 18",
                       "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",

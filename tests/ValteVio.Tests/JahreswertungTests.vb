@@ -283,8 +283,9 @@ Public Class JahreswertungTests
                       "  Carl 18 80   1 0 2 2 0"}, Liste.Select(Function(z) z.TrimEnd()).ToArray())
     End Sub
 
-    ' Scorekarten der Saison: Zeile Berta, Menü Scorekarten → Einzelwertung (wie Popup_mnu1 und
-    ' Toolbar): FScore18_9 zeigt ihre drei Runden, die erste Karte mit 78 Schlägen (30 Punkte brutto, 48 netto).
+    ' Scorekarten der Saison: rechte Maustaste auf die Zeile Berta, "Scorekarten" (wie Menü
+    ' Scorekarten → Einzelwertung und Toolbar): FScore18_9 zeigt ihre drei Runden, die erste Karte
+    ' mit 78 Schlägen (30 Punkte brutto, 48 netto).
     <Fact>
     Public Sub Scorekarten_eines_Spielers_über_die_Saison()
         Dim Runden As Integer
@@ -301,8 +302,8 @@ Public Class JahreswertungTests
                                                              Next
                                                              K.Command2.PerformClick()
                                                          End Sub)
-                          J.Grid1.CurrentCell = J.Grid1(1, 0)
-                          J.Mnu_22.PerformClick()
+                          J.Grid1.CurrentCell = J.Grid1(1, 2)
+                          Rechtsklick(J, J.Grid1, 0)
                       End Sub)
         Assert.Equal(3, Runden)
         Assert.Equal({"Tag 1   20240501   Hcp 18",

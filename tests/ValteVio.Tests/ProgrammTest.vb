@@ -89,6 +89,17 @@ Public MustInherit Class ProgrammTest
         Return ""
     End Function
 
+    ' Die rechte Maustaste auf eine Zeile des Gitters von F, dann der Eintrag des Kontextmenüs,
+    ' das sie öffnet.
+    Friend Shared Sub Rechtsklick(ByVal F As System.Windows.Forms.Form, ByVal Gitter As System.Windows.Forms.DataGridView, ByVal Zeile As Integer)
+        Dim Nicht As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(System.Windows.Forms.DataGridView).GetMethod("OnCellMouseClick", Nicht).Invoke(Gitter, {New System.Windows.Forms.DataGridViewCellMouseEventArgs(1, Zeile, 5, 5, New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Right, 1, 5, 5, 0))})
+        Dim Menü = CType(F.GetType().GetField("Popup", Nicht).GetValue(F), System.Windows.Forms.ContextMenuStrip)
+        Assert.True(Menü.Visible)
+        Menü.Items(0).PerformClick()
+        Menü.Close()
+    End Sub
+
     ' Die Werte einer Spalte, alle Zeilen.
     Friend Shared Function Werte(ByVal Anweisung As String, ByVal Spalte As String) As List(Of Object)
         Dim Liste As New List(Of Object)
