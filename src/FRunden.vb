@@ -60,8 +60,8 @@ Partial Class FRunden
 		Else
 			AuswahlTurniere = 0
 		End If
-		MFlag = CShort(SpinRunden.Value)
-		SpinRundenMin.Tag = CShort(SpinRundenMin.Value)
+		MFlag = Getippt(SpinRunden)
+		SpinRundenMin.Tag = Getippt(SpinRundenMin)
 		' Over the counted days (with Option2 the chosen ones, copied to KopyDat, which
 		' FJahreswertung reads instead of the Datum file): Eclectic over 9 holes when the first is a
 		' 9-hole day; a team ranking (TageMannschaft) only when all are team days, else the team days
@@ -88,13 +88,14 @@ Partial Class FRunden
 				Eclectic9Loch = Tage._9Lochturnier
 				TurnierartM = Tage.Turnierart
 				' The play type the best rounds are sorted by (Kopiere): rank points ("W") for the
-				' qualification, strokes or points for the Eclectic, else the day's play type.
+				' qualification, strokes or points for the Eclectic, else the day's play type of the
+				' ranking FJahreswertung opens: individual (SpArtE_) on single days, else team (SpArt_).
 				If Check1.Checked Then
 					TournamentWertArt = "W"
 				ElseIf CheckEclectic.Checked Then
 					TournamentWertArt = IIf(Option3.Checked, "Z", "S")
 				Else
-					TournamentWertArt = Tage.SpArt_0
+					TournamentWertArt = IIf(Tage.Turnierart = 0, Tage.SpArtE_0, Tage.SpArt_0)
 				End If
 			End If
 			If Not Tage.Mannschaft And TageMannschaft Then TurnierartM = Tage.Turnierart
@@ -106,6 +107,12 @@ Partial Class FRunden
 		' FStart opens FJahreswertung; this form stays (hidden) for it to read.
 		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 	End Sub
+
+	' The number of a spin box as shown, also when typed: after the first edit of its text Mono
+	' leaves Value at the old number.
+	Private Function Getippt(ByVal Spin As NumericUpDown) As Short
+		Return CShort(Math.Max(Spin.Minimum, Math.Min(Spin.Maximum, CDec(Val(Spin.Text)))))
+	End Function
 
 	Private Function TagGewaehlt(ByVal TurnierNr As Short) As Boolean
 		Dim T As Integer

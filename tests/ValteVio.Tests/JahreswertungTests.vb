@@ -53,7 +53,9 @@ Public Class JahreswertungTests
         Tage.Turnier = "Tag " & (Tag + 1)
         Tage.Datum = Format(New Date(2024, 5, 1 + 7 * Tag), DatumRück)
         Tage.Turnierart = 0
-        Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
+        ' Die Spielart der Einzelwertung (SpArtE_); die der Mannschaftswertung (SpArt_) bleibt an
+        ' Einzeltagen leer, wie FKlasse ("Einzelwertung") den Tag speichert.
+        If Mannschaft Then Tage.SpArt_0 = "Z" : Tage.SpArt_1 = "Z" : Tage.SpArt_2 = "Z" : Tage.SpArt_3 = "Z" : Tage.SpArt_4 = "Z" : Tage.SpArt_5 = "Z"
         Tage.SpArtE_0 = "Z" : Tage.SpArtE_1 = "Z" : Tage.SpArtE_2 = "Z" : Tage.SpArtE_3 = "Z" : Tage.SpArtE_4 = "Z" : Tage.SpArtE_5 = "Z"
         Tage.RG(1) = 1 : Tage.RG(2) = 1
         Tage.Gespielt = True
@@ -185,12 +187,13 @@ Public Class JahreswertungTests
         Assert.Equal({"1 Berta 3 78+74+84 236/78.7", "2 Anton 3 81+90+72 243/81.0", "3 Carl 2 71+Ø+80 " & res("616")}, Liste)
     End Sub
 
-    ' Die besten zwei Runden zählen, die dritte wird gestrichen: Carl 71+80 = 151, Berta 74+78 = 152
-    ' (84 fällt weg), Anton 72+81 = 153 (90 fällt weg); Carl zählt auch ohne den zweiten Tag.
+    ' Die besten zwei Runden zählen (die Zahl getippt), im Zählspiel die mit den wenigsten Schlägen,
+    ' die dritte wird gestrichen: Carl 71+80 = 151, Berta 74+78 = 152 (84 fällt weg), Anton
+    ' 72+81 = 153 (90 fällt weg); Carl zählt auch ohne den zweiten Tag.
     <Fact>
     Public Sub Beste_Runden_streichen_die_schlechteren()
         Dim Liste As String() = Nothing
-        Jahreswertung(Sub(R) R.SpinRunden.Value = 2,
+        Jahreswertung(Sub(R) R.SpinRunden.Text = "2",
                       Sub(J) Liste = Zeilen(J))
         Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Berta 2 74+78 152/76.0", "3 Anton 2 72+81 153/76.5"}, Liste)
     End Sub
