@@ -16,7 +16,7 @@ Partial Class FJahreswertung
 #End Region
 
 
-    Private List3Items() As String
+    Private List3Items(5) As String
     ''' <summary>
     ''' Prüfe reads NetKlasse and AltKlasse as lists of " n," entries and SpArt as a single type
     ''' letter.
