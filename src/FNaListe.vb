@@ -3,10 +3,12 @@ Partial Class FNaListe
 
 	' Participants of the open day (Namelist, FileNr = File, TurnierNr = TurnAktuellNr). A new
 	' participant is typed in or taken from the pool (Pooldat); numbers come from the file's
-	' player pool (Poolfile, Spielernummern / AktualisierePoolfile).
+	' player pool (Poolfile, Spielernummern / AktualisierePoolfile). Surname and first name are
+	' stored as "Nachname, Vorname", the form the lists, labels and cards read.
 
 	Private AktNr As Short ' Nr of the participant shown in the fields, 0 = new
 	Private AltName As String = ""
+	Private AltStamm As String = "" ' the handicap as shown for AktNr
 	Private Lädt As Boolean
 
 	''' <summary>
@@ -17,7 +19,8 @@ Partial Class FNaListe
 		Me.Text = res("2027")
 		ToolStripLabel1.Text = res("392")
 		Frame1.Text = res("92")
-		Label2.Text = res("386") & ":"
+		Label2.Text = res("3200")
+		Label7.Text = res("3201")
 		Label4.Text = res("151") & ":"
 		Label5.Text = res("990") & ":"
 		Label6.Text = res("2040") & ":"
@@ -96,7 +99,9 @@ Partial Class FNaListe
 	Private Sub LeereFelder()
 		AktNr = 0
 		AltName = ""
+		AltStamm = ""
 		TextName.Text = ""
+		TextVorname.Text = ""
 		TextClub.Text = ""
 		TextStamm.Text = ""
 		TextJahrgang.Text = ""
@@ -116,7 +121,8 @@ Partial Class FNaListe
 		If dataReader.Read Then
 			ZeigeSpieler(dataReader)
 			AktNr = CShort(dataReader.Item("Nr"))
-			AltName = TextName.Text
+			AltName = RTrim(CStr(dataReader.Item("Name")))
+			AltStamm = TextStamm.Text
 			CmdLöschen.Enabled = True
 		End If
 		dataReader.Close()
@@ -124,7 +130,15 @@ Partial Class FNaListe
 	End Sub
 
 	Private Sub ZeigeSpieler(ByVal dr As Object)
-		TextName.Text = RTrim(CStr(dr.Item("Name")))
+		Dim Name As String = RTrim(CStr(dr.Item("Name")))
+		Dim I As Integer = InStr(Name, ",")
+		If I > 0 Then
+			TextName.Text = Trim(Strings.Left(Name, I - 1))
+			TextVorname.Text = Trim(Mid(Name, I + 1))
+		Else
+			TextName.Text = Name
+			TextVorname.Text = ""
+		End If
 		TextClub.Text = RTrim(CStr(dr.Item("Club") & ""))
 		TextStamm.Text = CStr(dr.Item("Stamm"))
 		TextJahrgang.Text = IIf(System.DBNull.Value.Equals(dr.Item("Jahrgang")), "", CStr(dr.Item("Jahrgang")))
@@ -162,13 +176,18 @@ Partial Class FNaListe
 		Dim Spieler As SpielerTyp
 		Dim NeueNr As Short
 		Dim Doppelt As Boolean
+		Dim TagStamm As Single
 		Dim Jetzt As Date = Now
 
 		If Trim(TextName.Text) = "" Then
 			TextName.Focus()
 			Exit Sub
 		End If
-		Spieler.Name = Trim(TextName.Text)
+		If Trim(TextVorname.Text) = "" Then
+			TextVorname.Focus()
+			Exit Sub
+		End If
+		Spieler.Name = Trim(TextName.Text) & ", " & Trim(TextVorname.Text)
 		Spieler.Club = Trim(TextClub.Text)
 		Spieler.Geschlecht = IIf(ComboGeschlecht.SelectedIndex = 1, 1, 0)
 		Spieler.Stamm = CSng(Val(Replace(TextStamm.Text, ",", ".")))
@@ -202,9 +221,31 @@ Partial Class FNaListe
 		Else
 			NeueNr = AktNr
 			Spieler.NR = AktNr
+			' The handicap shown is the day's. Left unchanged, the player's current one (Poolfile,
+			' which a qualifying round's handicap update writes) is handed on, and the day keeps its own.
+			TagStamm = Spieler.Stamm
+			If TextStamm.Text = AltStamm Then
+				command.Parameters.Clear()
+				command.CommandText = "Select Stamm from Poolfile where FileNr = ? and Nr = ?"
+				command.Parameters.AddWithValue("@FileNr", Val(File))
+				command.Parameters.AddWithValue("@Nr", AktNr)
+				dataReader = command.ExecuteReader
+				If dataReader.Read Then Spieler.Stamm = CSng(dataReader.Item("Stamm"))
+				dataReader.Close()
+				command.Parameters.Clear()
+			End If
 			AktualisierePoolfile(Spieler, Jetzt, NeueNr)
 			AktualisiereNamelist(Spieler, TurnAktuellNr, AktNr, False)
 			AktualisierePool(Spieler, Jetzt, AltName)
+			If Spieler.Stamm <> TagStamm Then
+				command.CommandText = "Update Namelist set Stamm = ? where FileNr = ? and TurnierNr = ? and Nr = ?"
+				command.Parameters.AddWithValue("@Stamm", CDec(TagStamm))
+				command.Parameters.AddWithValue("@FileNr", Val(File))
+				command.Parameters.AddWithValue("@TurnierNr", TurnAktuellNr)
+				command.Parameters.AddWithValue("@Nr", AktNr)
+				command.ExecuteNonQuery()
+				command.Parameters.Clear()
+			End If
 		End If
 		Frm_Load()
 	End Sub
