@@ -44,7 +44,10 @@ Partial Friend Class FTag
 		' reusing old state.
 		FKlasse.Dispose()
 		FNaListe.Dispose()
+		' FKlasse's mode ends with the dialog (the season ranking reads Einzelwertung as the
+		' individual view of team days)
 		Command6.Tag = ""
+		Einzelwertung = False
 		
 		Me.Top = VP
 		HelpContextID = 1010

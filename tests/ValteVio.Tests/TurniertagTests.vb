@@ -286,6 +286,7 @@ Public Class TurniertagTests
                      F.Command1.PerformClick()
                  End Sub)
         Programm.MnuTag.PerformClick()
+        Assert.False(Einzelwertung)     ' endet mit FKlasse, sonst zeigte die Jahreswertung Teamtage einzeln
         Assert.Equal("3", Herren)
         Assert.Equal("3,2,2", Gezaehlt)
         Dim Zeile As String = "SELECT * FROM Datum WHERE FileNr = " & Val(File) & " AND TurnierNr = 1"
