@@ -430,6 +430,8 @@ Partial Friend Class FMannschaft
 		End If
 
 		FlNr = 1
+		' Flights appended by "Neu berechnen" go on from the group number (column 9) of the last row.
+		If GridStart.RowCount > 0 Then FlNr = Val(GridStart.Rows(GridStart.RowCount - 1).Cells(9).Value) + 1
 		' Flights are appended after the last existing flight number. Platz is not reset per
 		' flight, so with Tage.Teilnehmer 4 and Teilnehmer 2 the group numbers in column 9 run
 		' 1,1,2,2 then 3,3,4,4.

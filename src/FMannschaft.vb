@@ -532,7 +532,7 @@ NaechsteMannschaft:
     Next
   End Sub
 
-  ' as FStartliste.BeschrifteLetzteReihe
+  ' as FStartliste.BeschrifteLetzteReihe, without its column 13: GridStart here has columns 0-12
 	Sub BeschrifteLetzteReihe()
 		Dim flnr, Anzahl, rowStart As Short
 		Dim NächsteStarterGruppe As Short = 1
@@ -550,9 +550,6 @@ NaechsteMannschaft:
 				GridStart.Rows(rowStart).Cells(12).Value = 2
 				NächsteStarterGruppe = NächsteStarterGruppe + 1
 			End If
-			' Column 13 is 2 on rows that end a flight block, i.e. DividerHeight 1 as set while
-			' loading.
-			GridStart.Rows(rowStart).Cells(13).Value = IIf(GridStart.Rows(rowStart).DividerHeight = 1, 2, 1)
 		Next rowStart
 	End Sub
 End Class
