@@ -154,6 +154,7 @@ Partial Friend Class FMannschaft
     Sub FülleCombo() 'MANNSCHAFT hinzu
         Dim MannCombo As MannschaftTyp
         ComboBox1.Items.Clear()
+        GezeigteMannschaft = -1
         LV_List2.Items.Clear()
         If Exists("Mannschaft." & File) Then
             FileOpen(1, "Mannschaft." & File, OpenMode.Random, , , Len(MannCombo))

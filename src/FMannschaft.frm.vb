@@ -292,6 +292,11 @@ Partial Friend Class FMannschaft
         End If
     End Sub
 
+    ' The team whose line-up GridStart shows (index in ComboBox1). Its pending moves are saved under it
+    ' before the grid shows another team, however that team is picked: Mono raises no MouseClick when an
+    ' item is picked from the drop-down.
+    Private GezeigteMannschaft As Integer = -1
+
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim Flight As MannFlightTyp
         Dim TeamNr As Integer
@@ -301,6 +306,12 @@ Partial Friend Class FMannschaft
 
         ErneuereButtons()
         If Aktion_Änder Then Exit Sub
+        If GChange And GezeigteMannschaft >= 0 And GezeigteMannschaft <> ComboBox1.SelectedIndex Then
+            GChange = False
+            Command6V = True
+            speicherMannschaft(GezeigteMannschaft)
+        End If
+        GezeigteMannschaft = ComboBox1.SelectedIndex
         ' The grid is rebuilt from scratch before the selected team is placed, so rows from the
         ' previously selected team do not remain.
         If OhneNeueStartgrid = False Then
