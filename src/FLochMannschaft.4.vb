@@ -295,6 +295,7 @@ Partial Friend Class FLochMannschaft
     ''' then grid B, each in its own client coordinates.
     ''' </summary>
     Private Sub GridNamen_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseUp
+        eventArgs = MausBeimLoslassen(GridNamen, eventArgs)
         Dim hti As DataGridView.HitTestInfo
         Dim Grid As DataGridView
         Dim SpielA As Short

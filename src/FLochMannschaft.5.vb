@@ -61,6 +61,7 @@ Partial Friend Class FLochMannschaft
 
 
     Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseUp
+        e = MausBeimLoslassen(GridStart, e)
         Dim AltReihe As Short
         Dim NReihe As Short
         Dim NGrid As Short
@@ -264,6 +265,7 @@ ende:
     ''' Mirror of GridStart_MouseUp for drags that start in GridStartB.
     ''' </summary>
     Private Sub GridStartB_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStartB.MouseUp
+        e = MausBeimLoslassen(GridStartB, e)
         Dim AltReihe As Short
         Dim NReihe As Short
         Dim NGrid As Short

@@ -209,6 +209,21 @@ Naechste:
         End If
     End Sub
 
+    ' As in FStartliste: a click picks the row (BeschrifteNeueReihe sets AlteReihe and AltesTeam), and the drag
+    ' box starts the drag that MouseMove and MouseUp handle once the pointer leaves it.
+    Private Sub GridStart_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridStart.MouseDown
+        dragBoxFromMouseDown = Rectangle.Empty
+        Dim hti As DataGridView.HitTestInfo = GridStart.HitTest(e.X, e.Y)
+        If e.Button <> MouseButtons.Left Or hti.RowIndex = -1 Then Exit Sub
+        BeschrifteNeueReihe(CShort(hti.RowIndex))
+        dragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+    End Sub
+    Private Sub GridNamen_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridNamen.MouseDown
+        dragBoxFromMouseDown = Rectangle.Empty
+        If e.Button <> MouseButtons.Left Or GridNamen.HitTest(e.X, e.Y).RowIndex = -1 Then Exit Sub
+        dragBoxFromMouseDown = New Rectangle(New Point(e.X - SystemInformation.DragSize.Width \ 2, e.Y - SystemInformation.DragSize.Height \ 2), SystemInformation.DragSize)
+    End Sub
+
     Private Sub GridNamen_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridNamen.MouseMove
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
             If dragBoxFromMouseDown <> Rectangle.Empty And Not dragBoxFromMouseDown.Contains(e.X, e.Y) Then
@@ -232,6 +247,7 @@ Naechste:
     End Sub
 
     Private Sub GridNamen_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridNamen.MouseUp
+        e = MausBeimLoslassen(GridNamen, e)
         ' The drop cursor set during MouseMove is what marks a valid drop target.
         If Cursor.Current.Equals(MyDropCursor) Then
             ' Converts the point back to GridStart coordinates for HitTest.
@@ -287,6 +303,7 @@ Ende:
     End Sub
 
     Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles GridStart.MouseUp
+        e = MausBeimLoslassen(GridStart, e)
         If NDrag = False And SDrag = False Then Exit Sub
         Dim hti As DataGridView.HitTestInfo = GridStart.HitTest(e.X, e.Y)
         Dim RowSelectedS As Short = RowSelected(GridStart), RowSelectedN As Short = RowSelected(GridNamen)

@@ -259,6 +259,7 @@ Partial Friend Class FStartliste
         End If
     End Sub
     Private Sub GridNamen_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseUp
+        e = MausBeimLoslassen(GridNamen, e)
         ' The current cursor is the only signal that the pointer ended over a valid drop area.
         If Cursor.Current.Equals(MyDropCursor) Then
             ' Converts the point to GridStart coordinates for HitTest.
@@ -307,6 +308,7 @@ Partial Friend Class FStartliste
         End If
     End Sub
     Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseUp
+        e = MausBeimLoslassen(GridStart, e)
         ' A plain click without a drag does nothing here.
         If NDrag = False And SDrag = False Then Exit Sub
         Dim hti As DataGridView.HitTestInfo

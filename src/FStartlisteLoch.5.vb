@@ -327,6 +327,7 @@ Partial Friend Class FStartlisteLoch
         End If
     End Sub
     Private Sub GridNamen_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridNamen.MouseUp
+        e = MausBeimLoslassen(GridNamen, e)
         Dim XGrid, YGrid As Short
         '-----Loch aussuchen und Name zuordnen
         Dim Gridrahmen As DataGridView.HitTestInfo
@@ -384,6 +385,7 @@ Partial Friend Class FStartlisteLoch
         End If
     End Sub
     Private Sub GridStart_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseUp
+        e = MausBeimLoslassen(GridStart, e)
         Dim GraID As Short
         Dim Gridrahmen As DataGridView.HitTestInfo
         Dim NameReihe As Short

@@ -365,6 +365,13 @@ Partial Module MODULE1
         G.Restore(Zustand)
     End Sub
 
+    ' Unter Mono kommt ein MouseUp, dessen X links vom Steuerelement liegt (negativ), mit Y = -1 an: die Stelle des
+    ' Loslassens kommt aus dem Mauszeiger selbst, in Koordinaten von C.
+    Public Function MausBeimLoslassen(ByVal C As Control, ByVal e As MouseEventArgs) As MouseEventArgs
+        Dim P As Point = C.PointToClient(Control.MousePosition)
+        Return New MouseEventArgs(e.Button, e.Clicks, P.X, P.Y, e.Delta)
+    End Function
+
     ' MeasureString in der PageUnit: Mono misst in Pixeln zu 96 dpi, gleich welche PageUnit.
     Public Function DruckMass(ByVal G As Graphics, ByVal Txt As String, ByVal F As Font) As SizeF
         DruckMass = G.MeasureString(Txt, F)
