@@ -158,15 +158,16 @@ Partial Friend Class FStartlisteLoch
             .SelectedIndex = 0
         End With
         Hour = IIf(AMPM, "hh", "HH")
-        ' Both abort paths set Tag to "1" before disposing.
+        ' Both abort paths set Tag to "1" before closing; Close (not Dispose) lets the ShowDialog
+        ' that is loading the form return.
         If Not Initialisiere(ITErfolg, False) Then
             Me.Tag = "1"
-            Me.Dispose()
+            Me.Close()
         End If
         If Not ITErfolg Then
             Me.Tag = "1"
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
-            Me.Dispose()
+            Me.Close()
             Exit Sub
         End If
         BeschrifteNeueReihe(0)
