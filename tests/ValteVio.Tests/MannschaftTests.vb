@@ -110,8 +110,8 @@ Public Class MannschaftTests
         Mann.B_NeueMannschaft.PerformClick()
     End Sub
 
+    ' Eine Mannschaft aus der Liste gewählt: Mono meldet dabei kein MouseClick, nur die neue Auswahl.
     Friend Shared Sub WähleMannschaft(ByVal Name As String)
-        Maus(Mann.ComboBox1, "OnMouseClick")
         Mann.ComboBox1.SelectedIndex = Mann.ComboBox1.Items.Cast(Of Object).Select(Function(x) RTrim(x)).ToList().IndexOf(Name)
     End Sub
 
@@ -213,6 +213,26 @@ Public Class MannschaftTests
         Assert.Equal(New Object() {"Alpha"}, Werte("Select MannName from Mannschaft where FileNr = " & Val(File), "MannName").Select(Function(x) CObj(RTrim(x))).ToArray())
     End Sub
 
+    ' "Neu berechnen" mit einer größeren Mannschaftsgröße (Flights je Mannschaft): die Aufstellung bekommt eine Reihe
+    ' mehr, der mit der Maus gezogene Spieler bleibt, und Zurück speichert Größe und Aufstellung.
+    <Fact>
+    Public Sub Mannschaftsgröße_neu_berechnet_mit_gezogenem_Spieler()
+        TagMitSpielern(3, 2, 0)
+        NenneMannschaften("Alpha")
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Ziehe(Mann.GridNamen, "Spieler B", Mann.GridStart, 0)
+                    Mann.TFlightzahl.Text = "3"
+                    Mann.Button1.PerformClick()
+                    Assert.Equal("Spieler B,,", Aufstellung())
+                    Teile("Spieler C", 2)
+                    Mann.Command10.PerformClick()
+                End Sub)
+        Assert.Equal(3, CInt(Werte("Select Manngroesse from Datum where FileNr = " & Val(File), "Manngroesse")(0)))
+        Assert.Equal(New Object() {1, 3}, Werte("Select Lauf from Mannflights where FileNr = " & Val(File) & " order by Lauf", "Lauf").Select(Function(x) CObj(CInt(x))).ToArray())
+    End Sub
+
     ' Eine Karte über 18 Löcher Par 4 mit Brutto Schlägen.
     Private Shared Function Karte(ByVal Spieler As String, ByVal Brutto As Integer) As ScoreTests.Karte
         Dim Über As Integer = Brutto - 72
@@ -253,19 +273,21 @@ Public Class MannschaftTests
         End Get
     End Property
 
-    ' Zieht einen Spieler aus der Namensliste mit der Maus auf Reihe Reihe von Team A oder B.
-    Private Shared Sub Ziehe(ByVal Spieler As String, ByVal Ziel As DataGridView, ByVal Reihe As Integer)
-        Dim N As DataGridView = Loch.GridNamen
+    ' Zieht einen Spieler aus der Namensliste N mit der Maus auf Reihe Reihe des Gitters Ziel: MouseDown, MouseMove und
+    ' das MouseUp, das Mono nach einem echten Ziehen meldet: der Mauszeiger steht auf dem Ziel, und liegt es links
+    ' von N (X negativ), ist Y -1.
+    Friend Shared Sub Ziehe(ByVal N As DataGridView, ByVal Spieler As String, ByVal Ziel As DataGridView, ByVal Reihe As Integer)
         Dim Zeile As Integer = N.Rows.Cast(Of DataGridViewRow).First(Function(R) RTrim(CStr(R.Cells(0).Value & "")) = Spieler).Index
         N.ClearSelection()
         N.Rows(Zeile).Selected = True
         Dim Von As Rectangle = N.GetCellDisplayRectangle(0, Zeile, False)
         Dim Nach As Rectangle = Ziel.GetCellDisplayRectangle(1, Reihe, False)
-        Dim P As New Point(Ziel.Left - N.Left + Nach.X + Nach.Width \ 2, Ziel.Top - N.Top + Nach.Y + Nach.Height \ 2)
+        Dim P As Point = N.PointToClient(Ziel.PointToScreen(New Point(Nach.X + Nach.Width \ 2, Nach.Y + Nach.Height \ 2)))
         Dim M = Function(Name As String) GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         M("OnMouseDown").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 1, Von.X + 5, Von.Y + 5, 0)})
         M("OnMouseMove").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 0, P.X, P.Y, 0)})
-        M("OnMouseUp").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 1, P.X, P.Y, 0)})
+        Cursor.Position = N.PointToScreen(P)
+        M("OnMouseUp").Invoke(N, {New MouseEventArgs(MouseButtons.Left, 1, P.X, If(P.X < 0, -1, P.Y), 0)})
     End Sub
 
     Private Shared Function Paarungen() As String
@@ -279,8 +301,8 @@ Public Class MannschaftTests
                 Sub()
                     Assert.Equal(4, Loch.GridStart.RowCount)
                     For k As Integer = 0 To 3
-                        Ziehe("Spieler " & Chr(65 + k), Loch.GridStart, k)
-                        Ziehe("Spieler " & Chr(69 + k), Loch.GridStartB, k)
+                        Ziehe(Loch.GridNamen, "Spieler " & Chr(65 + k), Loch.GridStart, k)
+                        Ziehe(Loch.GridNamen, "Spieler " & Chr(69 + k), Loch.GridStartB, k)
                     Next
                     Loch.T_MannschaftA.Text = "Nord"
                     Loch.T_MannschaftB.Text = "Süd"
@@ -362,8 +384,8 @@ Public Class MannschaftTests
         Beginn = Now.AddSeconds(-1)
         TeilnehmerTests.Bediene(Sub() Programm.MnuLochMannschaft.PerformClick(), Function() Loch,
                 Sub()
-                    Ziehe("Spieler A", Loch.GridStart, 0)
-                    Ziehe("Spieler B", Loch.GridStartB, 0)
+                    Ziehe(Loch.GridNamen, "Spieler A", Loch.GridStart, 0)
+                    Ziehe(Loch.GridNamen, "Spieler B", Loch.GridStartB, 0)
                     Assert.True(Loch.Command9.Enabled)
                     AntworteAusgabe(False)
                     Loch.Command9.PerformClick()

@@ -320,8 +320,10 @@ Public Class StartlisteTests
         Assert.False(HTMLDateien(0).Contains(ChrW(&HFFFD)))
         Assert.Empty(N.Fragen)
     End Sub
-    ' Die Maus, wie der Nutzer sie führt: Drücken, Ziehen und Loslassen auf einem Gitter, Punkte in dessen Koordinaten.
+    ' Die Maus, wie der Nutzer sie führt: Drücken, Ziehen und Loslassen auf einem Gitter, Punkte in dessen Koordinaten;
+    ' beim Loslassen steht der Mauszeiger auf dem Punkt.
     Private Shared Sub Maus(ByVal Gitter As DataGridView, ByVal Ereignis As String, ByVal Punkt As Drawing.Point, Optional ByVal Taste As MouseButtons = MouseButtons.Left)
+        If Ereignis = "MouseUp" Then Cursor.Position = Gitter.PointToScreen(Punkt)
         GetType(Control).GetMethod("On" & Ereignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Gitter, New Object() {New MouseEventArgs(Taste, 1, Punkt.X, Punkt.Y, 0)})
     End Sub
 
@@ -383,6 +385,23 @@ Public Class StartlisteTests
             FilePut(1, GL, i)
         Next
         FileClose(1)
+    End Sub
+
+    ' Lochspiel ohne Paarungen (keine Lochmannschaft.dat): die Startliste Lochspiel endet beim Laden mit Tag "1",
+    ' ShowDialog kehrt zurück, das Programm läuft weiter.
+    <Fact>
+    Public Sub Lochspiel_Startliste_ohne_Paarungen_endet_beim_Laden()
+        TagMitAcht(True)
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        Dim Tag As Object = Nothing
+        AddHandler ValteVio.My.MyProject.Forms.FStartlisteLoch.FormClosed, Sub(s, e) Tag = CType(s, Form).Tag
+        N.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N.Fertig()
+        Assert.Equal("1", Tag)
+        Assert.False(Exists("Startlst.dat"))
+        Assert.True(Programm.Enabled)
     End Sub
 
     ' Lochspiel: Vorgaben, Paarungen in Flights, gespeichert und unverändert wieder geöffnet.
