@@ -358,6 +358,8 @@ Friend Class FStart
         Dim Tag As Boolean = Serie And TurnAktuellNr > 0
         ' Die Ergebnisliste wertet die Scorekarten des Tages aus (Spiel.dat)
         Dim Karten As Boolean = Tag AndAlso Exists("Spiel.dat")
+        ' Club-Mannschaften nur mit der Mannschaftswertung des Tages (FTag: Mannschaftsgröße ab 1)
+        Dim Mannschaft As Boolean = Tag AndAlso TagDaten().Mannschaft
         MnuNeuerTag.Enabled = Serie
         MnuKille.Enabled = Serie
         MnuJahr.Enabled = Serie
@@ -365,7 +367,7 @@ Friend Class FStart
         MnuTag.Enabled = Tag
         MnuTeilnehmer.Enabled = Tag
         MnuTeams.Enabled = Tag
-        MnuMannschaft.Enabled = Tag
+        MnuMannschaft.Enabled = Mannschaft
         MnuLochMannschaft.Enabled = Tag
         MnuStartliste.Enabled = Tag
         MnuStartlisteLoch.Enabled = Tag
@@ -525,6 +527,7 @@ Friend Class FStart
         FTag.ShowDialog()
         My.Forms.FTag = Nothing
         PrintCaption()
+        PruefToolbar()
     End Sub
 
     Private Sub MnuTeilnehmer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuTeilnehmer.Click, TB_Teilnehmer.Click

@@ -43,6 +43,7 @@ Public Class MannschaftTests
             AktualisierePoolfile(S, Now, Nr)
             AktualisiereNamelist(S, TurnAktuellNr, Nr, True)
         Next
+        Programm.PruefToolbar()     ' wie nach FTags Speichern: der Tag hat nun seine Mannschaftswertung
     End Sub
 
     ' Beantwortet den Namensdialog FTurnier mit den Namen der Reihe nach, solange der Test läuft.

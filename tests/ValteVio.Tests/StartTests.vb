@@ -46,6 +46,16 @@ Public Class StartTests
             Assert.True(Programm.Enabled)
             Assert.Equal("Erster Tag", RTrim(Werte("SELECT Turnier FROM Datum WHERE FileNr = " & Val(File), "Turnier")(0)))
             Assert.False(Programm.MnuVierer.Enabled)    ' die Ergebnisliste erst mit Scorekarten (Spiel.dat)
+            ' Club-Mannschaften erst, wenn der Tag die Mannschaftswertung hat (mit 0 Reihen warf FMannschaft)
+            Assert.False(Programm.MnuMannschaft.Enabled)
+            Bediene(Programm.MnuTag, Function() ValteVio.My.MyProject.Forms.FTag,
+                    Sub()
+                        Dim F = ValteVio.My.MyProject.Forms.FTag
+                        F.C_Mannschaft.Checked = True
+                        F.T_Mannschaft.Text = "2"
+                        F.Command1.PerformClick()    ' Speichern
+                    End Sub)
+            Assert.True(Programm.MnuMannschaft.Enabled)
             Bediene(Programm.MnuTag, Function() ValteVio.My.MyProject.Forms.FTag, Sub() ValteVio.My.MyProject.Forms.FTag.Command2.PerformClick())   ' Abbrechen
             Assert.True(Programm.Enabled)
             Bediene(Programm.MnuPlätze, Function() ValteVio.My.MyProject.Forms.fplatzNeu, Sub() ValteVio.My.MyProject.Forms.fplatzNeu.Button1.PerformClick())   ' Zurück
