@@ -263,6 +263,39 @@ Public Class StartlisteTests
         N2.Fertig()
     End Sub
 
+    ' Spieler A ist aus dem Tag gelöscht (FNaListe): die Nummern der übrigen (2 bis 8) sind nicht ihre
+    ' Zeilen in der Namensliste. Die gespeicherte Startliste kommt mit denselben Spielern wieder.
+    <Fact>
+    Public Sub Startliste_kommt_mit_den_Spielern_ihrer_Nummern_wieder()
+        TagMitAcht()
+        command.CommandText = "DELETE FROM Namelist WHERE FileNr = " & Val(File) & " AND TurnierNr = " & TurnAktuellNr & " AND Nr = 1"
+        command.ExecuteNonQuery()
+        Dim Vorher As New List(Of String)
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     Vorher.AddRange(Namen(F))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+        Assert.Equal(7, Vorher.Where(Function(s) s <> "").Count())
+        Assert.DoesNotContain("Spieler A", Vorher)
+
+        Dim N2 As New Nutzer
+        N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                      Dim F = Offen(Of FStartliste)()
+                                                      Assert.Equal(Vorher, Namen(F))
+                                                      F.Command10.PerformClick()
+                                                  End Sub, AddressOf Geladen)
+        N2.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N2.Fertig()
+    End Sub
+
     <Fact>
     Public Sub Startzeiten_werden_im_24_Stunden_Format_gespeichert_und_Intervalle_addiert()
         Assert.Equal("13:30", FStartlisteLoch.speicherStartzeit("01:30 PM"))
