@@ -281,7 +281,7 @@ Partial Friend Class FJahreswertung
     Private Sub Grid1_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles Grid1.CellMouseClick
         If e.Button = MouseButtons.Right And e.RowIndex > -1 Then
             Grid1.CurrentCell = Grid1(1, e.RowIndex)
-            If Popup Is Nothing Then Popup = New ContextMenuStrip : Popup.Items.Add(Popup_mnu1.Text, Nothing, AddressOf Mnu_22_Click)
+            If Popup Is Nothing Then Popup = New ContextMenuStrip : Popup.Items.Add(res("521"), Nothing, AddressOf Mnu_22_Click)
             Popup.Show(Cursor.Position)
         End If
     End Sub

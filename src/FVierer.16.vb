@@ -444,12 +444,12 @@ Partial Class FVierer
 
     ' The right mouse button on a row opens the popup menu for that row. The drop-down of the
     ' hidden Popup_mnu has no visible owner and Mono can't paint it, so a context menu of its own
-    ' offers Popup_mnu1.
+    ' offers Popup_mnu1's command (its text through res(); Popup_mnu1 keeps the Designer's German).
     Private Popup As ContextMenuStrip
     Private Sub Grid1_CellMouseClick(ByVal sender As Object, ByVal e As DataGridViewCellMouseEventArgs) Handles Grid1.CellMouseClick
         If e.Button = MouseButtons.Right And e.RowIndex > -1 Then
             Grid1.CurrentCell = Grid1(1, e.RowIndex)
-            If Popup Is Nothing Then Popup = New ContextMenuStrip : Popup.Items.Add(Popup_mnu1.Text, Nothing, AddressOf Popup_mnu1_Click)
+            If Popup Is Nothing Then Popup = New ContextMenuStrip : Popup.Items.Add(res("3550"), Nothing, AddressOf Popup_mnu1_Click)
             Popup.Show(Cursor.Position)
         End If
     End Sub
