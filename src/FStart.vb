@@ -577,6 +577,11 @@ Friend Class FStart
         My.Forms.FStartliste = Nothing
         My.Forms.FVorStartliste = Nothing
         If Druck_Scorekarte Then ZeigeLabel()
+        ' "Fahnenpositionen" der Startliste: die Fahnenpositionen des Tages, von dort die Pin-Liste
+        If Druck_Pin Then
+            FPin.ShowDialog()
+            My.Forms.FPin = Nothing
+        End If
     End Sub
 
     Private Sub MnuStartlisteLoch_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuStartlisteLoch.Click
