@@ -353,6 +353,64 @@ Public Class StartlisteTests
         Assert.False(HTMLDateien(0).Contains(ChrW(&HFFFD)))
         Assert.Empty(N.Fragen)
     End Sub
+    ' "Fahnenpositionen" der Startliste: danach öffnet FStart die Fahnenpositionen des Tages. Die 18 Positionen und
+    ' ein Kommentar werden gespeichert und beim nächsten Mal wieder gezeigt; in der Demoversion wird nicht gedruckt,
+    ' sonst hat die Pin-Liste je Flight Startzeit und Namen und die Positionen.
+    <Fact>
+    Public Sub Fahnenpositionen_speichern_wieder_zeigen_und_Pin_Liste_drucken()
+        TagMitAcht()
+        Dim Pin = Function() Offen(Of FPin)()
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub()
+                                   Vor.TStartzeit_H.Text = "9"
+                                   Vor.TStartzeit_M.Text = "0"
+                                   Vor.TIntervall.Text = "10"
+                                   Vor.CommandOK.PerformClick()
+                               End Sub)
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Offen(Of FStartliste)().Command3.PerformClick()
+                                                     Offen(Of FStartliste)().M_Pin.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Wenn(Pin, Sub()
+                        Assert.False(Pin().Command3.Enabled)
+                        For Each R As DataGridViewRow In Pin().Grid1.Rows
+                            R.Cells(1).Value = "P" & CStr(R.Cells(0).Value) & "x"
+                        Next
+                        Pin().Text1.Text = "Grüns schnell"
+                        Pin().Command1.PerformClick()
+                    End Sub)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+
+        DemoVers = False
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        Dim Gezeigt As New List(Of String)
+        Dim N2 As New Nutzer
+        N2.Dialoge("") = Sub(F) F.AcceptButton.PerformClick()       ' der Druckdialog (Mono: ohne Namen)
+        N2.Wenn(Function() Offen(Of FStartliste)(), Sub() Offen(Of FStartliste)().M_Pin.PerformClick(), AddressOf Geladen)
+        N2.Wenn(Pin, Sub()
+                         Gezeigt.AddRange(Pin().Grid1.Rows.Cast(Of DataGridViewRow).Select(Function(R) CStr(R.Cells(1).Value)))
+                         Gezeigt.Add(Pin().Text1.Text)
+                         Pin().Command3.PerformClick()
+                         Pin().Command2.PerformClick()
+                     End Sub)
+        N2.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N2.Fertig()
+        Dim Positionen = Enumerable.Range(1, 18).Select(Function(i) "P" & i & "x")
+        Assert.Equal(Positionen.Concat({"Grüns schnell"}), Gezeigt)
+        Dim Text As String = NeuesPdf(Beginn, "P18x")
+        For Each W In Positionen
+            Assert.Contains(W, Text)
+        Next
+        ' je Flight eine Zeile: Startzeit und die vier Namen
+        Dim Flights = Text.Split(vbLf(0)).Where(Function(Z) Z.StartsWith("09:")).ToList()
+        Assert.Equal({"09:00", "09:10"}, Flights.Select(Function(Z) Z.Substring(0, 5)))
+        Assert.All(Flights, Sub(Z) Assert.Equal(4, System.Text.RegularExpressions.Regex.Matches(Z, "Spieler [A-H]").Count))
+        Assert.Equal(8, Flights.SelectMany(Function(Z) System.Text.RegularExpressions.Regex.Matches(Z, "Spieler [A-H]").Cast(Of System.Text.RegularExpressions.Match).Select(Function(M) M.Value)).Distinct().Count())
+        Assert.True(Programm.Enabled)
+    End Sub
     ' Die Maus, wie der Nutzer sie führt: Drücken, Ziehen und Loslassen auf einem Gitter, Punkte in dessen Koordinaten;
     ' beim Loslassen steht der Mauszeiger auf dem Punkt.
     Private Shared Sub Maus(ByVal Gitter As DataGridView, ByVal Ereignis As String, ByVal Punkt As Drawing.Point, Optional ByVal Taste As MouseButtons = MouseButtons.Left)
