@@ -201,9 +201,9 @@ Partial Friend Class FStartliste
 					SaveStartlst.Tee2 = TTee2.Text
 				End If
 				If PrüfString(GridStart.Rows(j + i).Cells(3).Value) <> " " Then
-					' Single play: column 6 is the player's Nr, which FügeStartlisteein reads back through
-					' HoleKennung; column 8 there is only the row count of the name list (the team in team play).
-					If Trim(GridStart.Rows(j + i).Cells(3).Value) <> "---" Then SaveStartlst.SpNr(i + 1) = GridStart.Rows(j + i).Cells(IIf(Tage.Turnierart = 0, 6, 8)).Value
+					' SpNr is the player's Nr, which FügeStartlisteein reads back through HoleKennung: column 6
+					' in single play; in team play the row holds no Nr (column 8 is the team), so the Nr of its name.
+					If Trim(GridStart.Rows(j + i).Cells(3).Value) <> "---" Then SaveStartlst.SpNr(i + 1) = If(Tage.Turnierart = 0, GridStart.Rows(j + i).Cells(6).Value, SpielerNr_Name(GridStart.Rows(j + i).Cells(3).Value, True))
 					SaveStartlst.StartNr(i + 1) = GridStart.Rows(j + i).Cells(6).Value.ToString
 					SaveStartlst.Startreihe(i + 1) = (j + i).ToString
 				End If

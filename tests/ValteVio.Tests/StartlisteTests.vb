@@ -107,16 +107,16 @@ Public Class StartlisteTests
         Return Application.OpenForms.OfType(Of T).FirstOrDefault()
     End Function
 
-    ' Eine Serie mit einem Tag (Einzel, je ein Spieler) und acht Teilnehmern, wie FTag und FNaListe sie anlegen.
-    Private Sub TagMitAcht(Optional ByVal Lochspiel As Boolean = False)
+    ' Eine Serie mit einem Tag (Einzel, je ein Spieler; Art > 0: Paare) und acht Teilnehmern, wie FTag und FNaListe sie anlegen.
+    Private Sub TagMitAcht(Optional ByVal Lochspiel As Boolean = False, Optional ByVal Art As Short = 0)
         Dim Tage As DatumTyp
         Programm.NeueSerie("Startlisten")
         Programm.NeuerTag()
         FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
         FileGet(1, Tage, 1)
         Tage.Turnier = "Erster Tag"
-        Tage.Turnierart = 0
-        Tage.Teilnehmer = 1
+        Tage.Turnierart = Art
+        Tage.Teilnehmer = IIf(Art = 0, 1, 2)
         Tage.Lochspiel = Lochspiel
         Tage.RG(1) = 1 : Tage.RG(2) = 1             ' volle Vorgabe
         FilePut(1, Tage, 1)
@@ -284,6 +284,44 @@ Public Class StartlisteTests
         N.Fertig()
         Assert.Equal(7, Vorher.Where(Function(s) s <> "").Count())
         Assert.DoesNotContain("Spieler A", Vorher)
+
+        Dim N2 As New Nutzer
+        N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                      Dim F = Offen(Of FStartliste)()
+                                                      Assert.Equal(Vorher, Namen(F))
+                                                      F.Command10.PerformClick()
+                                                  End Sub, AddressOf Geladen)
+        N2.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N2.Fertig()
+    End Sub
+
+    ' Vierer mit vier Paaren (TeamFile.dat, wie FTeam sie anlegt): die gespeicherte Startliste kommt mit den Paaren wieder.
+    <Fact>
+    Public Sub Vierer_Startliste_speichern_und_mit_den_Paaren_wieder_öffnen()
+        TagMitAcht(Art:=3)
+        Dim T As TeamNeutyp
+        T.Initialize()
+        FileOpen(1, "TeamFile.dat", OpenMode.Random, , , Len(T))
+        For i As Short = 1 To 4
+            T.FileNr = Val(File) : T.TurnierNr = TurnAktuellNr : T.TeamNr = 5000 + i : T.LaufId = i
+            T.SpNr(0) = 2 * i - 1 : T.SpNr(1) = 2 * i
+            FilePut(1, T, i)
+        Next
+        FileClose(1)
+        Dim N As New Nutzer
+        Dim Vorher As New List(Of String)
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     JederEinmal(F)
+                                                     Vorher.AddRange(Namen(F))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
 
         Dim N2 As New Nutzer
         N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
