@@ -51,16 +51,25 @@ Partial Class FScore18_9
 		For i = 1 To 18
 			If i <= Löcher Then
 				Brutto(i) = Karte.Brutto(i - 1)
-				Netto(i) = Karte.Netto(i - 1)
+				' -1 is a hole without net (LeseScore of an empty field): a pair's card with a decimal
+				' handicap keeps only the net total, as FScore shows it.
+				If Karte.Netto(i - 1) >= 0 Then Netto(i) = Karte.Netto(i - 1)
 			End If
 		Next i
 		Brutto(19) = Karte.GesBrutto
-		Netto(19) = Karte.GesNetto
+		' GesNetto holds the net total as a whole number; without net per hole the total is gross less
+		' the decimal handicap, with one decimal as in the results list (FVierer).
+		Netto(19) = If(Karte.Netto.Take(Löcher).All(Function(n) n < 0), String.Format("{0:0.0}", Karte.GesBrutto - Karte.Handi), CObj(Karte.GesNetto))
 		Grid1.Rows.Clear()
 		Grid1.Rows.Add(Brutto.Concat(New Object() {Karte.GesPktBrutto}).ToArray)
 		Grid1.Rows.Add(Netto.Concat(New Object() {Karte.GesPktNetto}).ToArray)
-		' Combo2 names the round; a single card shown without it is headed by the player's name.
-		If Not Combo2.Visible Then Label1.Text = Trim(SpielerName(Karte.SpNr, False, False)) & "   " & Label1.Text
+		' Combo2 names the round; a single card shown without it is headed by the player's name, a
+		' team's card (number 5000 and above) by its players' names, as the results list names them.
+		If Not Combo2.Visible Then
+			Dim Name As String = Trim(SpielerName(Karte.SpNr, False, False))
+			If Karte.SpNr >= 5000 Then Name = String.Join(" / ", Karte.TeamNr.Where(Function(n) n > 0).Select(Function(n) Trim(SpielerName(n, False, False))))
+			Label1.Text = Name & "   " & Label1.Text
+		End If
 	End Sub
 
 End Class

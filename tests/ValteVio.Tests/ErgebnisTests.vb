@@ -105,7 +105,7 @@ Public Class ErgebnisTests
     ' schließt der Test das Fenster. Ein Fehler in einem Ereignis lässt den Test scheitern.
     Private Shared ReadOnly Meldungen As New List(Of String)
 
-    Private Shared Sub ÖffneListe(ByVal Prüfe As Action(Of FVierer))
+    Friend Shared Sub ÖffneListe(ByVal Prüfe As Action(Of FVierer))
         Dim Fehler As Exception = Nothing
         Dim Fertig As Boolean = False
         Dim H As System.Threading.ThreadExceptionEventHandler = Sub(o, e) Fehler = e.Exception
@@ -207,7 +207,7 @@ Public Class ErgebnisTests
     End Sub
 
     ' Beantwortet einen modalen Dialog: Tu läuft, sobald Sichtbar gilt, genau einmal.
-    Private Shared Function Antworte(ByVal Sichtbar As Func(Of Boolean), ByVal Tu As Action) As System.Windows.Forms.Timer
+    Friend Shared Function Antworte(ByVal Sichtbar As Func(Of Boolean), ByVal Tu As Action) As System.Windows.Forms.Timer
         Dim Uhr As New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler Uhr.Tick, Sub()
                                  If Not Sichtbar() Then Return

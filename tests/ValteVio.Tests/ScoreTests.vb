@@ -206,7 +206,7 @@ Public Class ScoreTests
 
     <Fact>
     Public Sub Vierer_Karte_eines_Paares()
-        LegeTagAn(3, False, 1, False, "Anton", 18.0!, "Bernd", 10.0!)
+        LegeTagAn(3, False, 1, False, "Anton", 18.0!, "Bernd", 11.0!)
         ' Das Paar, wie FTeam es in TeamFile.dat anlegt
         Dim T As TeamNeutyp
         T.Initialize()
@@ -229,6 +229,22 @@ Public Class ScoreTests
         Assert.Equal(82S, R.GesBrutto)
         Assert.Equal(1S, R.RangBruttoSpArt)
         Assert.Equal(1, Werte("SELECT NR FROM Jahr WHERE NR = 5001", "NR").Count)
+
+        ' Die Karte aus der Ergebnisliste (rechte Maustaste): das Paar mit Namen, ohne Netto je Loch, Netto gesamt wie die Liste
+        Dim Karte As New List(Of String)
+        ErgebnisTests.ÖffneListe(Sub(F)
+                                     Dim K As FScore18_9 = ValteVio.My.MyProject.Forms.FScore18_9
+                                     ErgebnisTests.Antworte(Function() K.Visible, Sub()
+                                                                                     Karte.Add(K.Label1.Text)
+                                                                                     Karte.Add(String.Join(" ", K.Grid1.Rows(1).Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Select(Function(c) Convert.ToString(c.Value))))
+                                                                                     K.Command2.PerformClick()
+                                                                                 End Sub)
+                                     Karte.Add(F.Grid1.Rows(0).Cells(6).Value)
+                                     Rechtsklick(F, F.Grid1, 0)
+                                 End Sub)
+        Assert.Equal("67.5", Karte(0))                  ' 82 brutto, Spielvorgabe 14.5
+        Assert.StartsWith("Anton / Bernd   Monatspreis", Karte(1))
+        Assert.Equal("Netto" & New String(" "c, 18) & " " & Karte(0) & " 0", Karte(2))
     End Sub
 
     ' Ein 9-Loch-Tag: die Karte hat neun Löcher.
