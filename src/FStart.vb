@@ -358,17 +358,19 @@ Friend Class FStart
         Dim Tag As Boolean = Serie And TurnAktuellNr > 0
         ' Die Ergebnisliste wertet die Scorekarten des Tages aus (Spiel.dat)
         Dim Karten As Boolean = Tag AndAlso Exists("Spiel.dat")
-        ' Club-Mannschaften nur mit der Mannschaftswertung des Tages (FTag: Mannschaftsgröße ab 1)
-        Dim Mannschaft As Boolean = Tag AndAlso TagDaten().Mannschaft
+        ' Club-Mannschaften nur mit der Mannschaftswertung des Tages (FTag: Mannschaftsgröße ab 1), Teams nur an
+        ' Tagen mit Paaren oder Teams (Teilnehmer ab 2), Lochspiel-Mannschaften nur mit Lochwettspiel
+        Dim Tage As DatumTyp
+        If Tag Then Tage = TagDaten()
         MnuNeuerTag.Enabled = Serie
         MnuKille.Enabled = Serie
         MnuJahr.Enabled = Serie
         TB_Jahr.Enabled = Serie
         MnuTag.Enabled = Tag
         MnuTeilnehmer.Enabled = Tag
-        MnuTeams.Enabled = Tag
-        MnuMannschaft.Enabled = Mannschaft
-        MnuLochMannschaft.Enabled = Tag
+        MnuTeams.Enabled = Tage.Teilnehmer > 1
+        MnuMannschaft.Enabled = Tage.Mannschaft
+        MnuLochMannschaft.Enabled = Tage.Lochspiel
         MnuStartliste.Enabled = Tag
         MnuStartlisteLoch.Enabled = Tag
         MnuLabel.Enabled = Tag

@@ -48,6 +48,9 @@ Public Class StartTests
             Assert.False(Programm.MnuVierer.Enabled)    ' die Ergebnisliste erst mit Scorekarten (Spiel.dat)
             ' Club-Mannschaften erst, wenn der Tag die Mannschaftswertung hat (mit 0 Reihen warf FMannschaft)
             Assert.False(Programm.MnuMannschaft.Enabled)
+            ' Teams nur an Tagen mit Paaren, Lochspiel-Mannschaften nur mit Lochwettspiel
+            Assert.False(Programm.MnuTeams.Enabled)
+            Assert.False(Programm.MnuLochMannschaft.Enabled)
             Bediene(Programm.MnuTag, Function() ValteVio.My.MyProject.Forms.FTag,
                     Sub()
                         Dim F = ValteVio.My.MyProject.Forms.FTag
