@@ -512,8 +512,9 @@ ende:
         End If
     End Sub
 
-    Private Sub FLabel_Closed(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs)
-
+    Private Sub FLabel_Closed(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles MyBase.FormClosed
+        ' FStart disposes the form next; the rows its grid then drops must not run GridStart_SelectionChanged.
+        gesperrt = True
     End Sub
 
     Private Sub FLabel_Closing(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs)

@@ -267,6 +267,18 @@ Public Class LabelTests
         Assert.Empty(Nach3)
     End Sub
 
+    ' Eine Zeile gewählt (rechte Maustaste), dann Zurück: FStart gibt FLabel frei, ohne dass das
+    ' Programm stirbt.
+    <Fact>
+    Public Sub Zurück_mit_gewählter_Zeile()
+        MacheTag(False)
+        InFLabel(Sub()
+                     KlickeZeile(1)
+                     Fl.Command2.PerformClick()
+                 End Sub)
+        Assert.True(Programm.Enabled)
+    End Sub
+
     <Fact>
     Public Sub Scorekarten_Zählspiel_werden_gedruckt()
         MacheTag(False)
