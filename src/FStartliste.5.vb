@@ -50,6 +50,11 @@ Partial Class FStartliste
                 ' 292 means Yes/No buttons, a question icon and No as the default. Answering No
                 ' stops before any name is moved.
                 If MsgBox(s, 292, res("115")) = MsgBoxResult.No Then Exit Sub
+                ' The tiers take every player from the sorted name list: all go back there first.
+                For i = 0 To GridStart.RowCount - 1 Step Teilnehmer
+                    Transfer_StartName(i)
+                Next
+                SortiereNamen()
             End If
 
             ' One hidden ListBox per tier holds the names still to be drawn. The boxes are

@@ -237,15 +237,19 @@ Fehler:
             Command4.PerformClick()                                'Tabelle aktivieren
             ComboSortiere.SelectedIndex = 1                         'Sortiert nach Namen(laut Gridfelder)
             For I = 0 To GridStart.RowCount - 1
-                ' A non-empty column 8 means start times already exist. The question below (292 =
-                ' Yes/No, question icon, No as default) lets the user keep them.
-                If GridStart.Rows(I).Cells(8).Value <> "" Then dual = True      'Sind schon Startzeiten vorhanden
+                ' A non-empty column 8 means the row still holds a player (440 was answered No). The
+                ' question below (292 = Yes/No, question icon, No as default) lets the user keep them.
+                If GridStart.Rows(I).Cells(8).Value <> "" Then dual = True      'Sind noch Spieler in der Startliste
             Next
             If dual = True Then
                 Select Case MsgBox(res("428"), 292, res("115"))
                     Case MsgBoxResult.No
                         Exit Sub
                 End Select
+                ' The draw takes every player from the name list: all go back there first.
+                For I = 0 To GridStart.RowCount - 1 Step Teilnehmer
+                    Transfer_StartName(I)
+                Next
             End If
 
             For I = 0 To Gruppenzahl - 1        'Struktur für Anzahl Dreier aufbauen

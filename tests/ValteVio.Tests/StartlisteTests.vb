@@ -296,6 +296,33 @@ Public Class StartlisteTests
         N2.Fertig()
     End Sub
 
+    ' Sieben Spieler in Vierern, alle schon in der Startliste: "Zufall" fragt erst, ob alle entfernt
+    ' werden sollen (Nein), dann, ob trotzdem neu ausgelost wird (Ja): jeder steht danach genau einmal darin.
+    <Fact>
+    Public Sub Zufall_mit_Spielern_in_der_Startliste()
+        TagMitAcht()
+        command.CommandText = "DELETE FROM Namelist WHERE FileNr = " & Val(File) & " AND TurnierNr = " & TurnAktuellNr & " AND Nr = 1"
+        command.ExecuteNonQuery()
+        Dim Nachher As New List(Of String)
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     N.Antworten.Enqueue(DialogResult.No)
+                                                     N.Antworten.Enqueue(DialogResult.Yes)
+                                                     F.Button2.PerformClick()
+                                                     Assert.Equal(2, N.Fragen.Count)
+                                                     Nachher.AddRange(Belegt(F))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+        Assert.Equal(7, Nachher.Distinct().Count())
+        Assert.Equal(7, Nachher.Count)
+    End Sub
+
     <Fact>
     Public Sub Startzeiten_werden_im_24_Stunden_Format_gespeichert_und_Intervalle_addiert()
         Assert.Equal("13:30", FStartlisteLoch.speicherStartzeit("01:30 PM"))
