@@ -134,7 +134,7 @@ Partial Friend Class FJahreswertung
 					Saetze = CShort(IIf(MFlag > AuswahlTurniere, AuswahlTurniere, MFlag))
 				End If
 			Else
-				Saetze = CShort(IIf(MFlag > 0, MFlag, GridTurnier_RowCount))
+				Saetze = CShort(IIf(MFlag > 0 And MFlag < GridTurnier_RowCount, MFlag, GridTurnier_RowCount))
 			End If
 
 			If MFlag > 0 Then

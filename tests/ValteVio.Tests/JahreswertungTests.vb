@@ -198,6 +198,16 @@ Public Class JahreswertungTests
         Assert.Equal({"1 Carl 2 71+80 151/75.5", "2 Berta 2 74+78 152/76.0", "3 Anton 2 72+81 153/76.5"}, Liste)
     End Sub
 
+    ' Beste fünf Runden bei drei Tagen (alle Turniere): es zählen alle drei Runden, nach Güte
+    ' geordnet; Carl mit zwei Runden steht ohne Gesamt am Ende.
+    <Fact>
+    Public Sub Beste_Runden_über_der_Zahl_der_Tage()
+        Dim Liste As String() = Nothing
+        Jahreswertung(Sub(R) R.SpinRunden.Text = "5",
+                      Sub(J) Liste = Zeilen(J))
+        Assert.Equal({"1 Berta 3 74+78+84 236/78.7", "2 Anton 3 72+81+90 243/81.0", "3 Carl 2 71+80 " & res("616")}, Liste)
+    End Sub
+
     ' Eclectic nach Schlägen: je Loch der beste Schlag der Saison. Anton 4 auf 17 Löchern, 3 auf der 18
     ' (Tag 3) = 71; Carl 3 auf der 1 (Tag 1) = 71; Berta überall 4 = 72. Ohne Stechen teilen Anton
     ' und Carl den ersten Platz (*).
