@@ -108,14 +108,14 @@ Partial Class FVorStartliste
 				TTee.Items.Add(Pl.NR(k).ToString)
 				TTee2.Items.Add(Pl.NR(k).ToString)
 			Next
-			TTee.SelectedIndex = 0
+			TTee.SelectedIndex = TTee.Items.Count - 1
 			TTee2.SelectedIndex = IIf(Tage._9Lochturnier, 0, 8)
 		Else
 			For k = 8 To 0 Step -1
 				TTee.Items.Add(Pl1.NR(k).ToString)
 				TTee2.Items.Add(Pl2.NR(k).ToString)
 			Next
-			TTee.SelectedIndex = 0
+			TTee.SelectedIndex = TTee.Items.Count - 1
 			TTee2.SelectedIndex = 0
 		End If
 
