@@ -162,7 +162,7 @@ Partial Class fplatzNeu
                 For z = 0 To ZIndex
                     PSI = Val(TVor1(z).Text) / 2
                     If PSI = CInt(PSI) Then
-                        Kopfzeile = res(214) & " " & (z + 1).ToString & res(285) & _
+                        Kopfzeile = res(214) & " " & (z + 1).ToString & ":" & _
                                     vbCr & res(286)
                         Text = 64
                         Antwort = MsgBox(Kopfzeile, Text, res(115))
