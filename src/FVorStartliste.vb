@@ -41,8 +41,8 @@ Partial Class FVorStartliste
 		StartNormal.Text = res("416")
 		StartKanone.Text = res("417")
 		Start2Tees.Text = res("418")
-		LabelTee.Text = res("688")
-		LabelTee2.Text = "2. " & res("688")
+		LabelTee.Text = res("2052")
+		LabelTee2.Text = "2. " & res("2052")
 		FrameTeilnehmer.Text = res("2027")
 		OptionAlle.Text = res("142")
 		OptionHerren.Text = res("171")
@@ -108,14 +108,14 @@ Partial Class FVorStartliste
 				TTee.Items.Add(Pl.NR(k).ToString)
 				TTee2.Items.Add(Pl.NR(k).ToString)
 			Next
-			TTee.SelectedIndex = 0
+			TTee.SelectedIndex = TTee.Items.Count - 1
 			TTee2.SelectedIndex = IIf(Tage._9Lochturnier, 0, 8)
 		Else
 			For k = 8 To 0 Step -1
 				TTee.Items.Add(Pl1.NR(k).ToString)
 				TTee2.Items.Add(Pl2.NR(k).ToString)
 			Next
-			TTee.SelectedIndex = 0
+			TTee.SelectedIndex = TTee.Items.Count - 1
 			TTee2.SelectedIndex = 0
 		End If
 
