@@ -221,7 +221,7 @@ W_Weiter:
             If GridStartEnde.RowCount > 0 Then
                 ' An empty name cell in the first row means the names grid holds only blank rows,
                 ' which are overwritten from the top; otherwise the rows are appended.
-                If GridNamen.Rows(0).Cells(2).Value = "" Then i = True
+                If GridNamen.Rows(0).Cells(0).Value = "" Then i = True
                 For j = 0 To GridStartEnde.RowCount - 1
                     If Not i Then
                         GridNamen.Rows.Add()

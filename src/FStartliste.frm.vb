@@ -511,8 +511,8 @@ nextDR:
 	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 		Dim Reihe, ReiheG As Short
 		
-		' A transfer happens only when column 2 of the first name row holds text.
-		If GridNamen.Rows(0).Cells(2).Value <> "" Then
+		' A transfer happens only when the first name row holds a name (column 2 is the club).
+		If GridNamen.Rows(0).Cells(0).Value <> "" Then
 			
 			GChange = True
 			Reihe = RowSelected(GridNamen)
@@ -636,7 +636,7 @@ nextDR:
         ' Teilnehmer must be at least 1, or the loop never advances.
         For l = 0 To GridStart.RowCount - 1 Step Teilnehmer
 
-            If GridNamen.Rows(0).Cells(2).Value = "" Then
+            If GridNamen.Rows(0).Cells(0).Value = "" Then
                 Exit For
             End If
             GridNamen.Rows(0).Selected = True

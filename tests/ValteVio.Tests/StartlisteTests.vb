@@ -334,12 +334,14 @@ Public Class StartlisteTests
         N2.Fertig()
     End Sub
 
-    ' Sieben Spieler in Vierern, alle schon in der Startliste: "Zufall" fragt erst, ob alle entfernt
+    ' Sieben Spieler ohne Club in Vierern, alle schon in der Startliste: "Zufall" fragt erst, ob alle entfernt
     ' werden sollen (Nein), dann, ob trotzdem neu ausgelost wird (Ja): jeder steht danach genau einmal darin.
     <Fact>
     Public Sub Zufall_mit_Spielern_in_der_Startliste()
         TagMitAcht()
         command.CommandText = "DELETE FROM Namelist WHERE FileNr = " & Val(File) & " AND TurnierNr = " & TurnAktuellNr & " AND Nr = 1"
+        command.ExecuteNonQuery()
+        command.CommandText = "UPDATE Namelist SET Club = '' WHERE FileNr = " & Val(File)
         command.ExecuteNonQuery()
         Dim Nachher As New List(Of String)
         Dim N As New Nutzer
