@@ -550,7 +550,7 @@ Partial Friend Class FMannschaft
 		Dim NReihe As Short
 		Dim StartReihe As Short
 
-		If GridNamen.Rows(0).Cells(2).Value <> "" Then
+		If GridNamen.Rows(0).Cells(0).Value <> "" Then
 			NReihe = RowSelected(GridNamen)
 			StartReihe = RowSelected(GridStart)
 			' Rows marked 1 in column 10 take no entrants.

@@ -354,9 +354,9 @@ NaechsteMannschaft:
 
     If GridStartEnde.RowCount > 0 Then
 
-      ' An empty column 2 in the first name row means the grid holds only placeholders, so rows
+      ' An empty name in the first name row means the grid holds only blank rows, so rows
       ' are overwritten from the top instead of appended.
-      If GridNamen.Rows(0).Cells(2).Value = "" Then insert = True
+      If GridNamen.Rows(0).Cells(0).Value = "" Then insert = True
 
       For i = 0 To GridStartEnde.RowCount - 1
         If Not insert Then

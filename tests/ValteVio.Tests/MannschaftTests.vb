@@ -134,6 +134,8 @@ Public Class MannschaftTests
     <Fact>
     Public Sub Zwei_Mannschaften_Spieler_zugeteilt_eine_umbenannt_eine_gelöscht_und_wieder_geöffnet()
         TagMitSpielern(4, 2, 0)
+        command.CommandText = "UPDATE Namelist SET Club = '' WHERE FileNr = " & Val(File)
+        command.ExecuteNonQuery()
         NenneMannschaften("Alpha", "Beta", "Gamma")
         TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
                 Sub()
