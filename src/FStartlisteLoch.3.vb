@@ -294,7 +294,7 @@ TeilStart:
     Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
 
         ' An empty name in the first row means the name list holds no players.
-        If GridNamen.Rows(0).Cells(2).Value <> "" Then
+        If GridNamen.Rows(0).Cells(0).Value <> "" Then
             GChange = True
             Dim Reihe, StartReihe As Short
             Reihe = RowSelected(GridNamen)
@@ -512,7 +512,7 @@ TeilStart:
         ' Teilnehmer must be at least 1, or the loop never advances.
         For l = 0 To GridStart.RowCount - 1 Step Teilnehmer
 
-            If GridNamen.Rows(0).Cells(2).Value = "" Then
+            If GridNamen.Rows(0).Cells(0).Value = "" Then
                 Exit For
             End If
             GridNamen.Rows(0).Selected = True

@@ -521,8 +521,9 @@ Public Class StartlisteTests
         Programm.MnuStartliste.PerformClick()
         N.Fertig()
     End Sub
-    ' Lochmannschaft.dat, wie FLochMannschaft.speicherTeams sie schreibt: je Paarung ein Satz für A und einer für B.
-    Private Sub VierPaarungen()
+    ' Lochmannschaft.dat, wie FLochMannschaft.speicherTeams sie schreibt: je Paarung ein Satz für A und einer für B
+    ' (Freilos: die erste Paarung ohne Spieler A).
+    Private Sub VierPaarungen(Optional ByVal Freilos As Boolean = False)
         Dim GL As LochMannschaftTyp
         FileOpen(1, "Lochmannschaft.dat", OpenMode.Random, , , Len(GL))
         For i As Integer = 1 To 8
@@ -531,7 +532,7 @@ Public Class StartlisteTests
             GL.LaufNr = i
             GL.StartNr = (i + 1) \ 2
             GL.Startreihe = GL.StartNr - 1
-            GL.MannNr = i
+            GL.MannNr = If(Freilos And i = 1, 0, i)
             GL.MannNR1 = i
             GL.MannschaftAB = If(i Mod 2 = 1, "A", "B")
             GL.Mannschaftsname = If(i Mod 2 = 1, "Heim", "Gast")
@@ -562,11 +563,11 @@ Public Class StartlisteTests
         Assert.True(Programm.Enabled)
     End Sub
 
-    ' Lochspiel: Vorgaben, Paarungen in Flights, gespeichert und unverändert wieder geöffnet.
+    ' Lochspiel: Vorgaben, Paarungen (die erste ohne Spieler A) in Flights, gespeichert und unverändert wieder geöffnet.
     <Fact>
     Public Sub Lochspiel_Startliste_Vorgaben_Flights_speichern_und_wieder_öffnen()
         TagMitAcht(True)
-        VierPaarungen()
+        VierPaarungen(True)
         Dim N As New Nutzer
         Dim Vorher As New List(Of String)
         N.Wenn(Function() Vor, Sub()
