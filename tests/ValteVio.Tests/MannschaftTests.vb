@@ -145,7 +145,7 @@ Public Class MannschaftTests
                     Assert.Equal("Spieler A,Spieler B", Aufstellung())
                     NeueMannschaft()
                     Teile("Spieler C", 0)
-                    Teile("Spieler D", 1)
+                    Mann.Command3.PerformClick()    ' "<<" füllt die freien Plätze: C (ohne Club) bleibt auf Platz 1
                     WähleMannschaft("Alpha")
                     Assert.Equal("Spieler A,Spieler B", Aufstellung())
                     WähleMannschaft("Beta")
