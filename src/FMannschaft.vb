@@ -321,10 +321,10 @@ NaechsteMannschaft:
     ''' <remarks>erstellt am 17.01.2004</remarks>
     Dim i As Short
 
-    ' Returns False at the first non-empty column 3 value. If k is the last row, the loop does not
+    ' Returns False at the first row with a name (column 1). If k is the last row, the loop does not
     ' run and the result is True.
     For i = k + 1 To GSRows - 1
-      If GridStart.Rows(i).Cells(3).Value <> "" Then Exit Function
+      If GridStart.Rows(i).Cells(1).Value <> "" Then Exit Function
     Next
 
     KeineEinträge = True

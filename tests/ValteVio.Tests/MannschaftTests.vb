@@ -360,6 +360,8 @@ Public Class MannschaftTests
     <Fact>
     Public Sub Aufstellung_und_Paarungen_gedruckt_und_als_HTML()
         TagMitSpielern(2, 2, 0)
+        command.CommandText = "UPDATE Namelist SET Club = '' WHERE FileNr = " & Val(File)
+        command.ExecuteNonQuery()
         DemoVers = False : PrinterTrue = True : PrinterName = ""
         NenneMannschaften("Alpha")
         Dim Html As String = ""
