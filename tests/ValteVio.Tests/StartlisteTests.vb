@@ -166,6 +166,33 @@ Public Class StartlisteTests
         Return Namen(F).Where(Function(n) n <> "").ToList()
     End Function
 
+    ' Startliste mit "<<" gefüllt, mit Zurück gespeichert und wieder geöffnet: dieselben Namen wie vorher.
+    Private Function GespeichertUndWiederGeöffnet() As List(Of String)
+        Dim Vorher As New List(Of String)
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     Vorher.AddRange(Namen(F))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+
+        Dim N2 As New Nutzer
+        N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                      Dim F = Offen(Of FStartliste)()
+                                                      Assert.Equal(Vorher, Namen(F))
+                                                      F.Command10.PerformClick()
+                                                  End Sub, AddressOf Geladen)
+        N2.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N2.Fertig()
+        Return Vorher
+    End Function
+
     ' Jeder der acht steht genau einmal in der Startliste.
     Private Shared Sub JederEinmal(ByVal F As FStartliste)
         Dim B = Belegt(F)
@@ -270,30 +297,9 @@ Public Class StartlisteTests
         TagMitAcht()
         command.CommandText = "DELETE FROM Namelist WHERE FileNr = " & Val(File) & " AND TurnierNr = " & TurnAktuellNr & " AND Nr = 1"
         command.ExecuteNonQuery()
-        Dim Vorher As New List(Of String)
-        Dim N As New Nutzer
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command3.PerformClick()
-                                                     Vorher.AddRange(Namen(F))
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        Dim Vorher = GespeichertUndWiederGeöffnet()
         Assert.Equal(7, Vorher.Where(Function(s) s <> "").Count())
         Assert.DoesNotContain("Spieler A", Vorher)
-
-        Dim N2 As New Nutzer
-        N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                      Dim F = Offen(Of FStartliste)()
-                                                      Assert.Equal(Vorher, Namen(F))
-                                                      F.Command10.PerformClick()
-                                                  End Sub, AddressOf Geladen)
-        N2.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N2.Fertig()
     End Sub
 
     ' Vierer mit vier Paaren (TeamFile.dat, wie FTeam sie anlegt): die gespeicherte Startliste kommt mit den Paaren wieder.
@@ -309,29 +315,8 @@ Public Class StartlisteTests
             FilePut(1, T, i)
         Next
         FileClose(1)
-        Dim N As New Nutzer
-        Dim Vorher As New List(Of String)
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command3.PerformClick()
-                                                     JederEinmal(F)
-                                                     Vorher.AddRange(Namen(F))
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
-
-        Dim N2 As New Nutzer
-        N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                      Dim F = Offen(Of FStartliste)()
-                                                      Assert.Equal(Vorher, Namen(F))
-                                                      F.Command10.PerformClick()
-                                                  End Sub, AddressOf Geladen)
-        N2.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N2.Fertig()
+        Dim Vorher = GespeichertUndWiederGeöffnet()
+        Assert.Equal(8, Vorher.Where(Function(s) s <> "").Distinct().Count())
     End Sub
 
     ' Sieben Spieler ohne Club in Vierern, alle schon in der Startliste: "Zufall" fragt erst, ob alle entfernt
