@@ -183,7 +183,7 @@ Partial Friend Class FMannschaft
         Command3.Enabled = Wert
         Command4.Enabled = Wert
 
-        Command9.Enabled = Wert
+        Command9.Enabled = Wert And Not DemoVers
 
         GridNamen.Enabled = Wert
         GridStart.Enabled = Wert

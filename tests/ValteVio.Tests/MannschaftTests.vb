@@ -147,6 +147,7 @@ Public Class MannschaftTests
                     Teile("Spieler C", 0)
                     Mann.Command3.PerformClick()    ' "<<" füllt die freien Plätze: C (ohne Club) bleibt auf Platz 1
                     WähleMannschaft("Alpha")
+                    Assert.False(Mann.Command9.Enabled)    ' Demoversion: Drucken bleibt aus
                     Assert.Equal("Spieler A,Spieler B", Aufstellung())
                     WähleMannschaft("Beta")
                     Assert.Equal("Spieler C,Spieler D", Aufstellung())
