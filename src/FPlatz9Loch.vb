@@ -49,6 +49,7 @@ Partial Class FPlatz9Loch
 		Dim Bahnen As Short = 2
 		List1.Enabled = Option18.Checked
 		Frame2.Enabled = Option18.Checked
+		TextBox1.Enabled = Option18.Checked
 		If Option18.Checked And List1.SelectedIndex >= 0 Then
 			HolePlatz(List1.SelectedItem.ToString, Platz, False)
 			Bahnen = Platz.Bahnen

@@ -175,11 +175,14 @@ Public Class PlatzTests
     <Fact>
     Public Sub Neun_Loch_Platz_aus_der_zweiten_Neun_eines_18_Loch_Platzes()
         BedienePlätze(Sub() GibPlatzEin("Am See"))
+        Dim Namensfeld As New List(Of Boolean)
         BedienePlätze(Sub()
                           BedieneDialog(Function() ValteVio.My.MyProject.Forms.FPlatz9Loch,
                                         Sub(D)
                                             Dim P = CType(D, FPlatz9Loch)
+                                            Namensfeld.Add(P.TextBox1.Enabled)
                                             P.Option18.Checked = True
+                                            Namensfeld.Add(P.TextBox1.Enabled)
                                             P.RB2.Checked = True
                                             P.TextBox1.Text = "Am See 10-18"
                                             P.Command1.PerformClick()
@@ -187,6 +190,7 @@ Public Class PlatzTests
                           Klick(Platz.Option9)
                           Klick(Platz.Command2)
                       End Sub)
+        Assert.Equal({False, True}, Namensfeld.ToArray())  ' den Namen nimmt nur "aus einem 18/27-Loch-Platz übernehmen"
         Dim N = "Am See 10-18"
         Assert.Equal(1, CInt(Wert("Bahnen", , N)))
         Assert.Equal(1, CInt(Wert("BahnenName", , N)))
