@@ -55,7 +55,7 @@ Partial Class FRunden
 		For T = 1 To LOF(Nr) / Len(Tage)
 			FileGet(Nr, Tage, T)
 			If Tage.Datum <> "00.00.00" Then
-				GridTurnier.Rows.Add(New Object() {Tage.Datum, RTrim(Tage.Turnier), IIf(Tage._9Lochturnier, "x", ""), IIf(Tage.Gespielt, "x", ""), Tage.TurnierNr})
+				GridTurnier.Rows.Add(New Object() {SchreibDat(Tage.Datum), RTrim(Tage.Turnier), IIf(Tage._9Lochturnier, "x", ""), IIf(Tage.Gespielt, "x", ""), Tage.TurnierNr})
 			End If
 		Next T
 		FileClose(Nr)

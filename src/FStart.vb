@@ -426,7 +426,7 @@ Friend Class FStart
             command.Parameters.AddWithValue("?", S.Tag)
             dataReader = command.ExecuteReader
             While dataReader.Read
-                T = New ToolStripMenuItem(CStr(dataReader("TurnierNr")) & ". " & RTrim(dataReader("Turnier")) & "  " & RTrim(dataReader("Datum")))
+                T = New ToolStripMenuItem(CStr(dataReader("TurnierNr")) & ". " & RTrim(dataReader("Turnier")) & "  " & SchreibDat(RTrim(dataReader("Datum"))))
                 T.Tag = CShort(dataReader("TurnierNr"))
                 AddHandler T.Click, AddressOf Tag_Click
                 S.DropDownItems.Add(T)

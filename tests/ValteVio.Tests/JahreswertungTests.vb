@@ -411,6 +411,7 @@ Public Class JahreswertungTests
         Dim Kopie As String = "KopyDat." & MODULE1.File
         Dim Tage As DatumTyp
         Jahreswertung(Sub(R)
+                          Assert.Equal("01.05.2024", R.GridTurnier.Rows(0).Cells(0).Value)
                           R.Option2.Checked = True
                           R.GridTurnier.ClearSelection()
                           R.GridTurnier.Rows(0).Selected = True

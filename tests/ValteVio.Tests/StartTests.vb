@@ -106,6 +106,9 @@ Public Class StartTests
         Assert.False(System.IO.File.Exists(TempO & "/Datum.dat"))
         Assert.DoesNotContain("[", Programm.Text)
 
+        Programm.MnuDatei.ShowDropDown()
+        Assert.Equal("1. Erster Tag  " & Today.ToString("d", myDTFI), CType(Programm.MnuÖffnen.DropDownItems(0), System.Windows.Forms.ToolStripMenuItem).DropDownItems(0).Text)
+        Programm.MnuDatei.HideDropDown()
         Programm.ÖffneTurnier(FileNr, TNr)
         Assert.Equal({"Erster Tag"}, Werte("SELECT Turnier FROM Datum WHERE FileNr = " & FileNr & " AND TurnierNr = 1", "Turnier").Select(Function(t) RTrim(t)).ToArray())
         Assert.Equal(FileNr, CShort(Val(MODULE1.File)))
