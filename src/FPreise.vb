@@ -89,32 +89,42 @@ Partial Class FPreise
 	Private Sub Command1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command1.Click
 		Dim Preis As PreisTyp
 		Dim DateiNr, Satz As Integer
-		Dim Gruppe As Short
+		Dim Gruppe, Klasse As Short
 		Grid1.EndEdit()
 		Tod("Preise.dat")
 		DateiNr = FreeFile()
 		FileOpen(DateiNr, "Preise.dat", OpenMode.Random, , , Len(Preis))
 		' The prize giving takes a scoring group's records as one block, so team scoring (2) is
-		' written first, then single scoring (1).
+		' written first, then single scoring (1); within a group gross (Klasse 1) before net, the
+		' order in which FVierer hands out its lists. FVierer reads the gross-before-net and Dionys
+		' flags from the group's first record only: pass 0 gathers the ticks of all the group's rows
+		' for that record.
 		For Gruppe = 2 To 1 Step -1
-			For Each Reihe As DataGridViewRow In Grid1.Rows
-				If Reihe.IsNewRow Then Continue For
-				If IIf(CStr(Reihe.Cells(0).Value & "") = Wertungen(1), 1, 2) <> Gruppe Then Continue For
-				If Zahl(Reihe.Cells(5).Value) < 1 Then Continue For
-				Preis.TurnierNr = TurnAktuellNr
-				Preis.Spielgroup = Gruppe
-				Preis.Klasse = IIf(CStr(Reihe.Cells(1).Value & "") = Klassen(0), 1, 2)
-				Preis.Geschlecht = Array.IndexOf(Geschlechter, CStr(Reihe.Cells(2).Value & ""))
-				If Preis.Geschlecht < 0 Then Preis.Geschlecht = 2
-				Preis.NettoKlassen = KlassenListe(Reihe.Cells(3).Value)
-				Preis.Altersklassen = KlassenListe(Reihe.Cells(4).Value)
-				Preis.Anzahl = Zahl(Reihe.Cells(5).Value)
-				Preis.Plazierung = Zahl(Reihe.Cells(6).Value)
-				Preis.BruttovorNetto = CBool(IIf(Reihe.Cells(7).Value Is Nothing, False, Reihe.Cells(7).Value))
-				Preis.Dionys = CBool(IIf(Reihe.Cells(8).Value Is Nothing, False, Reihe.Cells(8).Value))
-				Satz += 1
-				FilePut(DateiNr, Preis, Satz)
-			Next
+			For Klasse = 0 To 2
+				For Each Reihe As DataGridViewRow In Grid1.Rows
+					If Reihe.IsNewRow Then Continue For
+					If IIf(CStr(Reihe.Cells(0).Value & "") = Wertungen(1), 1, 2) <> Gruppe Then Continue For
+					If Zahl(Reihe.Cells(5).Value) < 1 Then Continue For
+					If Klasse = 0 Then
+						Preis.BruttovorNetto = Preis.BruttovorNetto Or CBool(IIf(Reihe.Cells(7).Value Is Nothing, False, Reihe.Cells(7).Value))
+						Preis.Dionys = Preis.Dionys Or CBool(IIf(Reihe.Cells(8).Value Is Nothing, False, Reihe.Cells(8).Value))
+						Continue For
+					End If
+					If IIf(CStr(Reihe.Cells(1).Value & "") = Klassen(0), 1, 2) <> Klasse Then Continue For
+					Preis.TurnierNr = TurnAktuellNr
+					Preis.Spielgroup = Gruppe
+					Preis.Klasse = Klasse
+					Preis.Geschlecht = Array.IndexOf(Geschlechter, CStr(Reihe.Cells(2).Value & ""))
+					If Preis.Geschlecht < 0 Then Preis.Geschlecht = 2
+					Preis.NettoKlassen = KlassenListe(Reihe.Cells(3).Value)
+					Preis.Altersklassen = KlassenListe(Reihe.Cells(4).Value)
+					Preis.Anzahl = Zahl(Reihe.Cells(5).Value)
+					Preis.Plazierung = Zahl(Reihe.Cells(6).Value)
+					Satz += 1
+					FilePut(DateiNr, Preis, Satz)
+					Preis.BruttovorNetto = False : Preis.Dionys = False
+				Next
+			Next Klasse
 		Next Gruppe
 		FileClose(DateiNr)
 		If Satz = 0 Then Tod("Preise.dat")

@@ -239,25 +239,17 @@ Public Class ErgebnisTests
                       "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",
                       "Netto 3 3 3 3 8 4 4 4 4 4 4 4 4 4 4 4 4 4 72 38"}, Karte.Select(Function(z) System.Text.RegularExpressions.Regex.Replace(z, "Monatspreis +", "Monatspreis   ")).ToArray())
     End Sub
-    ' Preise.dat, wie das OK von FPreise es schreibt (Einzelwertung: Spielgroup 1; Klasse 1 brutto,
-    ' 2 netto; Geschlecht 2 alle)
-    Private Shared Sub SchreibePreise(ByVal ParamArray Preise As Short())
-        Dim P As PreisTyp
-        FileOpen(1, "Preise.dat", OpenMode.Random, , , Len(P))
-        For i As Integer = 0 To UBound(Preise) Step 2
-            P.TurnierNr = TurnAktuellNr
-            P.Spielgroup = 1
-            P.Klasse = Preise(i)
-            P.Geschlecht = 2
-            P.NettoKlassen = ""
-            P.Altersklassen = ""
-            P.Anzahl = Preise(i + 1)
-            P.Plazierung = 0
-            P.BruttovorNetto = True
-            FilePut(1, P, i \ 2 + 1)
-        Next
-        FileClose(1)
-        Call New Dateienmanager().Speicher_Preise()
+    ' Die Preise über FPreise, wie FTag es öffnet (Einzelwertung, alle): die Nettozeile zuerst
+    ' getippt und nur sie mit Brutto vor Netto; OK schreibt Preise.dat.
+    Private Shared Sub SchreibePreise()
+        Dim P As FPreise = ValteVio.My.MyProject.Forms.FPreise
+        Antworte(Function() P.Visible, Sub()
+                                           Dim Einzel = CType(P.Grid1.Columns(0), System.Windows.Forms.DataGridViewComboBoxColumn).Items(1)
+                                           P.Grid1.Rows.Add(New Object() {Einzel, res("188"), "Alle", "", "", 2, 0, True, False})
+                                           P.Grid1.Rows.Add(New Object() {Einzel, res("187"), "Alle", "", "", 2, 0, False, False})
+                                           P.Command1.PerformClick()
+                                       End Sub)
+        P.ShowDialog()
     End Sub
 
     ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
@@ -266,7 +258,7 @@ Public Class ErgebnisTests
     <Fact>
     Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
         LegeTagAn()
-        SchreibePreise(1, 2, 2, 2)
+        SchreibePreise()
         DemoVers = False
         Dim Liste As New List(Of String)
         Dim Seiten As Integer = 0
