@@ -54,8 +54,9 @@ Partial Class FStartliste
                 For i = 0 To GridStart.RowCount - 1 Step Teilnehmer
                     Transfer_StartName(i)
                 Next
-                SortiereNamen()
             End If
+            ' Setting the combo sorts only when its index changes: the tiers need the names by SpV.
+            SortiereNamen()
 
             ' One hidden ListBox per tier holds the names still to be drawn. The boxes are
             ' recreated on every draw.

@@ -348,6 +348,29 @@ Public Class StartlisteTests
         Assert.Equal(7, Nachher.Count)
     End Sub
 
+    ' Hoch-Mittel-Tief auf eine schon ausgeloste Liste, "alle entfernen?" mit Ja: jeder Platz j der beiden Flights
+    ' kommt aus Stufe j der nach SpV geordneten Namen (A/B, C/D, E/F, G/H).
+    <Fact>
+    Public Sub Hoch_Mittel_Tief_nach_Ja_zieht_die_Stufen_nach_SpV()
+        TagMitAcht()
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command8.PerformClick()
+                                                     F.Command8.PerformClick()
+                                                     Assert.Single(N.Fragen)
+                                                     Dim Na = Namen(F)
+                                                     For j As Integer = 0 To 3
+                                                         Assert.Equal({"Spieler " & Chr(65 + 2 * j), "Spieler " & Chr(66 + 2 * j)}, {Na(j), Na(4 + j)}.OrderBy(Function(x) x))
+                                                     Next
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+    End Sub
+
     <Fact>
     Public Sub Startzeiten_werden_im_24_Stunden_Format_gespeichert_und_Intervalle_addiert()
         Assert.Equal("13:30", FStartlisteLoch.speicherStartzeit("01:30 PM"))
