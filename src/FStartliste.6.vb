@@ -193,7 +193,7 @@ Partial Friend Class FStartliste
 			FileGet(LO2, SDP, Z)
 			' An AbschlagGeschlecht of 0 picks res("171"), and any other value picks res("170").
 			UeText = IIf(SDP.AbschlagGeschlecht = 0, res("171") & ":", res("170") & ":")
-			InhaltS = InhaltS & res("209") & "=" & RTrim(SDP.Name) & Space & "Par: " & SDP.PPar.ToString & Space & "Slope: " & SDP.Slope.ToString & Space & "Course rating: " & String.Format("{0:0.0}", SDP.CR) & Space & UeText & " " & Schreib_Farbe(SDP.Farbe, False) & VBTrenn
+			InhaltS = InhaltS & "Platz=" & RTrim(SDP.Name) & Space & "Par: " & SDP.PPar.ToString & Space & "Slope: " & SDP.Slope.ToString & Space & "Course rating: " & String.Format("{0:0.0}", SDP.CR) & Space & UeText & " " & Schreib_Farbe(SDP.Farbe, False) & VBTrenn
 		Next Z
 		FileClose(LO2)
 		

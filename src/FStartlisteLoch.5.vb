@@ -55,7 +55,7 @@ Partial Friend Class FStartlisteLoch
             FileGet(T_Datei, Z_PlatzOrd, Dim_Ort)
             Sex = CStr(IIf(Z_PlatzOrd.AbschlagGeschlecht = 0, res("171") & ":", res("170") & ":"))
             D_Farbe = Schreib_Farbe(Z_PlatzOrd.Farbe)
-            Ueberschrift = Ueberschrift & res("209") & "=" & RTrim(Z_PlatzOrd.Name) & Dim_Name & "Par: " & Z_PlatzOrd.PPar.ToString & Dim_Name & "Slope: " & Z_PlatzOrd.Slope.ToString & Dim_Name & "Course rating: " & String.Format("{0:0.0}", Z_PlatzOrd.CR) & Dim_Name & Sex & " " & D_Farbe & VBTrenn
+            Ueberschrift = Ueberschrift & "Platz=" & RTrim(Z_PlatzOrd.Name) & Dim_Name & "Par: " & Z_PlatzOrd.PPar.ToString & Dim_Name & "Slope: " & Z_PlatzOrd.Slope.ToString & Dim_Name & "Course rating: " & String.Format("{0:0.0}", Z_PlatzOrd.CR) & Dim_Name & Sex & " " & D_Farbe & VBTrenn
         Next Dim_Ort
         FileClose(T_Datei)
 

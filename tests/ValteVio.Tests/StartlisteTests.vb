@@ -428,6 +428,29 @@ Public Class StartlisteTests
         Assert.False(HTMLDateien(0).Contains(ChrW(&HFFFD)))
         Assert.Empty(N.Fragen)
     End Sub
+
+    ' Auf Englisch (Divers.Kultur en-GB) gedruckt: die Startliste hat die Zeile des Platzes.
+    <Fact>
+    Public Sub Startliste_englisch_gedruckt_mit_der_Platzzeile()
+        command.CommandText = "UPDATE Divers SET Kultur = 'en-GB'"
+        command.ExecuteNonQuery()
+        Assert.True(Programm.StarteProgramm())
+        DemoVers = False
+        TagMitAcht()
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
+                                                     Dim F = Offen(Of FStartliste)()
+                                                     F.Command3.PerformClick()
+                                                     DruckenUndHTML(N, F.Mnu_Druck, New List(Of String))
+                                                     F.Command10.PerformClick()
+                                                 End Sub, AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+        Assert.Matches("Testplatz +Par: 72 +Slope: 113", NeuesPdf(Beginn, "Spieler H"))
+    End Sub
     ' "Fahnenpositionen" der Startliste: danach öffnet FStart die Fahnenpositionen des Tages. Die 18 Positionen und
     ' ein Kommentar werden gespeichert und beim nächsten Mal wieder gezeigt; in der Demoversion wird nicht gedruckt,
     ' sonst hat die Pin-Liste je Flight Startzeit und Namen und die Positionen.
