@@ -152,6 +152,15 @@ Public Class StartlisteTests
         Programm.PruefToolbar()
     End Sub
 
+    ' Die Startliste aus FStarts Menü, nach OK der Vorgaben: Tun mit dem geladenen Fenster.
+    Private Shared Sub InDerStartliste(ByVal N As Nutzer, ByVal Tun As Action(Of FStartliste))
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartliste)(), Sub() Tun(Offen(Of FStartliste)()), AddressOf Geladen)
+        N.Starte()
+        Programm.MnuStartliste.PerformClick()
+        N.Fertig()
+    End Sub
+
     ' FStartliste ist fertig geladen, wenn sie ihre Flights zeigt (während des Ladens laufen schon Nachrichten).
     Private Shared Function Geladen() As Boolean
         Dim F = Offen(Of FStartliste)()
@@ -170,16 +179,11 @@ Public Class StartlisteTests
     Private Function GespeichertUndWiederGeöffnet() As List(Of String)
         Dim Vorher As New List(Of String)
         Dim N As New Nutzer
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command3.PerformClick()
-                                                     Vorher.AddRange(Namen(F))
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        InDerStartliste(N, Sub(F)
+                               F.Command3.PerformClick()
+                               Vorher.AddRange(Namen(F))
+                               F.Command10.PerformClick()
+                           End Sub)
 
         Dim N2 As New Nutzer
         N2.Wenn(Function() Offen(Of FStartliste)(), Sub()
@@ -330,20 +334,15 @@ Public Class StartlisteTests
         command.ExecuteNonQuery()
         Dim Nachher As New List(Of String)
         Dim N As New Nutzer
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command3.PerformClick()
-                                                     N.Antworten.Enqueue(DialogResult.No)
-                                                     N.Antworten.Enqueue(DialogResult.Yes)
-                                                     F.Button2.PerformClick()
-                                                     Assert.Equal(2, N.Fragen.Count)
-                                                     Nachher.AddRange(Belegt(F))
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        InDerStartliste(N, Sub(F)
+                               F.Command3.PerformClick()
+                               N.Antworten.Enqueue(DialogResult.No)
+                               N.Antworten.Enqueue(DialogResult.Yes)
+                               F.Button2.PerformClick()
+                               Assert.Equal(2, N.Fragen.Count)
+                               Nachher.AddRange(Belegt(F))
+                               F.Command10.PerformClick()
+                           End Sub)
         Assert.Equal(7, Nachher.Distinct().Count())
         Assert.Equal(7, Nachher.Count)
     End Sub
@@ -354,21 +353,16 @@ Public Class StartlisteTests
     Public Sub Hoch_Mittel_Tief_nach_Ja_zieht_die_Stufen_nach_SpV()
         TagMitAcht()
         Dim N As New Nutzer
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command8.PerformClick()
-                                                     F.Command8.PerformClick()
-                                                     Assert.Single(N.Fragen)
-                                                     Dim Na = Namen(F)
-                                                     For j As Integer = 0 To 3
-                                                         Assert.Equal({"Spieler " & Chr(65 + 2 * j), "Spieler " & Chr(66 + 2 * j)}, {Na(j), Na(4 + j)}.OrderBy(Function(x) x))
-                                                     Next
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        InDerStartliste(N, Sub(F)
+                               F.Command8.PerformClick()
+                               F.Command8.PerformClick()
+                               Assert.Single(N.Fragen)
+                               Dim Na = Namen(F)
+                               For j As Integer = 0 To 3
+                                   Assert.Equal({"Spieler " & Chr(65 + 2 * j), "Spieler " & Chr(66 + 2 * j)}, {Na(j), Na(4 + j)}.OrderBy(Function(x) x))
+                               Next
+                               F.Command10.PerformClick()
+                           End Sub)
     End Sub
 
     <Fact>
@@ -408,17 +402,12 @@ Public Class StartlisteTests
         Dim N As New Nutzer
         Dim Seiten As Integer = 0
         Dim HTMLDateien As New List(Of String)
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command3.PerformClick()
-                                                     AddHandler F.PD_Druck.PrintPage, Sub(s, e) Seiten += 1
-                                                     DruckenUndHTML(N, F.Mnu_Druck, HTMLDateien)
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        InDerStartliste(N, Sub(F)
+                               F.Command3.PerformClick()
+                               AddHandler F.PD_Druck.PrintPage, Sub(s, e) Seiten += 1
+                               DruckenUndHTML(N, F.Mnu_Druck, HTMLDateien)
+                               F.Command10.PerformClick()
+                           End Sub)
         Assert.Equal(1, Seiten)
         Assert.Single(HTMLDateien)
         For i As Integer = 1 To 8
@@ -439,16 +428,11 @@ Public Class StartlisteTests
         TagMitAcht()
         Dim Beginn As DateTime = Now.AddSeconds(-1)
         Dim N As New Nutzer
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     F.Command3.PerformClick()
-                                                     DruckenUndHTML(N, F.Mnu_Druck, New List(Of String))
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        InDerStartliste(N, Sub(F)
+                               F.Command3.PerformClick()
+                               DruckenUndHTML(N, F.Mnu_Druck, New List(Of String))
+                               F.Command10.PerformClick()
+                           End Sub)
         Assert.Matches("Testplatz +Par: 72 +Slope: 113", NeuesPdf(Beginn, "Spieler H"))
     End Sub
     ' "Fahnenpositionen" der Startliste: danach öffnet FStart die Fahnenpositionen des Tages. Die 18 Positionen und
@@ -526,31 +510,26 @@ Public Class StartlisteTests
     Public Sub Flight_anklicken_und_Namen_in_die_Startliste_ziehen()
         TagMitAcht()
         Dim N As New Nutzer
-        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
-        N.Wenn(Function() Offen(Of FStartliste)(), Sub()
-                                                     Dim F = Offen(Of FStartliste)()
-                                                     Dim Name As String = F.GridNamen.Rows(3).Cells(0).Value
-                                                     ' gezogen: vom vierten Namen auf den dritten Platz
-                                                     Dim Von = Mitte(F.GridNamen, 3)
-                                                     Dim Ziel = Mitte(F.GridStart, 2)
-                                                     Ziel.Offset(F.GridStart.Left - F.GridNamen.Left, F.GridStart.Top - F.GridNamen.Top)
-                                                     Maus(F.GridNamen, "MouseDown", Von)
-                                                     Maus(F.GridNamen, "MouseMove", Ziel)
-                                                     Maus(F.GridNamen, "MouseUp", Ziel)
-                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
-                                                     Assert.Equal(7, F.GridNamen.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells(0).Value) <> ""))
-                                                     ' geklickt: Flight 2 gewählt und entfernt, Flight 1 mit dem Namen bleibt
-                                                     Maus(F.GridStart, "MouseDown", Mitte(F.GridStart, 5))
-                                                     Maus(F.GridStart, "MouseUp", Mitte(F.GridStart, 5))
-                                                     Assert.Equal("2", F.TNr.Text)
-                                                     F.Command11.PerformClick()
-                                                     Assert.Equal(4, F.GridStart.RowCount)
-                                                     Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
-                                                     F.Command10.PerformClick()
-                                                 End Sub, AddressOf Geladen)
-        N.Starte()
-        Programm.MnuStartliste.PerformClick()
-        N.Fertig()
+        InDerStartliste(N, Sub(F)
+                               Dim Name As String = F.GridNamen.Rows(3).Cells(0).Value
+                               ' gezogen: vom vierten Namen auf den dritten Platz
+                               Dim Von = Mitte(F.GridNamen, 3)
+                               Dim Ziel = Mitte(F.GridStart, 2)
+                               Ziel.Offset(F.GridStart.Left - F.GridNamen.Left, F.GridStart.Top - F.GridNamen.Top)
+                               Maus(F.GridNamen, "MouseDown", Von)
+                               Maus(F.GridNamen, "MouseMove", Ziel)
+                               Maus(F.GridNamen, "MouseUp", Ziel)
+                               Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
+                               Assert.Equal(7, F.GridNamen.Rows.Cast(Of DataGridViewRow).Count(Function(r) CStr(r.Cells(0).Value) <> ""))
+                               ' geklickt: Flight 2 gewählt und entfernt, Flight 1 mit dem Namen bleibt
+                               Maus(F.GridStart, "MouseDown", Mitte(F.GridStart, 5))
+                               Maus(F.GridStart, "MouseUp", Mitte(F.GridStart, 5))
+                               Assert.Equal("2", F.TNr.Text)
+                               F.Command11.PerformClick()
+                               Assert.Equal(4, F.GridStart.RowCount)
+                               Assert.Equal(Name, CStr(F.GridStart.Rows(2).Cells(3).Value))
+                               F.Command10.PerformClick()
+                           End Sub)
     End Sub
     ' Lochmannschaft.dat, wie FLochMannschaft.speicherTeams sie schreibt: je Paarung ein Satz für A und einer für B
     ' (Freilos: die erste Paarung ohne Spieler A).
