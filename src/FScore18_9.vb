@@ -44,7 +44,7 @@ Partial Class FScore18_9
 		FileOpen(Nr, "Dream.dat", OpenMode.Random, , , Len(Karte))
 		FileGet(Nr, Karte, Slot)
 		FileClose(Nr)
-		Label1.Text = RTrim(Karte.Turnier) & "   " & Karte.Datum & "   Hcp " & Karte.Handi
+		Label1.Text = RTrim(Karte.Turnier) & "   " & SchreibDat(Karte.Datum) & "   Hcp " & Karte.Handi
 		Löcher = IIf(Karte._9LochTurnier, 9, 18)
 		Brutto(0) = res("187")
 		Netto(0) = res("188")

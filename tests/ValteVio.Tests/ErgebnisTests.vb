@@ -235,7 +235,7 @@ Public Class ErgebnisTests
                        ' Anton (Zeile 3, brutto)
                        Rechtsklick(F, F.Grid1, 2)
                    End Sub)
-        Assert.Equal({"Adler, Anton   Monatspreis   " & Format(Now, "yyyyMMdd") & "   Hcp 18",
+        Assert.Equal({"Adler, Anton   Monatspreis   " & Format(Now, "dd.MM.yyyy") & "   Hcp 18",
                       "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",
                       "Netto 3 3 3 3 8 4 4 4 4 4 4 4 4 4 4 4 4 4 72 38"}, Karte.Select(Function(z) System.Text.RegularExpressions.Regex.Replace(z, "Monatspreis +", "Monatspreis   ")).ToArray())
     End Sub

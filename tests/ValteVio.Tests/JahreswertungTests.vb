@@ -319,7 +319,7 @@ Public Class JahreswertungTests
                           Rechtsklick(J, J.Grid1, 0)
                       End Sub)
         Assert.Equal(3, Runden)
-        Assert.Equal({"Tag 1   20240501   Hcp 18",
+        Assert.Equal({"Tag 1   01.05.2024   Hcp 18",
                       "Brutto 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 4 4 5 78 30",
                       "Netto 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 3 3 4 60 48"}, Karte)
     End Sub
