@@ -263,13 +263,13 @@ Partial Module MODULE1
                 MannEinzelLokal = False
         End Select
         If Not MannEinzelLokal Then
-            If Geschlecht = 0 Then
+            If Geschlecht = 0 Or DatumT.Klasse = 3 Then
                 NettoKl(M, Gm, N2, V, H, DatumT.KlHandi_m, DatumT.Datum)
             Else
                 NettoKl(M, Gm, N2, V, H, DatumT.KlHandi_f, DatumT.Datum)
             End If
         Else
-            If Geschlecht = 0 Then
+            If Geschlecht = 0 Or DatumT.KlasseE = 3 Then
                 NettoKl(M, Gm, N2, V, H, DatumT.KlHandiE_m, DatumT.Datum)
             Else
                 NettoKl(M, Gm, N2, V, H, DatumT.KlHandiE_f, DatumT.Datum)

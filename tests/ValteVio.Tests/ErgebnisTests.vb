@@ -178,9 +178,9 @@ Public Class ErgebnisTests
                        Ergebnis.Add(String.Join(";", Liste(F)))
                        F.ComboKlasse.SelectedIndex = 0
                        ' Herren, Damen
-                       F.ComboGeschlecht.SelectedIndex = 1
+                       F.ComboGeschlecht.SelectedIndex = F.ComboGeschlecht.Items.IndexOf("Herren")
                        Ergebnis.Add(String.Join(";", Liste(F)))
-                       F.ComboGeschlecht.SelectedIndex = 2
+                       F.ComboGeschlecht.SelectedIndex = F.ComboGeschlecht.Items.IndexOf("Damen")
                        Ergebnis.Add(String.Join(";", Liste(F)))
                        F.ComboGeschlecht.SelectedIndex = 0
                        ' Club, Altersklasse Damen, Nettoklasse B (leer), Nettoklasse A (alle)

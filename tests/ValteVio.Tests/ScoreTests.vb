@@ -165,6 +165,30 @@ Public Class ScoreTests
         Assert.Equal(4.1!, Stamm("Claus"), 1)
     End Sub
 
+    ' Klassen "für alle Teilnehmer" (FTag → Einzelwertung → FKlasse, alle Spieler zusammen, zwei
+    ' Klassen berechnet: Grenze 10, B Stableford): Berta, eine Dame mit 24, spielt in Klasse B.
+    <Fact>
+    Public Sub Klassen_für_alle_Teilnehmer_gelten_auch_für_Damen()
+        LegeTagAn(0, False, 1, False, "Anton", 10.0!, "Berta", 24.0!)
+        command.CommandText = "UPDATE Namelist SET Geschlecht = 1 WHERE Name = 'Berta'"
+        command.ExecuteNonQuery()
+        Dim F = ValteVio.My.MyProject.Forms.FTag, K = ValteVio.My.MyProject.Forms.FKlasse
+        ErgebnisTests.Antworte(Function() F.Visible, Sub()
+                                                         ErgebnisTests.Antworte(Function() K.Visible, Sub()
+                                                                                                          K.Check1.Checked = True
+                                                                                                          K._Klasse_1.Checked = True
+                                                                                                          K.Command3.PerformClick()
+                                                                                                          K._SpArt_1.SelectedIndex = 1
+                                                                                                          K.Command1.PerformClick()
+                                                                                                      End Sub)
+                                                         F.Command6.PerformClick()
+                                                         F.Command1.PerformClick()
+                                                     End Sub)
+        Programm.MnuTag.PerformClick()
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Berta", .Schläge = Bernd})
+        Assert.Equal({2S, "S"}, {KarteVon("Berta").NettoKlasse, KarteVon("Berta").SpArt})
+    End Sub
+
     ' Nach der vorgabenwirksamen Runde (Anton 18.0 → 17.4) wird Anton in Teilnehmer (FNaListe)
     ' gespeichert: mit unveränderter Vorgabe bleibt 17.4 im Pool und der Tag behält 18; eine
     ' geänderte Vorgabe wird geschrieben.

@@ -114,7 +114,7 @@ Public Class TagesdialogTests
             Gelesen.Add(Preis.Spielgroup & "/" & Preis.Klasse & "/" & Preis.Geschlecht & "/" & Preis.Anzahl & "/" & Preis.BruttovorNetto)
         Next
         FileClose(1)
-        Assert.Equal({"1/1/1/1/True", "1/2/2/2/False"}, Gelesen.ToArray())
+        Assert.Equal({"1/1/0/1/True", "1/2/2/2/False"}, Gelesen.ToArray())
         Assert.Equal({1, 2}, Werte("SELECT Anzahl FROM Preise WHERE FileNr = " & Val(File) & " and TurnierNr = " & TurnAktuellNr, "Anzahl").Select(Function(x) CInt(x)).ToArray())
     End Sub
 
