@@ -373,7 +373,7 @@ Friend Class FStart
         MnuLochMannschaft.Enabled = Tage.Lochspiel
         MnuStartliste.Enabled = Tag
         MnuStartlisteLoch.Enabled = Tag
-        MnuLabel.Enabled = Tag
+        MnuLabel.Enabled = Tag AndAlso Exists("Startlst.dat")
         MnuErfassung.Enabled = Tag
         MnuScoreNeu.Enabled = Tag
         MnuScoreKorr.Enabled = Tag

@@ -358,7 +358,7 @@ Partial Class FVierer
             If Tage.vw Or Tage.CrAusgleich > 0 Then
                 Zw2 = "55#Rank4,270#Player1,250#Club1,100#EHcp/PHcp4,100#Gross4,100#Net4,100#CPts/EHcp4,400#4,"
             Else
-                Zw2 = "55#Rank4,270#Player1,250#Club1,100#EHcp4,100#PHcp4,100#Gros4,100#Net4,400#4,"
+                Zw2 = "55#Rank4,270#Player1,250#Club1,100#EHcp4,100#PHcp4,100#Gross4,100#Net4,400#4,"
             End If
             If Tage.CrAusgleich > 0 Then
                 DGBNr = "55#Rank4,200#Team1,300#Player1,100#EHcp4,100#PHcp4,110#4,110#CR-compens.4,"

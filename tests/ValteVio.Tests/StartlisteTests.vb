@@ -294,6 +294,19 @@ Public Class StartlisteTests
         N2.Fertig()
     End Sub
 
+    ' Labels & Scorekarten gibt FStarts Menü erst frei, wenn der Tag eine gespeicherte Startliste hat.
+    <Fact>
+    Public Sub Labels_und_Scorekarten_erst_mit_gespeicherter_Startliste()
+        TagMitAcht()
+        Assert.False(Programm.MnuLabel.Enabled)
+        InDerStartliste(New Nutzer, Sub(F)
+                                        F.Command3.PerformClick()
+                                        F.Command10.PerformClick()
+                                    End Sub)
+        Programm.PruefToolbar()
+        Assert.True(Programm.MnuLabel.Enabled)
+    End Sub
+
     ' Spieler A ist aus dem Tag gelöscht (FNaListe): die Nummern der übrigen (2 bis 8) sind nicht ihre
     ' Zeilen in der Namensliste. Die gespeicherte Startliste kommt mit denselben Spielern wieder.
     <Fact>
