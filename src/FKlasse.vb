@@ -149,6 +149,8 @@ Partial Friend Class FKlasse
         End With
         FilePut(nDatei, Datum, 1)
         FileClose(nDatei)
+        ' FTag's Speichern recalculates the saved cards in the new classes.
+        DatenChange = True
         Tag = "OK"
         UnloadperCommand = True
         DialogResult = System.Windows.Forms.DialogResult.OK

@@ -3,8 +3,8 @@ Partial Class FPreise
 
 	' Prizes of the open day, one PreisTyp record of Preise.dat per grid row: scoring
 	' (Spielgroup 2 = team/main scoring, 1 = single scoring), gross or net (Klasse 1/2), sex
-	' (Geschlecht 0 women, 1 men, 2 all, as the prize giving reads it), the net and age classes
-	' as comma lists ("1,2,"), the number of prizes (Anzahl), further places listed (Plazierung)
+	' (Geschlecht 0 men, 1 women, 2 all, as the prize giving reads it), the net and age classes
+	' as comma lists (" 1, 2,"), the number of prizes (Anzahl), further places listed (Plazierung)
 	' and the gross-before-net flags. OK writes Preise.dat and saves it through Speicher_Preise.
 
 	Private Wertungen() As String
@@ -76,12 +76,12 @@ Partial Class FPreise
 	End Function
 
 	''' <summary>
-	''' "1 2,3" becomes "1,2,3,": the readers take only numbers that end in a comma.
+	''' "1 2,3" becomes " 1, 2, 3,": the readers match a class as a space, the number and a comma.
 	''' </summary>
 	Private Function KlassenListe(ByVal Wert As Object) As String
 		Dim Liste As String = ""
 		For Each Teil As String In Split(Replace(CStr(Wert & ""), " ", ","), ",")
-			If Val(Teil) > 0 Then Liste = Liste & CInt(Val(Teil)).ToString & ","
+			If Val(Teil) > 0 Then Liste = Liste & " " & CInt(Val(Teil)).ToString & ","
 		Next
 		Return Liste
 	End Function

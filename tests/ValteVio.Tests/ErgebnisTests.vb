@@ -239,26 +239,28 @@ Public Class ErgebnisTests
                       "Brutto 4 4 4 4 9 5 5 5 5 5 5 5 5 5 5 5 5 5 90 21",
                       "Netto 3 3 3 3 8 4 4 4 4 4 4 4 4 4 4 4 4 4 72 38"}, Karte.Select(Function(z) System.Text.RegularExpressions.Regex.Replace(z, "Monatspreis +", "Monatspreis   ")).ToArray())
     End Sub
-    ' Die Preise über FPreise, wie FTag es öffnet (Einzelwertung, alle): die Nettozeile zuerst
-    ' getippt und nur sie mit Brutto vor Netto; OK schreibt Preise.dat.
-    Private Shared Sub SchreibePreise()
+    ' Die Preise über FPreise, wie FTag es öffnet (Einzelwertung, alle): je Zeile ab der zweiten
+    ' Spalte (Einzel); OK schreibt Preise.dat.
+    Private Shared Sub SchreibePreise(ByVal ParamArray Zeilen As Object()())
         Dim P As FPreise = ValteVio.My.MyProject.Forms.FPreise
         Antworte(Function() P.Visible, Sub()
                                            Dim Einzel = CType(P.Grid1.Columns(0), System.Windows.Forms.DataGridViewComboBoxColumn).Items(1)
-                                           P.Grid1.Rows.Add(New Object() {Einzel, res("188"), "Alle", "", "", 2, 0, True, False})
-                                           P.Grid1.Rows.Add(New Object() {Einzel, res("187"), "Alle", "", "", 2, 0, False, False})
+                                           For Each Zeile As Object() In Zeilen
+                                               P.Grid1.Rows.Add(New Object() {Einzel}.Concat(Zeile).ToArray())
+                                           Next
                                            P.Command1.PerformClick()
                                        End Sub)
         P.ShowDialog()
     End Sub
 
-    ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto. Clara und Bernd gewinnen
+    ' Siegerehrung: zwei Bruttopreise, zwei Nettopreise, brutto vor netto (die Nettozeile zuerst
+    ' getippt und nur sie mit Brutto vor Netto). Clara und Bernd gewinnen
     ' brutto; netto sind Anton und Bernd vorn, Bernd und Clara haben schon gewonnen: Anton, Dora.
     ' Gedruckt (Vollversion): eine Seite; dann als HTML (FWeb): Siegerehrung.htm nennt die Sieger.
     <Fact>
     Public Sub Siegerehrung_Sieger_je_Preis_drucken_und_HTML()
         LegeTagAn()
-        SchreibePreise()
+        SchreibePreise({res("188"), "Alle", "", "", 2, 0, True, False}, {res("187"), "Alle", "", "", 2, 0, False, False})
         DemoVers = False
         Dim Liste As New List(Of String)
         Dim Seiten As Integer = 0
@@ -293,6 +295,25 @@ Public Class ErgebnisTests
             Assert.Contains(Sieger, Html)
         Next
         Assert.Empty(Meldungen)
+    End Sub
+
+    ' Ein Nettopreis nur für die Nettoklasse 1 (Zeile "1"): die Siegerehrung findet ihren Sieger.
+    <Fact>
+    Public Sub Siegerehrung_für_eine_Nettoklasse()
+        LegeTagAn()
+        SchreibePreise({res("188"), "Alle", "1", "", 1, 0, False, False})
+        Dim Sieger As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       Antworte(Function() S.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
+                                                              Sieger.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Take(3).Select(Function(c) Convert.ToString(c.Value).Trim())))
+                                                          Next
+                                                          S.Command2.PerformClick()
+                                                      End Sub)
+                       F.Mnu_Sieger.PerformClick()
+                   End Sub)
+        Assert.Equal({"1|1|Anton Adler"}, Sieger.Where(Function(z) z Like "#|#|*").ToArray())
     End Sub
 
     ' Die Liste als HTML (FHTMFrage "HTML") in FWeb und dort gedruckt (Drucken, Druckdialog OK): Word

@@ -166,12 +166,15 @@ Public Class ScoreTests
     End Sub
 
     ' Klassen "für alle Teilnehmer" (FTag → Einzelwertung → FKlasse, alle Spieler zusammen, zwei
-    ' Klassen berechnet: Grenze 10, B Stableford): Berta, eine Dame mit 24, spielt in Klasse B.
+    ' Klassen berechnet: Grenze 10, B Stableford): Berta, eine Dame mit 24, spielt in Klasse B, auch
+    ' mit ihrer vorher gespeicherten Karte, die FTags Speichern neu berechnet.
     <Fact>
     Public Sub Klassen_für_alle_Teilnehmer_gelten_auch_für_Damen()
         LegeTagAn(0, False, 1, False, "Anton", 10.0!, "Berta", 24.0!)
         command.CommandText = "UPDATE Namelist SET Geschlecht = 1 WHERE Name = 'Berta'"
         command.ExecuteNonQuery()
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Berta", .Schläge = Bernd})
+        Assert.Equal({1S, "Z"}, {KarteVon("Berta").NettoKlasse, KarteVon("Berta").SpArt})
         Dim F = ValteVio.My.MyProject.Forms.FTag, K = ValteVio.My.MyProject.Forms.FKlasse
         ErgebnisTests.Antworte(Function() F.Visible, Sub()
                                                          ErgebnisTests.Antworte(Function() K.Visible, Sub()
@@ -185,7 +188,6 @@ Public Class ScoreTests
                                                          F.Command1.PerformClick()
                                                      End Sub)
         Programm.MnuTag.PerformClick()
-        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Berta", .Schläge = Bernd})
         Assert.Equal({2S, "S"}, {KarteVon("Berta").NettoKlasse, KarteVon("Berta").SpArt})
     End Sub
 
