@@ -578,6 +578,8 @@ Friend Class FStart
         FStartliste.ShowDialog()
         My.Forms.FStartliste = Nothing
         My.Forms.FVorStartliste = Nothing
+        ' Labels & Scorekarten nur mit gespeicherter Startliste
+        PruefToolbar()
         If Druck_Scorekarte Then ZeigeLabel()
         ' "Fahnenpositionen" der Startliste: die Fahnenpositionen des Tages, von dort die Pin-Liste
         If Druck_Pin Then
@@ -599,6 +601,7 @@ Friend Class FStart
         FStartlisteLoch.ShowDialog()
         My.Forms.FStartlisteLoch = Nothing
         My.Forms.FVorStartliste = Nothing
+        PruefToolbar()
         If Druck_Scorekarte Then ZeigeLabel()
     End Sub
 

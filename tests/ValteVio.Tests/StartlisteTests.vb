@@ -303,7 +303,6 @@ Public Class StartlisteTests
                                         F.Command3.PerformClick()
                                         F.Command10.PerformClick()
                                     End Sub)
-        Programm.PruefToolbar()
         Assert.True(Programm.MnuLabel.Enabled)
     End Sub
 
