@@ -180,6 +180,7 @@ Partial Friend Class FStartlisteLoch
         GridStartBeginn.RowCount = 0
         GridStartEnde.RowCount = 0
         GridN.RowCount = 0
+        Mnu_Labels_Scorekarten.Enabled = Exists("Startlst.dat")
         If DemoVers Then Mnu_Druck.Enabled = False
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub

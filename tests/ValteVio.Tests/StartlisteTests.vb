@@ -585,7 +585,8 @@ Public Class StartlisteTests
         Assert.True(Programm.Enabled)
     End Sub
 
-    ' Lochspiel: Vorgaben, Paarungen (die erste ohne Spieler A) in Flights, gespeichert und unverändert wieder geöffnet.
+    ' Lochspiel: Vorgaben, Paarungen (die erste ohne Spieler A) in Flights, gespeichert und unverändert wieder geöffnet;
+    ' Labels/Scorekarten erst mit der gespeicherten Startliste.
     <Fact>
     Public Sub Lochspiel_Startliste_Vorgaben_Flights_speichern_und_wieder_öffnen()
         TagMitAcht(True)
@@ -605,6 +606,8 @@ Public Class StartlisteTests
                                                          Assert.Equal("2", F.TFlightzahl.Text)
                                                          Assert.Equal(8, F.GridStart.RowCount)
                                                          Assert.Equal("09:10", CStr(F.GridStart.Rows(4).Cells(2).Value))
+                                                         ' noch keine gespeicherte Startliste: Labels/Scorekarten aus
+                                                         Assert.False(F.Mnu_Labels_Scorekarten.Enabled)
                                                          ' "<<" setzt alle Paarungen in die Flights, jeder Spieler einmal
                                                          F.Command3.PerformClick()
                                                          Dim Namen = F.GridStart.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(3).Value)).Where(Function(x) x <> "").ToList()
@@ -623,6 +626,7 @@ Public Class StartlisteTests
         N2.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
                                                           Dim F = Offen(Of FStartlisteLoch)()
                                                           Assert.Equal(Vorher, Reihen(F))
+                                                          Assert.True(F.Mnu_Labels_Scorekarten.Enabled)
                                                           F.Command10.PerformClick()
                                                       End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
         N2.Starte()
