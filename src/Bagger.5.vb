@@ -215,8 +215,10 @@ Partial Friend Class Bagger
             dataReader = command.ExecuteReader
             Do While dataReader.Read
                 Neu = dataReader("TeamNr") - 5000
-                SpIdNr(dataReader("FileNr"), Neu) = dataReader("XIdentity")
-                Aufstellung(dataReader("FileNr"), Neu) = True
+                If Neu >= 0 Then
+                    SpIdNr(dataReader("FileNr"), Neu) = dataReader("XIdentity")
+                    Aufstellung(dataReader("FileNr"), Neu) = True
+                End If
             Loop
             dataReader.Close()
             For Fnr = 0 To RueckFnrMaxi
