@@ -47,6 +47,7 @@ Partial Friend Class Dateienmanager
         Tod_DBank("Datum", False, False)
         If Exists("Datum." & File) Then
             FileOpen(1, "Datum." & File, OpenMode.Random, , , Len(Turnierliste))
+            Try
             ' This count includes the record just written, so the table is built from the updated
             ' list.
             StelleMax = CShort(LOF(1) / Len(Turnierliste))
@@ -118,7 +119,10 @@ Partial Friend Class Dateienmanager
                 command.ExecuteNonQuery()
                 command.Parameters.Clear()
             Next
-            FileClose(1)
+            Finally
+                FileClose(1)
+                System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+            End Try
         End If
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
