@@ -259,12 +259,12 @@ Partial Class Dateienmanager
             M.TurnierNr = dataReader("TurnierNr")
             M.MannNR = dataReader("MannNr")
             M.Mannschaftsname = dataReader("MannName")
-            ' These three totals are assigned only when the column is not null. Because M is
-            ' reused across rows, a null here leaves the previous team's value in the record that
-            ' gets written.
-            If Not (System.DBNull.Value.Equals(dataReader("GesBrutto"))) Then M.GesBrutto = dataReader("GesBrutto")
-            If Not (System.DBNull.Value.Equals(dataReader("GesNettostamm"))) Then M.GesNettostamm = dataReader("GesNettostamm")
-            If Not (System.DBNull.Value.Equals(dataReader("crErgebnis"))) Then M.crErgebnis = dataReader("crErgebnis")
+            ' These three totals are taken from the column when it is not null. Because M is
+            ' reused across rows, a null sets the total to 0 so the previous team's value is not
+            ' carried into the record that gets written.
+            If Not (System.DBNull.Value.Equals(dataReader("GesBrutto"))) Then M.GesBrutto = dataReader("GesBrutto") Else M.GesBrutto = 0
+            If Not (System.DBNull.Value.Equals(dataReader("GesNettostamm"))) Then M.GesNettostamm = dataReader("GesNettostamm") Else M.GesNettostamm = 0
+            If Not (System.DBNull.Value.Equals(dataReader("crErgebnis"))) Then M.crErgebnis = dataReader("crErgebnis") Else M.crErgebnis = 0
             i = i + 1
             FilePut(1, M, i)
         Loop
