@@ -33,6 +33,7 @@ Partial Friend Class Dateienmanager
 
         If Exists("Spiel.dat") Then
             FileOpen(1, "Spiel.dat", OpenMode.Random, , , Len(Spiel))
+            Try
             ' Record count is the file length divided by the record size, e.g. 1500 bytes / 300 =
             ' 5.
             AnzSatz = LOF(1) / Len(Spiel)
@@ -55,7 +56,10 @@ Partial Friend Class Dateienmanager
 
                 End If ' Spiel.NR > 0 
             Next
+            Finally
             FileClose(1)
+            Cursor.Current = System.Windows.Forms.Cursors.Default
+            End Try
         End If ' Exists
 
         Cursor.Current = System.Windows.Forms.Cursors.Default
