@@ -249,6 +249,7 @@ Partial Friend Class FJahreswertung
                         ' LetzterEintrag carries the first row of the next page into the following
                         ' PrintPage call, and both branches start from it.
                         LetzterEintrag = CShort(Z + 1)
+                        Schrift.Dispose()
                         Exit Sub
                     End If
                 Next Z
@@ -284,6 +285,7 @@ Partial Friend Class FJahreswertung
                         ev.HasMorePages = True
                         LetzterEintrag = CShort(Z + 1)
                         Byl = 0
+                        Schrift.Dispose()
                         Exit Sub
                     End If
                 Next Z
@@ -291,6 +293,7 @@ Partial Friend Class FJahreswertung
             End If
         End With
         B = Nothing
+        Schrift.Dispose()
     End Sub
     Private Sub PD_Woche_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Woche.QueryPageSettings
         Dim I As Short
