@@ -192,6 +192,7 @@ Partial Friend Class FJahreswertung
 		HelpContextID = 1210
 		
 		Label = g.MeasureString(("T"), F2)
+		g.Dispose()
 		 
 		' Expects the status strip to hold at least two items.
 		StatusBar1.Items(1).Text = "DQ: " & res("494") & ", NR: No Return, Ø: " & res("605") & "."
@@ -314,7 +315,6 @@ Partial Friend Class FJahreswertung
 			End If
 		Else
 			If Tage.Turnierart = 0 Then Stich = "90#EHcp4" Else Stich = "90#Hcp4"
-			Stich = "90#EHcp4"
 			If MannschaftTeam(Tage.Mannschaft) And Not Einzelwertung Then
 				Alpha = "600#Rank4,2000#Team1,2000#Player1,700#EHcp4,900#PHcp.4,900#Single res..4,1330#4,"
 			ElseIf Einzelwertung Then
