@@ -106,7 +106,7 @@ Partial Friend Class FJahreswertung
         End If
 
         ' Combined classes are read only from group 2.
-        If Tage.KlasseE = 3 Or Tage.Klasse = 3 Then
+        If (Herr And Tage.KlasseE = 3) Or (Not Herr And Tage.Klasse = 3) Then
             For i = 1 To 6
                 ' Rows beyond the class count keep their plain label, so List3Items and List3 must
                 ' each hold at least 6 entries.
@@ -208,15 +208,19 @@ Partial Friend Class FJahreswertung
 ausserhalb:
         For i = 1 To 6
             p = List3Items(i - 1)
-            If i <= Anz(0) Then
+            If i <= Anz(0) Or i <= Anz(1) Then
                 g1_m = Gback(0, Anz(0) - 1, i - 1)
                 Ma_m = Mback(0, Anz(0) - 1, i - 1)
                 g1_f = Gback(1, Anz(1) - 1, i - 1)
                 Ma_f = Mback(1, Anz(1) - 1, i - 1)
                 p = p & " "
-                ' Only the men's lower limit is checked for -100; when it is -100, both genders
-                ' show only their upper limits.
-                If Not Ma_m = -100 Then
+                ' Where both genders have the class, only the men's lower limit is checked for
+                ' -100; when it is -100, both genders show only their upper limits.
+                If i > Anz(0) Then
+                    p = p & " w " & IIf(Ma_f = -100, "-", String.Format("{0:0.0}", Ma_f) & " - ") & String.Format("{0:0.0}", g1_f)
+                ElseIf i > Anz(1) Then
+                    p = p & " m " & IIf(Ma_m = -100, "-", String.Format("{0:0.0}", Ma_m) & " - ") & String.Format("{0:0.0}", g1_m)
+                ElseIf Not Ma_m = -100 Then
                     p = p & " m " & String.Format("{0:0.0}", Ma_m) & " - " & String.Format("{0:0.0}", g1_m) & ", w " & String.Format("{0:0.0}", Ma_f) & " - " & String.Format("{0:0.0}", g1_f)
                 Else
                     p = p & " m -" & String.Format("{0:0.0}", g1_m) & ", w -" & String.Format("{0:0.0}", g1_f)
