@@ -74,10 +74,10 @@ Partial Friend Class FJahreswertung
                     End If
                 Next
             Next
-            ' This loop walks TN(1) to TN(AnzGefunden) in date order. For each it writes one
+            ' This loop walks TN(1) to TN(AnzTurniere) in date order. For each it writes one
             ' "Platz=" line using the first matching record, with trailing spaces trimmed from the
             ' name.
-            For k2 = 1 To AnzGefunden
+            For k2 = 1 To AnzTurniere
                 For j = 1 To LOF(Vfree) / Len(Platz)
                     FileGet(Vfree, Platz, j)
                     If Platz.TurnierNr = TN(k2) Then
@@ -177,6 +177,7 @@ Partial Friend Class FJahreswertung
                 Case 2
                     JS = res("1442")
             End Select
+            zwArt = JS
             KopfZeile = KopfZeile & res("151") & " " & JS & " - " & res("145") & ": " & LabelS(4).Text & VBTrenn
             KopfZeile = KopfZeile & "" & VBTrenn
             FileOpen(Vfree, "PlatzOrd." & File, OpenMode.Random, OpenAccess.Default, OpenShare.Default, Len(Platz))
@@ -202,7 +203,7 @@ Partial Friend Class FJahreswertung
                 Next
             Next
             KopfZeile = KopfZeile & res("187") & VBTrenn
-            KopfZeile = KopfZeile & res("151") & " " & JS & " - " & res("145") & ": " & LabelS(4).Text & VBTrenn
+            KopfZeile = KopfZeile & res("151") & " " & zwArt & " - " & res("145") & ": " & LabelS(4).Text & VBTrenn
             FileClose(Vfree)
         ElseIf SO = "E" Then
             KopfZeile = TurnierName() & " - " & res("570") & VBTrenn
@@ -319,7 +320,7 @@ Partial Friend Class FJahreswertung
                     End If
                 Next
             Next
-            For k2 = 1 To AnzGefunden
+            For k2 = 1 To AnzTurniere
                 For j = 1 To LOF(Vfree) / Len(Platz)
                     FileGet(Vfree, Platz, j)
                     If Platz.TurnierNr = TN(k2) Then
