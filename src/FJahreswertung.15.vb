@@ -11,7 +11,8 @@ Partial Friend Class FJahreswertung
         '---------------------------------------------------------------------------------------------------
         Dim Puffer As Single
         Dim i As Short
-        Dim j, m, n, Min As Short
+        Dim j, m, Min As Short
+        Dim n As Single
 
         m = von
 
@@ -170,7 +171,7 @@ Partial Friend Class FJahreswertung
                         ' a negated Nr.
                         If Nummer(m) = System.Math.Abs(dataReader.Item("NR")) Then Exit For
                     Next m
-                    If m > Anzahl Then Continue For
+                    If m > Anzahl Then Continue Do
                     Anz(m) = Anz(m) + 1
                     SortTag1(m, Anz(m)) = dataReader.Item("TurnierNr")
                     SortTag2(m, Anz(m)) = dataReader.Item("NR")
