@@ -10,7 +10,7 @@ Partial Friend Class FJahreswertung
         Const Breite As Single = 93.0!
         Dim Bag As New Bagger
         Const Größe As Single = 10
-        Dim hg As Font = New System.Drawing.Font("Arial", Größe)
+        Using hg As Font = New System.Drawing.Font("Arial", Größe)
         Dim TZ As Single, ErsteZeile As Single, Zeile As Single, ZeileMax As Short
         Dim JL As Short, LetzteZeile As Short
         Dim j As Short, AnfangZ1 As Single
@@ -135,6 +135,7 @@ Partial Friend Class FJahreswertung
             End If
         End With        'to Gitter
         Bag = Nothing
+        End Using
     End Sub
 
     ''' <summary>
