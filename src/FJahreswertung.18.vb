@@ -61,6 +61,7 @@ Partial Friend Class FJahreswertung
 		DFB = New System.Drawing.Font(Gitter.DefaultCellStyle.Font.FontFamily, 9, System.Drawing.FontStyle.Bold) 'Vereinsname fett
 		DFASL = New System.Drawing.Font(Gitter.DefaultCellStyle.Font.FontFamily, Gitter.DefaultCellStyle.Font.Size, FontStyle.Strikeout) 'Abgesetzt
 		DFAS = New System.Drawing.Font(Gitter.DefaultCellStyle.Font.FontFamily, Gitter.DefaultCellStyle.Font.Size, FontStyle.Regular) 'Aufsteiger
+		Try
 		
 		trennS = CStr(IIf(AnzahlMannIdD = 1, "Runde", "Runden"))
 		
@@ -231,6 +232,12 @@ Partial Friend Class FJahreswertung
 		
 		ev.HasMorePages = False
 		Bagger1 = Nothing
+		Finally
+			DFont9.Dispose()
+			DFB.Dispose()
+			DFASL.Dispose()
+			DFAS.Dispose()
+		End Try
 	End Sub
 
 	Private Sub PD_Mannschaft_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Mannschaft.QueryPageSettings
