@@ -188,6 +188,7 @@ Partial Friend Class FJahreswertung
         f = New System.Drawing.Font(Gitter.DefaultCellStyle.Font.FontFamily, 9, FontStyle.Bold)
         StrikeFont = New System.Drawing.Font(Gitter.DefaultCellStyle.Font.FontFamily, Gitter.DefaultCellStyle.Font.Size, FontStyle.Strikeout)
         GewertetFont = New System.Drawing.Font(Gitter.DefaultCellStyle.Font.FontFamily, Gitter.DefaultCellStyle.Font.Size, FontStyle.Regular)
+        Try
 
         Runden = IIf(AnzahlMannIdD = 1, "Runde", "Runden")
         With ev
@@ -342,6 +343,12 @@ Partial Friend Class FJahreswertung
         ev.HasMorePages = False
         'keine WeitereSeite
         Bagger = Nothing
+        Finally
+            TextFont.Dispose()
+            f.Dispose()
+            StrikeFont.Dispose()
+            GewertetFont.Dispose()
+        End Try
     End Sub
     Private Sub PD_Mannschaftshort_QueryPageSettings(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Mannschaftshort.QueryPageSettings
 
