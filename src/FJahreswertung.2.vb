@@ -420,7 +420,7 @@ AusWertung:
                         End If
                     End If
                     O.HoleLöcher(Datum.ShortCourse, Datum.ShortHoles, PreistrennungTemp, Datum.Stechen_Renamed, SpArt, LaufIndex(i), CrHcp, Rang, OBhcp, Datum._9Lochturnier, lcr, 0)
-                    GoTo rausch:
+                    Exit While
                 End If
             End While
             dataReader.Close()
@@ -533,7 +533,7 @@ Wiederholen:
                 LaufGefunden = LaufGefunden + 1
                 Start = Start + 1
                 If Start = kmax Then
-                    z = G
+                    z = G + 1
                     G = G + 1
                     Gesetzt(LaufIndex(Start)) = 1
                     Laufneu(G) = LaufIndex(Start)
