@@ -112,9 +112,9 @@ Partial Friend Class FJahreswertung
         Dim Bewerber1, Turnierzahl1 As Short
         Dim x(,) As Single
 
-        ' Status is indexed by player number, so player numbers must not exceed AnzahlGewinner.
-        ReDim Lauf2(AnzahlGewinner)
-        ReDim Status(AnzahlGewinner)
+        ' Status is indexed by player number, so player numbers must not exceed Anzahl.
+        ReDim Lauf2(AnzahlBewerber)
+        ReDim Status(Anzahl)
         ReDim Ergebnisse(AnzahlBewerber)
 
         ' Version 0 compares all Gruppengröße results; otherwise only the first Gruppengröße minus
