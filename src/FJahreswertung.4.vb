@@ -139,8 +139,8 @@ Partial Friend Class FJahreswertung
                                 ' Only status 0 adds the real score. Other statuses add 1000 *
                                 ' Multi, except for SpArt "S".
                                 If dataReader("Status") = 0 Then
-                                    SuP(ix) = SuP(ix) + Einz(ix, b - 1)
-                                ElseIf SpArt <> "S" Then
+                                    If dataReader("NR") > 0 Then SuP(ix) = SuP(ix) + Einz(ix, b - 1)
+                                ElseIf dataReader("NR") > 0 And SpArt <> "S" Then
                                     SuP(ix) = SuP(ix) + 1000 * Multi(SpArt)
                                 End If
                             End If
