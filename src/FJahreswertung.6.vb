@@ -139,17 +139,24 @@ Partial Friend Class FJahreswertung
         Next R
 
         ReDim MrfP(NewGruppeM0)
+        Dim PosM(NewGruppeM0) As Short
+        Dim IndexAlt() As Short = CType(IndexStamm.Clone(), Short())
+        For FINT = 1 To NewGruppeM0
+            PosM(FINT) = CShort(FINT)
+        Next FINT
         ' Sicherung SortE mit Stammidentifikation
         If k Then ' Ausgleich - zusätzliche Sortierung
-            Sortiere_SingleM(1, NewGruppeM0, Mannsort, IndexStamm, Multi(Tage.SpArt_0))
+            Sortiere_SingleM(1, NewGruppeM0, Mannsort, PosM, Multi(Tage.SpArt_0))
             For FINT = 1 To NewGruppeM0
-                MrfP(FINT) = MrfM(IndexStamm(FINT))
+                MrfP(FINT) = MrfM(PosM(FINT))
+                IndexStamm(FINT) = IndexAlt(PosM(FINT))
             Next FINT
             MrfM = MrfP
         Else
-            Sortiere_SingleM(1, NewGruppeM0, MrfM, IndexStamm, Multi(Tage.SpArt_0))
+            Sortiere_SingleM(1, NewGruppeM0, MrfM, PosM, Multi(Tage.SpArt_0))
             For FINT = 1 To NewGruppeM0
-                MrfP(FINT) = Mannsort(IndexStamm(FINT))
+                MrfP(FINT) = Mannsort(PosM(FINT))
+                IndexStamm(FINT) = IndexAlt(PosM(FINT))
             Next FINT
             Mannsort = MrfP
         End If
@@ -347,7 +354,7 @@ Partial Friend Class FJahreswertung
                                             .Cells(3).Value = SStamm(StammEV(RKE(FFS)), True)
                                         Case Else
                                             .Cells(11).Value = 0
-                                            .Cells(3).Value = SStamm(arrfEV(Spalt, FFS), True)
+                                            .Cells(3).Value = SStamm(arrfEV(Spalt, RKE(FFS)), True)
                                     End Select
                                 End If
                                 ' Only the first participant row of an entry adds to the totals,
@@ -465,7 +472,7 @@ Partial Friend Class FJahreswertung
 
         Call dgvMergeCol_extend(Gitter, 0, arrG1, 9) 'Zeilengruppierung 11-01-23
         Call dgvMergeCol_extend(Gitter, 1, arrG1, 10) 'Spaltengruppierung 11-01-23
-        Call dgvMergeCol_extend(Grid1, 3, arrG1, 11) 'Spaltengruppierung 11-01-23
+        Call dgvMergeCol_extend(Gitter, 3, arrG1, 11) 'Spaltengruppierung 11-01-23
         Call dgvMergeCol_extend(Gitter, 4, arrG1, 8) 'Spaltengruppierung 12-06-16
         RPD = IIf(Mnu_DVollständig.Checked, 5, 3) ' 16-12-02 ' 12-04-16
 
