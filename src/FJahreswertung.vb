@@ -487,6 +487,7 @@ Partial Friend Class FJahreswertung
                     Else
                         DruckEinzel = True
                     End If
+                    If Check1_CheckState = 1 Then text1 = "(" & res(591) & ")"
                     GoTo weiter
                 End If
             Else ' Win Formular Eclectic Html
@@ -570,6 +571,7 @@ weiter2:
                 End If
             End If
         End If
+        Grenzbereich = True
     End Function
 
     ''' <summary>
