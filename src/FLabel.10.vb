@@ -395,6 +395,9 @@ Partial Friend Class FLabel
 				Next iks
 			
 		End Select
+        Stift1.Dispose()
+        Stift2.Dispose()
+        Stift3.Dispose()
     End Sub
 
 End Class
