@@ -70,7 +70,7 @@ Partial Class FLabel
 
         DZeile(ev, 11, o_Sc - 9, "Datum:#Turnier:#", "0,35,", "L", False, -1)
         DZeile(ev, 11, o_Sc - 9, "vw / nicht vw#", "132,", "R", False, -1)
-        DZeile(ev, 8, o_Sc - 4, "Musterclub Lindenau#", "0,", "L", False, -1)
+        DZeile(ev, 8, o_Sc - 4, RTrim(Platz.Name) & "#", "0,", "L", False, -1)
 
         ' Rahmen um die Tabelle
         ev.Graphics.DrawRectangle(rahmen, L_Sc, o_Sc, scorebreite, (21 * Zeilenhöhe) + 4)                     ' damit die Linie nicht den Namen verdeckt, um 2 Pixel nach unten versetzt
