@@ -294,6 +294,9 @@ Partial Friend Class FLabel
                 Next i
             Next tn
         End If
+        LinientypT.Dispose()
+        LinientypF.Dispose()
+        LinieStrich.Dispose()
 
     End Sub
 
