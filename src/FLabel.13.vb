@@ -269,7 +269,7 @@ Partial Friend Class FLabel
                     End If
                     If VB.Left(TurnHcp(z), 1) = "+" Then HCP *= -1
                 End If
-                If VB.Left(TurnHcp(z), 1) = "+" Then HCP *= -1
+                If Tage.Lochspiel = True And VB.Left(TurnHcp(z), 1) = "+" Then HCP *= -1
                 Handicap(HCP, Vor, RückVor)
 
                 Grenze = -6.5
@@ -286,6 +286,10 @@ Partial Friend Class FLabel
             Next
 
         End If
+
+        br.Dispose()
+        bt.Dispose()
+        bs.Dispose()
 
     End Sub
 
