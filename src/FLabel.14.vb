@@ -53,6 +53,8 @@ Partial Class FLabel
 				Next 
 		End Select
 
+		Drawfont.Dispose()
+		DrawfontB.Dispose()
 	End Sub
 
 	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
@@ -380,14 +382,14 @@ Partial Class FLabel
 		Dim PaperRandx, PaperRandy, PaperHeight, PaperWidth As Short
 
 		Dim LabelBreite, LabelHoehe As Single
-		Dim OberRand, LinkeRand, ZwischenRand As Short
+		Dim OberRand, LinkeRand, ZwischenRand As Single
 
 		PaperHeight = ev.PageBounds.Height * Zoll100toMM
 		PaperWidth = ev.PageBounds.Width * Zoll100toMM
 
-		OberRand = System.Convert.ToInt16(SpinnOben.Value)
-		LinkeRand = System.Convert.ToInt16(SpinnRechts.Value)
-		ZwischenRand = System.Convert.ToInt16(SpinnZwischen.Value)
+		OberRand = System.Convert.ToSingle(SpinnOben.Value)
+		LinkeRand = System.Convert.ToSingle(SpinnRechts.Value)
+		ZwischenRand = System.Convert.ToSingle(SpinnZwischen.Value)
 
 		LabelBreite = CSng((PaperWidth - (2 * LinkeRand) - (ZwischenRand * (SpinnSpalte.Value - 1))) / SpinnSpalte.Value)
 		LabelHoehe = CSng((PaperHeight - (2 * OberRand)) / SpinnZeile.Value)
@@ -401,6 +403,7 @@ Partial Class FLabel
 
 		Next PaperRandy
 
+		p.Dispose()
 	End Sub
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
 		Dim Pen_Backcolor As New System.Drawing.Pen(System.Drawing.SystemColors.Control)
@@ -420,7 +423,10 @@ Partial Class FLabel
 					End If
 				Next 
 			End If
+			Picture1_Graph.Dispose()
 		End If
+		Pen_Backcolor.Dispose()
+		Brush_Highlight.Dispose()
 
 	End Sub
 	Private Sub Timer2_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
