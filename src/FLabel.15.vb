@@ -36,6 +36,8 @@ Partial Friend Class FLabel
 				If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 					'Drucken
 					Refresh()
+					PrinterName = .PrinterSettings.PrinterName
+					Dim kopien As Short = .PrinterSettings.Copies
 					.Document = PD_Labels
 					If .PrinterSettings.IsValid Then
 						Command11.PerformClick()
@@ -49,7 +51,7 @@ Partial Friend Class FLabel
 						Else
 							PD_Labels.PrinterSettings.PrinterName = PrinterName
 						End If
-						PD_Labels.PrinterSettings.Copies = PrintDialog1.PrinterSettings.Copies
+						PD_Labels.PrinterSettings.Copies = kopien
 						PD_Labels.DocumentName = res(474)
 						' PrinterTrue sends the job straight to the printer. Otherwise the modal
 						' preview in FDruckertest is shown.
@@ -207,6 +209,7 @@ Partial Friend Class FLabel
 			If .ShowDialog() = Windows.Forms.DialogResult.OK Then
 				'Drucken
 				PrinterName = .PrinterSettings.PrinterName
+				Dim kopien As Short = .PrinterSettings.Copies
 				.Document = PD_Labels
 				If .PrinterSettings.IsValid Then
 					PD_Labels.DocumentName = res(950)
@@ -216,7 +219,7 @@ Partial Friend Class FLabel
 					Else
 						PD_Labels.PrinterSettings.PrinterName = PrinterName
 					End If
-					PD_Labels.PrinterSettings.Copies = PrintDialog1.PrinterSettings.Copies
+					PD_Labels.PrinterSettings.Copies = kopien
 					If PrinterTrue = True Then
 						PD_Labels.Print()
 					Else
