@@ -189,6 +189,7 @@ Nextstart:
                 PlatzText = Name & " · Tee: " & ofen & Code
             End If
 Weiter:
+            tZugriff = False
             'für jeden platz im flight 
             For i = 0 To Teilnehmer - 1
                 If Bahn(i) > 0 Then
