@@ -360,6 +360,7 @@ Partial Friend Class FLabel
 
 PrintPar:
             ' Only the first position with a course number decides NurLöcher9.
+            NurLöcher9 = False
             For i = 0 To Positionen - 1
                 If PlatzNr(i) > 0 Then
                     HolePlatzDat(PlatzNr(i), p2)
