@@ -31,9 +31,9 @@ Partial Friend Class FLabel
 
         I = InStr(Namen, ",")
         If I > 0 Then
-            ' Skips the comma and the one character after it, which is taken to be a space.
+            ' Skips the comma and any spaces after it.
             ' Example: "Meier, Hans" gives "Hans Meier", or "H. Meier" when Kurz is set.
-            Lang = Strings.Right(Namen, Len(Namen) - I - 1)
+            Lang = LTrim(Strings.Mid(Namen, I + 1))
             If Kurz Then
                 Vor_Nachname = Strings.Left(Lang, 1) & ". " & Strings.Left(Namen, I - 1)
             Else
@@ -137,12 +137,12 @@ Partial Friend Class FLabel
                     End If
                 End If
             Next n
-            Grafik1.Dispose()
-            GrauPen.Dispose()
-            Rot.Dispose()
-            WhitePen.Dispose()
-            GrauPen.Dispose()
         End If
+        Grafik1.Dispose()
+        GrauPen.Dispose()
+        Rot.Dispose()
+        WhitePen.Dispose()
+        Weiss.Dispose()
         ' Drawn last so the grey row covers any red mark.
         If Check1.CheckState = System.Windows.Forms.CheckState.Checked Then ZeichneGrau()
     End Sub
