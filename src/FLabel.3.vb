@@ -30,6 +30,7 @@ Partial Friend Class FLabel
         Dim dot As Boolean = True
         Dim stricherahmen As Pen = New Pen(Color.Black, 0.1)
         stricherahmen.DashPattern = New Single() {4, 2, 1, 3}
+        Try
         Dim Y1 As Single
         Y1 = DinA4Höhe - 130 'y1= obere Zeile  0 = oberstes Blatt
         Dim a, b As String
@@ -196,5 +197,10 @@ Partial Friend Class FLabel
             Next i
         End If
 
+        Finally
+            zPen.Dispose()
+            Pen1.Dispose()
+            stricherahmen.Dispose()
+        End Try
     End Sub 'Scorekarte für Namenschild
 End Class
