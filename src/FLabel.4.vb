@@ -286,9 +286,10 @@ Partial Friend Class FLabel
 			g = myImage.Size.Width * y / myImage.Size.Height
 			Rechteck = New System.Drawing.RectangleF(L_sc, o_sc - 21, g, y)
 			ev.Graphics.DrawImage(myImage, Rechteck)
+			myImage.Dispose()
 			'~ Überschrift
-			DZeile(ev, 14, o_sc - 20, Turniernamen(ev, 14, 135 - (g + AbL), Lang, False) & "#", (g + AbL).ToString & ",", "L", Fett, -1)
-			DZeile(ev, 12, o_sc - 14, Datum & "#", (g + AbL).ToString & ",", "L", False, -1)
+			DZeile(ev, 14, o_sc - 20, Turniernamen(ev, 14, 135 - (g + AbL), Lang, False) & "#", KiPQ(g + AbL) & ",", "L", Fett, -1)
+			DZeile(ev, 12, o_sc - 14, Datum & "#", KiPQ(g + AbL) & ",", "L", False, -1)
 		Else
 			DZeile(ev, 14, o_sc - 20, Turniernamen(ev, 14, 135, Lang, False) & "#", "0,", "L", Fett, -1)
 			DZeile(ev, 12, o_sc - 14, Datum & "#", "0,", "L", False, -1)
@@ -319,8 +320,9 @@ Partial Friend Class FLabel
 			g = myImage.Size.Width * y / myImage.Size.Height
 			Rechteck = New System.Drawing.RectangleF(L_sc, o_sc - 21, g, y)
 			ev.Graphics.DrawImage(myImage, Rechteck)
+			myImage.Dispose()
 			'~ Überschrift
-			DZeile(ev, 14, o_sc - 20, Eigner & "#", (g + AbL).ToString & ",", "L", True, -1)
+			DZeile(ev, 14, o_sc - 20, Eigner & "#", CInt(g + AbL).ToString & ",", "L", True, -1)
 			DZeile(ev, 12, o_sc - 14, "Name:#", CInt(g + AbL).ToString & ",", "L", False, -1)
 		Else
 			DZeile(ev, 14, o_sc - 20, Eigner & "#", "0,", "L", True, -1)
