@@ -36,6 +36,7 @@ Partial Friend Class FLabel
         Dim PlatzZ As Short
 
         ZStiftD = New System.Drawing.Pen(System.Drawing.Color.Black, 0.1)
+        Try
 
         With ZStiftD
             .DashPattern = FarbArr
@@ -312,5 +313,10 @@ Partial Friend Class FLabel
             Next Gefte
         End If
 
+        Finally
+            SchwarzStift.Dispose()
+            SchwarzStiftD.Dispose()
+            ZStiftD.Dispose()
+        End Try
     End Sub
 End Class
