@@ -74,6 +74,7 @@ Partial Friend Class FLabel
         Dim hDoppelLinie As New Pen(Color.Black, 0.4)
         Dim HalbLinie As New Pen(Color.Black, 0.1)
         HalbLinie.DashPattern = {4, 2, 1, 3}
+        Try
         Dim Linie As Pen
         Dim j As Short
         Dim ParIn As Short
@@ -244,6 +245,11 @@ Partial Friend Class FLabel
                 DZeile(ev, 12.0F, o_Sc + 10.5 + ZeilenAbstand, TStrich(Striche(z - 1) + 1S) & "#", "106,", "L", False, -1)
             Next
         End If
+        Finally
+            hEineLinie.Dispose()
+            hDoppelLinie.Dispose()
+            HalbLinie.Dispose()
+        End Try
     End Sub
 
 
