@@ -50,6 +50,7 @@ Partial Class FLabel
         Dim DrawPen2 As New Pen(Color.Black, 0.1)
         Dim DrawpenPl As Pen
         Dim DN As Single
+        Try
         ' Dash-dot pattern for the cutting line drawn between the two A4 halves.
         DrawPen2.DashPattern = New Single() {4, 2, 1, 3}
         SatzNr = 1
@@ -291,6 +292,11 @@ Partial Class FLabel
                 LfdBahn += 1
             Loop Until LfdBahn = 10
         End If
+        Finally
+            DrawPen0.Dispose()
+            DrawPen1.Dispose()
+            DrawPen2.Dispose()
+        End Try
     End Sub
 #End Region
 End Class
