@@ -272,6 +272,9 @@ Partial Class FLabel
                 Next
             Next
         End If
+        br.Dispose()
+        bt.Dispose()
+        bsLänge.Dispose()
     End Sub
 
 End Class
