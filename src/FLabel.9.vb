@@ -298,5 +298,8 @@ Partial Friend Class FLabel
                     Next i
                 Next Z
         End Select
+        AusfLinie.Dispose()
+        Pen3.Dispose()
+        Pen4.Dispose()
     End Sub
 End Class
