@@ -404,6 +404,12 @@ Partial Friend Class FLochMannschaft
 							End Try
 							GL.Mannschaftsname1 = AktuellGrid.Rows(Reihe).Cells(1).Value
 							GL.Ergebnis1 = PrüfString(AktuellGrid.Rows(Reihe).Cells(11).Value)
+						Else
+							GL.StV = 0
+							GL.SpV = 0
+							GL.TSpV = ""
+							GL.Mannschaftsname1 = ""
+							GL.Ergebnis1 = PrüfString("")
 						End If
 						FilePut(1, GL, i)
 					Next Reihe
