@@ -74,9 +74,9 @@ Partial Friend Class FLochMannschaft
             .ColumnCount = GridStart.ColumnCount
             'Leerzeilen einfügen, falls mehr als 1 Teilnehmer
             If Tage.Teilnehmer > 1 Then
-                ' Puts a divider on rows 1, 1+T, 1+2T and so on. With 2 players per side that is
+                ' Puts a divider on rows T-1, 2T-1, 3T-1 and so on. With 2 players per side that is
                 ' rows 1, 3 and 5, closing off each pair.
-                For i = 1 To .RowCount - 1 Step Tage.Teilnehmer
+                For i = Tage.Teilnehmer - 1 To .RowCount - 1 Step Tage.Teilnehmer
                     .Rows(i).DividerHeight = 1
                 Next i
             End If
