@@ -107,7 +107,7 @@ Partial Friend Class FLochMannschaft
                         ' A drop onto a row of the same team as AltesTeam (cell 9) does nothing.
                         If AltesTeam = Val(GridStart.Rows(hti.RowIndex).Cells(9).Value) And SDragA Then
 
-                            Exit Sub
+                            GoTo ende
                         End If
                         If SDragA Then
                             If GridStart.Rows(NReihe).DefaultCellStyle.ForeColor = Color.Red Or GridStart.Rows(hti.RowIndex).DefaultCellStyle.ForeColor = Color.Red Then
