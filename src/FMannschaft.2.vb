@@ -303,6 +303,7 @@ Partial Friend Class FMannschaft
 		'Mannschaftsliste
 		If Tage.Turnierart = 0 Then
 			FileOpen(2, "Mannflight.dat", OpenMode.Random, , , Len(MannFl))
+			Try
 			' Index 0 stays empty and entries start at 1, so LaufM equals the count.
 			ReDim Mannschaftliste(0)
 			LaufM = 0
@@ -360,8 +361,10 @@ Partial Friend Class FMannschaft
 					End If
 				End If
 			Loop
-			dataReader.Close()
-			FileClose(2)
+			Finally
+				If dataReader IsNot Nothing Then dataReader.Close()
+				FileClose(2)
+			End Try
 			ITErfolg = True
 			machMeldung(n, 1121, -1)
 		Else
