@@ -140,6 +140,7 @@ Partial Friend Class FMannschaft
                         ' Saves the resume point for the next PrintPage call. LaufCombo is left
                         ' unchanged, so printing continues in the same group on the new page.
                         LetzterEintrag = tntc + 1
+                        Schrift.Dispose()
                         Exit Sub
                     End If
 
@@ -155,6 +156,7 @@ Naechste:
         End While
         ev.HasMorePages = False
         drucken = Nothing
+        Schrift.Dispose()
         Cursor.Current = Cursors.Default
     End Sub
     ''' <summary>
