@@ -304,8 +304,8 @@ Partial Friend Class FMannschaft
         Dim i, j, k As Short
         Dim Zeile, Spalte As Integer
 
-        ErneuereButtons()
         If Aktion_Änder Then Exit Sub
+        ErneuereButtons()
         If GChange And GezeigteMannschaft >= 0 And GezeigteMannschaft <> ComboBox1.SelectedIndex Then
             GChange = False
             Command6V = True
