@@ -79,6 +79,7 @@ Partial Friend Class FMannschaft
 
       ' Record length is the structure size, so record i sits at offset (i - 1) × Len and record
       ' numbers start at 1.
+      Try
       FileOpen(1, "Mannflight.dat", OpenMode.Random, , , Len(MannschaftsflightReihe))
       FileOpen(2, "TeamFile.dat", OpenMode.Random, , , Len(MannschaftFile))
       ' This counts places rather than teams, e.g. 10 team records with 4 places each give 40.
@@ -187,6 +188,7 @@ Partial Friend Class FMannschaft
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
         'Handicap
         '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
+        If AnzTN = 0 Then GoTo NaechsteMannschaft
         For y = 0 To AnzTN - 1
           'neu Handicap berechnen (alter Handicap kann noch im File stehen)
           If Not FlightInfo Then PBSP += 1
@@ -203,7 +205,7 @@ Partial Friend Class FMannschaft
             ' Mannschaftliste entries added above stay in the list.
             If Not EinzelTeam Or Not SpielerOK Then
               sMeldung = sMeldung & SpielerName(y) & VBTrenn
-              PBSP += -1
+              If Not FlightInfo Then PBSP -= (y + 1)
               GoTo NaechsteMannschaft
             Else
               RW(y) = SHandi(STHU(y), True, False)
@@ -215,7 +217,7 @@ Partial Friend Class FMannschaft
 
             If Not EinzelTeam Then
               sMeldung = sMeldung & SpielerName(y) & VBTrenn
-              PBSP += -1
+              If Not FlightInfo Then PBSP -= (y + 1)
               GoTo NaechsteMannschaft
             Else
               RW(y) = SHandi(STHD(y), True, False)
@@ -302,8 +304,10 @@ Partial Friend Class FMannschaft
         End With
 NaechsteMannschaft:
       Next
-      FileClose(1)
-      FileClose(2)
+      Finally
+        FileClose(1)
+        FileClose(2)
+      End Try
 
       ITErfolg = True
       ' Skipped player names are reported once, after all teams are done.
@@ -373,7 +377,7 @@ NaechsteMannschaft:
 
       ' Pads the returned group with blank rows up to Teilnehmer rows.
       For x = GridStartEnde.RowCount + 1 To Teilnehmer
-        GridNamen.Rows.Add("", "", "", "", "", "", "", GridStartEnde.Rows(StartEndeReihe).Cells(5).Value)
+        GridNamen.Rows.Add("", "", "", "", "", "", "", GridStartEnde.Rows(0).Cells(5).Value)
       Next
       If Teilnehmer >= 2 And Not insert Then
         GridNamen.Rows(GridNamen.RowCount - 1).DividerHeight = 1
