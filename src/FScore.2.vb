@@ -58,15 +58,14 @@ Partial Friend Class FScore
 			.Width = 775
 		End With
 		With Command4
-			' Keeps a 20 px margin below the button, for example 573 - 23 - 20 = 530 for a 23 px
-			' button.
-			.Top = Me.Height - .Height - 20
+			' Keeps a 20 px margin between the button and the bottom of the client area.
+			.Top = Me.ClientSize.Height - .Height - 20
 			' Centers the button in the right half of the form. For a 75 px button: 387.5 + (387.5
 			' - 75) / 2 = 543.75, which becomes 544 when assigned to Left.
 			.Left = Me.Width / 2 + ((Me.Width / 2) - Command4.Width) / 2
 		End With
 		With Command1
-			.Top = Me.Height - .Height - 20
+			.Top = Me.ClientSize.Height - .Height - 20
 			' Centers Command1 in the left half, mirroring Command4.
 			.Left = ((Me.Width / 2) - Command1.Width) / 2
 		End With
