@@ -144,7 +144,10 @@ Partial Friend Class FScore
         End If
 
         Rangtyp.AK = IIf(FSucheingabe.Check_AK.Checked, 1, 0)
-        Rangtyp.Geschlecht = SpielerTyp.Geschlecht
+        Select Case Datum.Turnierart
+            Case 0, 1, 2, 6, 8
+                Rangtyp.Geschlecht = SpielerTyp.Geschlecht
+        End Select
         Rangtyp.NettoKlasse = Val(FSucheingabe.Grid1.Rows(0).Cells(8).Value)
         Rangtyp.AlterKlasse = Val(FSucheingabe.Grid1.Rows(0).Cells(9).Value)
         Rangtyp.TurnierNr = Datum.TurnierNr
@@ -223,6 +226,10 @@ Partial Friend Class FScore
                         If Not VierFahrt Then
                             Rangtyp.GewNettoPkt = Stabelford_Pkt(Rangtyp, Datum)
                         End If
+                        Call Berechne_crErgebnis(Datum._9Lochturnier, Datum.CrAusgleich, Rangtyp, crergebnis)
+                        Rangtyp.CrErgebnis = crergebnis
+                    Case Else
+                        Rangtyp.GewNettoPkt = Stabelford_Pkt(Rangtyp, Datum)
                         Call Berechne_crErgebnis(Datum._9Lochturnier, Datum.CrAusgleich, Rangtyp, crergebnis)
                         Rangtyp.CrErgebnis = crergebnis
                 End Select
