@@ -63,9 +63,9 @@ Partial Friend Class FStartliste
                         End If
                     Next ABC
                     FileClose(ii)
-                    ' A team missing from Mannflight.dat ends the whole read loop, so no later
-                    ' team in TeamFile.dat is loaded either.
-                    If JOK = False Then Exit For
+                    ' A team missing from Mannflight.dat is skipped; the later teams in
+                    ' TeamFile.dat are still loaded.
+                    If JOK = False Then GoTo W_Weiter
                 End If
                 ClubNr = 0
                 ReDim y2003(3)
@@ -123,7 +123,7 @@ Partial Friend Class FStartliste
                             If y2003(0) = -100 Then yHcp1(0) = -100
                             If GleicheHcp = False Then
                                 s = s & SpielerName(Index) & MODULE1.VBTrenn
-                                ISpZahl = ISpZahl - 1
+                                ISpZahl = ISpZahl - Index - 1
                                 ' A team whose handicap check fails adds no rows at all: its
                                 ' player is listed for the closing message and the row count is
                                 ' taken back.
@@ -136,7 +136,7 @@ Partial Friend Class FStartliste
                                 Teamsort, Klasse, False, False, False)
                                 If GleicheHcp = False Then
                                     s = s & SpielerName(Index) & MODULE1.VBTrenn
-                                    ISpZahl = ISpZahl - 1
+                                    ISpZahl = ISpZahl - Index - 1
                                     GoTo W_Weiter
                                 End If
                             End If
@@ -234,10 +234,10 @@ W_Weiter:
                         Next s
                     End If
                 Next j
-                ' Pads with blank rows up to Teilnehmer, carrying column 5 of row StartEndeReihe
+                ' Pads with blank rows up to Teilnehmer, carrying column 5 of the first row
                 ' into column 7; 3 rows with Teilnehmer = 4 adds one.
                 For j = GridStartEnde.RowCount + 1 To Teilnehmer
-                    GridNamen.Rows.Add("", "", "", "", "", "", "", GridStartEnde.Rows(StartEndeReihe).Cells(5).Value)
+                    GridNamen.Rows.Add("", "", "", "", "", "", "", GridStartEnde.Rows(0).Cells(5).Value)
                 Next j
                 If Teilnehmer > 1 And Not i Then
                     GridNamen.Rows(GridNamen.RowCount - 1).DividerHeight = 1
