@@ -345,8 +345,8 @@ Partial Friend Class FStartliste
 
         Dim ReihenNr1 As Short, ReihenNr2 As Short, UmordnungJN As Boolean
 
-        FNrA = GridStart.Rows(FAnfang).Cells(0).Value
-        FNrE = GridStart.Rows(FEnde).Cells(0).Value
+        FNrA = FAnfang
+        FNrE = FEnde
 
         ' In this loop GridNr is a flight number. The question is asked once, at the first flight
         ' that would lose a booked player. Answering No leaves the grid unchanged.
@@ -519,7 +519,8 @@ Partial Friend Class FStartliste
         With GridStart
             For row = 0 To .RowCount - 1                        'für jede Reihe
                 NewFnr = Val(.Rows(row).Cells(0).Value)
-                If OldFNr <> NewFnr Then _GridSKopie_0.Rows(_GridSKopie_0.RowCount - 1).DividerHeight = 1
+                If row > 0 Then _GridSKopie_0.Rows(row - 1).DividerHeight = If(OldFNr <> NewFnr, 1, 0)
+                OldFNr = NewFnr
 
                 For col = 0 To _GridSKopie_0.ColumnCount - 1
                     Select Case col
