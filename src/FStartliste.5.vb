@@ -60,6 +60,11 @@ Partial Class FStartliste
 
             ' One hidden ListBox per tier holds the names still to be drawn. The boxes are
             ' recreated on every draw.
+            If ListN IsNot Nothing Then
+                For Each lb As System.Windows.Forms.ListBox In ListN
+                    If lb IsNot Nothing Then lb.Dispose()
+                Next
+            End If
             ReDim ListN(GrZahl - 1)
             For i = 0 To GrZahl - 1 Step 1
                 NaPlatz(i) = ZG
