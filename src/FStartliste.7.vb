@@ -153,11 +153,13 @@ Partial Friend Class FStartliste
                     ' The next PrintPage call resumes at this row. m_CurrentPage keeps counting
                     ' across calls.
                     LetzterEintrag = p + 1
+                    Sfont.Dispose()
                     Exit Sub
                 End If
             Next p
 
             FileClose(1)
+            Sfont.Dispose()
             ev.HasMorePages = False
             dog = Nothing
             ' Removes the row added on the first page.
@@ -208,7 +210,7 @@ Partial Friend Class FStartliste
                     For i = 0 To GridStart.RowCount - 1
                         If CDbl(GridStart.Rows(i).Cells(0).Value) = 2 Then Exit For
                     Next i
-                    TTee2.Text = GridStart.Rows(i).Cells(1).Value
+                    If i < GridStart.RowCount Then TTee2.Text = GridStart.Rows(i).Cells(1).Value Else TTee2.Text = "10"
                 Else
                     TTee2.Text = "10"
                 End If
@@ -248,7 +250,7 @@ Partial Friend Class FStartliste
                 SDrag = False
                 ' e is relative to GridNamen, so GridStart's bounds are shifted by GridNamen's
                 ' position. The right 6 pixels are excluded.
-                If e.X < (GridStart.Left + GridStart.Width - 6 - GridNamen.Left) And e.X > (GridStart.Left - GridNamen.Left) And e.Y > (GridStart.Top - GridNamen.Top) And e.Y < GridStart.Height Then
+                If e.X < (GridStart.Left + GridStart.Width - 6 - GridNamen.Left) And e.X > (GridStart.Left - GridNamen.Left) And e.Y > (GridStart.Top - GridNamen.Top) And e.Y < (GridStart.Top + GridStart.Height - GridNamen.Top) Then
                     Cursor.Current = MyDropCursor
                     NDrag = True
                 Else
