@@ -13,6 +13,7 @@ Partial Friend Class FStartliste
     Private Gelöscht As Boolean 'Verändert sich Grid?
     Private SOHTML As String
     Private NrGrid As Short 'Nummer aktuelles Startgrid
+    Private StartzeitFormat As Boolean 'Stundenfeld wird formatiert
 
     Public WithEvents Command8 As System.Windows.Forms.Button
     Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
@@ -249,7 +250,9 @@ Partial Friend Class FStartliste
 
                 ' The hour is padded to two digits, e.g. "7" becomes "07". Minutes are only capped
                 ' at 59 and not padded.
+                StartzeitFormat = True
                 .Text = String.Format("{0:00}", tmpInt)
+                StartzeitFormat = False
             End If
         End With
         With TStartzeit_M
@@ -262,7 +265,7 @@ Partial Friend Class FStartliste
 
     Private Sub TStartzeit_H_TextChanged(sender As System.Object, e As System.EventArgs) Handles TStartzeit_H.TextChanged
         ' Two typed hour digits move the focus on to the minutes.
-        If Len(TStartzeit_H.Text) = 2 Then
+        If Len(TStartzeit_H.Text) = 2 AndAlso Not StartzeitFormat Then
             TStartzeit_M.Focus()
         End If
     End Sub
