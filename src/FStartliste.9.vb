@@ -109,6 +109,7 @@ Partial Class FStartliste
                     ev.HasMorePages = True
                     ZL = 0
                     LetzterEintrag = CInt(N_Zeile + 1)
+                    f.Dispose()
                     Exit Sub         'nächste Spalte
 
                 Else
@@ -120,6 +121,7 @@ Partial Class FStartliste
 
         Next
 Schluss:
+        f.Dispose()
         ev.HasMorePages = False
         Bg = Nothing        'Verhindert das die Klasse weiter Werte im Speicher hält.
         Cursor.Current = Cursors.Default
@@ -186,6 +188,8 @@ Schluss:
             Select Case .ShowDialog()
                 Case Windows.Forms.DialogResult.OK
                     PrinterName = .PrinterSettings.PrinterName      'ermittelter Drucker
+                Case Else
+                    Exit Sub
             End Select
         End With
         If PrinterName <> "" Then
