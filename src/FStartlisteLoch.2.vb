@@ -164,7 +164,7 @@ Partial Friend Class FStartlisteLoch
             Else
                 u += 1
                 For k = 0 To GridNamenCols - 1
-                    GridNamen.Rows(Fertig).Cells(k).Value = ""
+                    GridNamen.Rows(u - 1).Cells(k).Value = ""
                 Next k
             End If
         Next Fertig
@@ -459,7 +459,7 @@ Partial Friend Class FStartlisteLoch
             fund = InStr(pos, SO, "#")
             If fund = 0 Then Exit Do
             i += 1
-            Karte(i) = Mid(SO, pos, fund - pos)
+            If i <= 3 Then Karte(i) = Mid(SO, pos, fund - pos)
             pos = fund + 1
         Loop
         If i = 3 Then
