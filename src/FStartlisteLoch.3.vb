@@ -161,7 +161,7 @@ TeilStart:
                         Reihe = AlteTeam
                     Else
                         Reihe = AltesTeam2
-                        StartZeit = FlightStartzeit(.Rows(.RowCount - 1).Cells(2).Value, False)
+                        StartZeit = .Rows(.RowCount - 1).Cells(2).Value
                     End If
                 End If
             End If
