@@ -94,7 +94,7 @@ Partial Friend Class FStartlisteLoch
 		FileClose(1)
 
 		Teilnehmer = Tage.Teilnehmer * 2
-        Option3.Enabled = IIf(Teilnehmer = 1, True, False)
+        Option3.Enabled = IIf(Teilnehmer = 2, True, False)
 
         With UpDown1
             .Enabled = Option3.Enabled
