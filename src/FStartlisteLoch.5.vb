@@ -106,6 +106,7 @@ Partial Friend Class FStartlisteLoch
         ' MarginBounds is in hundredths of an inch. Times 0.254 gives millimetres, and dividing by
         ' the line height in millimetres gives lines per page.
         Dim Orte As Short = CShort(0.254F * ev.MarginBounds.Height / FontArt.GetHeight(ev.Graphics))
+        FontArt.Dispose()
         With GridStart
             LbxGridIndex = 0
             Gloop = CShort(Val(GridStart.Rows(LetzterEintrag).Cells(11).Value))
@@ -277,7 +278,11 @@ Partial Friend Class FStartlisteLoch
                         End If
                     Next Dim_Intervall
                     ' Takes the tee of the first row whose column 0 is 2.
-                    TTee2.Text = CStr(GridStart.Rows(Dim_Intervall).Cells(1).Value)
+                    If Dim_Intervall < GridStart.RowCount Then
+                        TTee2.Text = CStr(GridStart.Rows(Dim_Intervall).Cells(1).Value)
+                    Else
+                        TTee2.Text = "10"
+                    End If
                 Else
                     TTee2.Text = "10"
                 End If
