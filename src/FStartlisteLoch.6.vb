@@ -179,7 +179,7 @@ Partial Friend Class FStartlisteLoch
 		Select Case KeyAscii
 
 			' Backspace and digits pass through. A colon moves the focus to the minutes box and is
-			' dropped. Characters above the colon are rejected.
+			' dropped. All other characters are rejected.
 			Case 8, Asc("0") To Asc("9")
 				'Keyascii nicht bearbeiten
 
@@ -187,7 +187,7 @@ Partial Friend Class FStartlisteLoch
 				TStartzeit_M.Focus()
 				KeyAscii = 0
 
-			Case Is > 58
+			Case Else
 				'keine Buchstaben akzeptieren
 				KeyAscii = 0
 		End Select
