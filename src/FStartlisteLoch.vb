@@ -80,7 +80,7 @@ Partial Class FStartlisteLoch
                 ' Hours come from the first two characters of the holeStartzeit text and minutes
                 ' from characters 4 and 5.
                 TStartzeit_M.Text = Mid(holeStartzeit(Flight.Startzeit), 4, 2)
-                If AMPM Then UpDowmAMPM.SelectedItem = Strings.Left(holeStartzeit(Flight.Startzeit), 2)
+                If AMPM Then UpDowmAMPM.SelectedItem = Strings.Right(holeStartzeit(Flight.Startzeit), 2)
                 TTee.Text = Flight.Tee.ToString()
                 TTee2.Text = Flight.Tee2.ToString()
                 TFlightzahl.Text = Flightzahl.ToString()
