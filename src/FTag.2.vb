@@ -371,8 +371,8 @@ Partial Friend Class FTag
         End If
         'Keine Ergebnisliste für das MTA, IndividualStableford, Team-Foursome, BST (Silber, Gold) berechnen und anzeigen?
         If CheckResults.Checked Then
-            ' This uses the stored Turnierart from the header, not the format selected in Combo2.
-            Select Case recold.Turnierart
+            ' This uses the format selected in Combo2, which is stored as Turnierart below.
+            Select Case Combo2.SelectedIndex
                 Case 1, 6, 8
                     'Keine Ergebnisliste für das MTA, IndividualStableford, Team-Foursome berechnen und anzeigen?
                     FileClose(1)
@@ -415,8 +415,8 @@ Partial Friend Class FTag
         rec._9Lochturnier = Check9Loch
 
         ' rec.Datum still holds the stored date here, because the new date is only written further
-        ' down; the CSA rule therefore follows the date the tournament had before this save.
-        If rec.Datum < "20160101" Then
+        ' down; the CSA rule therefore follows the date entered for this save.
+        If WettDatum < "20160101" Then
             rec.CSA = IIf(CheckCSA.CheckState = 1, -1000, CSAneu)
         Else
             rec.CSA = -1000
