@@ -68,9 +68,8 @@ Partial Friend Class FTag
 					Combo3.Items.Add(res("92") & " " & (b + 1).ToString & " (0," & Handicap(Bsp).ToString & ")")
 				Next b
                 Text3(0).Text = "0"
-				' Decimal default digits: Bsp 0, 1 and 2 give 5, 3 and 2, since CInt rounds 2.5 to
-				' the even 2; leaving the box later turns a single digit into 50, 30 or 20.
-				Text3(1).Text = CInt(10 / (Bsp + 2)).ToString
+				' Decimal default digits match the list: Bsp 0, 1 and 2 give 50, 33 and 25.
+				Text3(1).Text = Handicap(Bsp).ToString
                 _Label2_0.Text = ","
             End If
 			Combo3.SelectedIndex = 0
@@ -176,7 +175,7 @@ Partial Friend Class FTag
 			ElseIf (Val(Text3(0).Text) >= 1) Then 
                 s = res("125") & "!"
                 l = MsgBox(s, c, t)
-                Text3(a).Text = CStr((Text3(a).Tag))
+                Text3(a).Text = CStr((Text3Tag))
                 Text3(a).Focus()
                 Exit Sub
             ElseIf (Val(Text3(1).Text) < 10) Then 
@@ -187,8 +186,9 @@ Partial Friend Class FTag
 		If (Val(Text3(a).Text) = 0) And OptionBruch.Checked Then
 			s = res("113") & "!"
 			l = MsgBox(s, c, t)
-			Text3(a).Text = CStr((Text3(a).Tag))
+			Text3(a).Text = CStr((Text3Tag))
 			Text3(a).Focus()
+			Exit Sub
 		End If
 		' Only the selected round's combo entry is relabelled with the typed share; the other
 		' entries keep the text they were built with.
@@ -211,7 +211,6 @@ Partial Friend Class FTag
 		With Text5(b)
 			.SelectionStart = 0
 			.SelectionLength = 1
-			.Tag = Text5(b).Text
 		End With
 	End Sub
 	
