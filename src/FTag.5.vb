@@ -58,6 +58,7 @@ Partial Friend Class FTag
                             ' exception goes to the Catch, which deletes the Logo row and clears
                             ' the flag in TurnierDat.
                             zef = Image.FromFile(logopfad)
+                            zef.Dispose()
                             CheckLogo.CheckState = CheckState.Checked
                             BLogo.Enabled = True
                             Button1.Enabled = True
@@ -122,6 +123,7 @@ Partial Friend Class FTag
                 Try
                     LogoDatei(3, logopfad)
                     zef = Image.FromFile(logopfad)
+                    zef.Dispose()
                     CheckLogo.CheckState = CheckState.Checked
                     BLogo.Enabled = True
                     Button1.Enabled = True
@@ -354,10 +356,10 @@ Partial Friend Class FTag
         End If
 
         If CB_Lochwettspiel.CheckState = CheckState.Checked Then
-            ' Both text boxes are enabled here regardless of the Brutto or Netto choice. The radio
+            ' Both text boxes are enabled here unless Brutto is chosen. The radio
             ' button handlers switch them only when their own state changes.
-            With TextBox1 : .Enabled = True : .Focus() : End With
-            TextBox2.Enabled = True
+            With TextBox1 : .Enabled = Not RB_Lwsp_Brutto.Checked : .Focus() : End With
+            TextBox2.Enabled = Not RB_Lwsp_Brutto.Checked
             RB_Lwsp_Brutto.Enabled = True
             RB_Lwsp_Netto.Enabled = True
             B_Lwsp_Wertung.Enabled = True
