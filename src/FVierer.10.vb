@@ -106,7 +106,7 @@ Partial Friend Class FVierer
 
                     .Nr = CInt(kk.ImageKey)
                     .Rang = CShort(i.ToString)
-                    .ViererNr = Nummer(Laufalt(i))
+                    .ViererNr = Nummer(Rangor(i))
 
 
                     .Klasse = VB.Left(a, 1)
