@@ -111,6 +111,7 @@ Partial Friend Class FVierer
         ' The height of one line of 8.25 pt text sets the header label heights and the positions
         ' of their two text rows.
         sz = g.MeasureString("T", xf8)
+        g.Dispose()
         With ComboWertung
             .Items.Add(res(58))
             .Items.Add(res(57))
