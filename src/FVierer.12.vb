@@ -220,7 +220,7 @@ Partial Friend Class FVierer
                                 Else
                                     If SpielartHelp <> SpielartAlt Then
                                         SpielartAlt = ""
-                                        Exit For
+                                        Exit Do
                                     End If
                                 End If
                                 KlassenKommaAlt = KommaPos + 1
@@ -411,7 +411,8 @@ Partial Friend Class FVierer
                                             Do
                                                 ' Winners are read in list order until StatusG
                                                 ' reports False for the current entry.
-                                                If StatusG(DateiNr, LstV(Gruppe - 1), Pos - 1) = False Then Exit For
+                                                If Pos > LstV(Gruppe - 1).Items.Count Then Exit Do
+                                                If StatusG(DateiNr, LstV(Gruppe - 1), Pos - 1) = False Then Exit Do
                                                 For Gruppe5 = 1 To AnzNetto5
                                                     For Pos5 = 1 To LstV5(Gruppe5 - 1).Items.Count
                                                         ' Players are matched by name text only. GoTo
