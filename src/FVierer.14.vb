@@ -193,10 +193,12 @@ Partial Class FVierer
                 ' The next PrintPage call resumes at this row and draws a fresh header.
                 LetzterEintrag = x + 1
                 a = 0
+                myFont.Dispose()
                 Exit Sub
             End If
         Next
         ev.HasMorePages = False
+        myFont.Dispose()
         D = Nothing
     End Sub
 
