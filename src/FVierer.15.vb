@@ -147,6 +147,7 @@ LinieX:
                 ' The next page resumes at the following row.
                 LetzterEintrag = i_loop + 1
                 LinienEnde = 0
+                Schrift.Dispose()
                 Exit Sub
             End If
 
@@ -154,6 +155,7 @@ LinieX:
 LinieZ:
         ev.HasMorePages = False
         Bag = Nothing
+        Schrift.Dispose()
     End Sub
 
     Private Sub PD_ViererEinzel_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_ViererEinzel.QueryPageSettings
