@@ -72,6 +72,7 @@ Partial Class FVierer
                 FileGet(fNummer, Preis, Anz)
                 Gültig = True
                 WP_fehlt = True
+                Array.Clear(vwus, 0, vwus.Length)
                 Lpz = LeerString(Preis.NettoKlassen)
                 If Lpz <> "" Then
                     Innen = 1
