@@ -34,6 +34,7 @@ Partial Friend Class FVierer
         Dim SpaltenBreiten() As Single
         Dim SeitenwechselY As Short
         Dim Zeile As Single
+        Dim ZeileS As Single
         Dim i, j As Short
         Dim ii As Short
         Dim Breite As Single
@@ -79,7 +80,7 @@ Partial Friend Class FVierer
                 Balken = YGrund
                 'Linien
                 Bagger.LinieQ(ev, True, TxtL, TxtB, YGrund - 1, 0, ZeilenH - 1)
-                Bagger.Linie(ev, True, TxtL, TxtB, "0,6,25,36,15.5,8.5,", 2, YGrund - 1)
+                Bagger.Linie(ev, True, TxtL, TxtB, "0,6,25,36,15.5,8.5,", 1.5, YGrund - 1)
                 'Titel:
                 Bagger.DZeile(ev, TxtL, TxtB, YGrund, "Rang#", "4,", "Mitte", True, 0, False, False)
                 Bagger.DZeile(ev, TxtL, TxtB, YGrund, aD & "#", "88.5,", "Mitte", True, 0, False, False)
@@ -104,8 +105,9 @@ Partial Friend Class FVierer
                 Bagger.DZeile(ev, TxtL, TxtB, YGrund + T + Zeile, alineaObj2(ii) & "#", "69,", "Links", False, 0, False, False)
                 Zeile += 0.75
             Next
-            ' The row height comes from this column's wrap count alone, because Zeile is reset
-            ' here and T takes its final value.
+            ' The row height is the larger of both columns' wrap heights, because Zeile is reset
+            ' here and ZeileS keeps the first column's value.
+            ZeileS = Zeile
             UmbruchText(ev, TxtL, 37, DG.Rows(i).Cells(2).Value, ZahlUmbruch, alineaObj2)
             Zeile = 0
             For ii = 1 To ZahlUmbruch
@@ -119,7 +121,7 @@ Partial Friend Class FVierer
                 & Bagger.MaxT(ev, TxtL, SchriftartR.Size, 6.5, DG.Rows(i).Cells(4).Value, False) & "#", "4,84.5,", "Mitte", False, 0, False, False)
             Bagger.DZeile(ev, TxtL, TxtB, YGrund + T + Breite, Bagger.MaxT(ev, TxtL, SchriftartR.Size, 10, DG.Rows(i).Cells(1).Value, False) & "#", "8,", _
                 "Links", False, 0, False, False)
-            T += Zeile
+            T += Math.Max(Zeile, ZeileS)
 
 
             Bagger.LinieQ(ev, False, TxtL, TxtB, T + YGrund, 0, ZeilenH - 1)
@@ -127,7 +129,7 @@ Partial Friend Class FVierer
             If T + YGrund + 1 >= SeitenwechselY Or i = AnzahlD - 1 Then
                 Bagger.Linie(ev, False, TxtL, TxtB, "0,6,25,36,15.5,8.5,", T, YGrund)
                 Bagger.Linie(ev, True, TxtL, TxtB, "0," & (ZeilenH - 2).ToString & ",", T + 3.8, Balken - 1)
-                Bagger.LinieQ(ev, True, TxtL, TxtB, YGrund + T, 0, 96)
+                Bagger.LinieQ(ev, True, TxtL, TxtB, YGrund + T, 0, ZeilenH - 1)
                 Bagger.EndeDokument(ev, TxtL, TxtB, T + YGrund, 0, 0, False, False)
                 If i = AnzahlD - 1 Then
                     ev.HasMorePages = False
@@ -149,7 +151,7 @@ Partial Friend Class FVierer
         Dim Stelle As Short
         Dim Zeile As String = ""
         Dim StartP As Int16
-        Dim myFont As New Font("Arial", 11)
+        Dim myFont As Font
         Dim ZeichenG As SizeF
         Dim ZeilenP As Single = 0
 
@@ -160,6 +162,7 @@ Partial Friend Class FVierer
         ReDim Preserve AKL(ZahlUmbruch)
 
         If Trim(SpBreite) = "" Then Exit Sub
+        myFont = New Font("Arial", 11)
         StartP = 1
         ZeilenP = 0
         ' A trailing space makes the last word get flushed by the loop.
@@ -183,6 +186,7 @@ Partial Friend Class FVierer
                 StartP = Stelle + 1
             End If
         Next
+        myFont.Dispose()
     End Sub
     Private Sub PD_Mannschaft_QueryPageSettings(ByVal sender As Object, ByVal e As System.Drawing.Printing.QueryPageSettingsEventArgs) Handles PD_Mannschaft.QueryPageSettings
         Dim DatT As DatumTyp
