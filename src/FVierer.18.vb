@@ -31,6 +31,7 @@ Partial Friend Class FVierer
         TxtB = DruckFont.GetHeight(ev.Graphics)
 
         Dim DruckZeilen As Short = 0.254F * ev.MarginBounds.Height / DruckFont.GetHeight(ev.Graphics) - 1
+        DruckFont.Dispose()
         'entspricht Anzahl der Musterzeilen des Blattes beim Druck
 
         Dim Grid2 As DataGridView
