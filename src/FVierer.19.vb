@@ -28,6 +28,7 @@ Partial Friend Class FVierer
         ' dividing by the font height in millimetres gives the line capacity. For example, 1000
         ' becomes 254 mm, divided by 5 mm that is 50.8, minus 1 is 49.8, and the Short stores 50.
         txth = ev.MarginBounds.Height * 0.254F / RForm.GetHeight(ev.Graphics) - 1
+        RForm.Dispose()
         DGrid = Grid2
         Dim Datum As DatumTyp
         ' The date record is read as record 1 with fixed length Len(Datum). File number 1 must not
