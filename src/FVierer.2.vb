@@ -325,7 +325,7 @@ schluss:    ' ***********************************************
                 ' keeps every team. The image key of each list view item holds the team number
                 ' that FülleMannschaften stored with the name.
                 Case 1 To ComboGeschlecht.Items.Count - 2
-                    ckey = LV_Geschlecht.FindItemWithText(ComboGeschlecht.Items(ComboGeschlecht.SelectedIndex).ToString)
+                    ckey = LV_Geschlecht.FindItemWithText(ComboGeschlecht.Items(ComboGeschlecht.SelectedIndex).ToString, False, 0, False)
                     If CInt(ckey.ImageKey) <> MannNr Then Exit Function
             End Select
         Else
@@ -337,6 +337,8 @@ schluss:    ' ***********************************************
                 Case 2
                     If Geschlecht = 1 Then Geschlecht_JN = True
             End Select
+            If ComboWertung.SelectedIndex = 0 Then Geschlecht_JN = True
+            If ComboWertung.Visible = False And Turnierart <> 0 Then Geschlecht_JN = True
             If Not Geschlecht_JN Then Exit Function
         End If
         If ComboClub.Text <> res("142") Then
@@ -346,10 +348,6 @@ schluss:    ' ***********************************************
                 Exit Function
             End If
         End If
-        If ComboWertung.SelectedIndex = 0 Then Geschlecht_JN = True
-        If ComboWertung.Visible = False And Turnierart <> 0 Then Geschlecht_JN = True
-
-
         suchTextA = " " & AlterKlasse.ToString & ","
         IPos = InStr(AltKlasse, suchTextA)
         If IPos = 0 And AltKlasse <> "" Then Exit Function
