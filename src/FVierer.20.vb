@@ -417,9 +417,9 @@ fehler:
             Gr.FillRectangle(Tee_F(BildNr), 0, 0, bild(i).Size.Width - 2, bild(i).Size.Height - 2)
             Gr.DrawRectangle(RandStift, 0, 0, bild(i).Size.Width - 2, bild(i).Size.Height - 2)
 
-            ' Mark lines are drawn only for indices above the colour count. Their pen colour comes
+            ' Mark lines are drawn only for indices from the colour count on. Their pen colour comes
             ' from Tee_P at the same offset, so Tee_P needs as many entries as Tee_F.
-            If i > UBound(Tee_F) + 1 Then
+            If i >= UBound(Tee_F) + 1 Then
                 Dim StiftFarbe As System.Drawing.Pen = New System.Drawing.Pen(Tee_P(i - (UBound(Tee_F) + 1)), 1)
                 ' The mark uses fixed pixel points up to 13, so it is only fully visible when
                 ' items are at least 14 pixels tall.
@@ -446,13 +446,16 @@ fehler:
                 p1 = New System.Drawing.Point(8, 9)
                 p3 = New System.Drawing.Point(13, 4)
                 Gr.DrawLine(StiftFarbe, p1, p3)
+                StiftFarbe.Dispose()
             End If
+            Gr.Dispose()
 
             bild(i).Image = BM
 
             TeeListe.Images.Add(i.ToString, bild(i).Image)
 
         Next i
+        RandStift.Dispose()
 	End Sub
 	
 	Private Sub SkinstabelleToolStripMenuItem_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SkinstabelleToolStripMenuItem.Click
