@@ -182,7 +182,7 @@ Partial Friend Class FVierer
                 If j = Start And Einzel >= 0 Then Vorzeichen = "0"
             Else
                 Vorzeichen = IIf(Einzel < 0, " - 0.0", " + 0.0")
-                If j = 1 And Einzel >= 0 Then Vorzeichen = "0.0"
+                If j = Start And Einzel >= 0 Then Vorzeichen = "0.0"
             End If
             SchreibEinzel = Format(Math.Abs(Einzel), Vorzeichen)
         Else
@@ -287,6 +287,7 @@ Partial Friend Class FVierer
             " and Nr = " & SpNr & ""
             RC = .ExecuteReader
         End With
+        Try
         Do While RC.Read
             Old_Name = RTrim(RC("Name"))
             ' Expects "Nachname, Vorname". Without a comma, InStr returns 0 and the length -1
@@ -301,7 +302,9 @@ Partial Friend Class FVierer
             Spielerclub = RTrim(RC("Club"))
             StatusPro = RC("Pro")
         Loop
-        RC.Close()
+        Finally
+            RC.Close()
+        End Try
     End Sub
 
     ''' <summary>
