@@ -132,7 +132,7 @@ Partial Friend Class FVierer
                 ST.PNr = 1
                 ST.Stamm = CSng(TeamHandi(arrSort(k)))
                 ST.GesStamm = CSng(IIf(a = res(188),
-                                       ErgebnisNetto(Laufalt(k)) + GesDiS, Ergebnisbrutto(Laufalt(k))))
+                                       ErgebnisNetto(arrSort(k)) + GesDiS, Ergebnisbrutto(arrSort(k))))
                 ST.Status = Status(arrSort(k))
                 ST.Rang = RangPkt(arrSort(k))
                 ST.SpArt = SpArt
@@ -389,7 +389,7 @@ Partial Friend Class FVierer
 
             Gitter.Rows.Item(k).Cells(5).Value = New String(CChar(" "), m)
 
-            Gitter.Rows.Item(k).Cells(5).Value = New String(CChar(" "), m)
+            Gitter.Rows.Item(k).Cells(6).Value = New String(CChar(" "), m)
 
             Zaehl = CShort(Zaehl + 1)
 
