@@ -159,6 +159,8 @@ Partial Friend Class FWeb
 			TxtINFO = Graphic.MeasureString(Txt, Font)
 			If TxtINFO.Width <= Laenge Then
 				MaxText = Txt
+				Graphic.Dispose()
+				Font.Dispose()
 				Exit Function
 			Else
 				Txt = Strings.Left(Txt, Len(Txt) - 1)
@@ -191,6 +193,8 @@ Partial Friend Class FWeb
 			TxtINFO = Graphic.MeasureString(Txt, Font)
 			If TxtINFO.Width * 25.4 / Graphic.DpiX <= Laenge Then
 				MaxTextmm = Txt
+				Graphic.Dispose()
+				Font.Dispose()
 				Exit Function
 			Else
 				Txt = Strings.Left(Txt, Len(Txt) - 1)
@@ -221,6 +225,8 @@ Partial Friend Class FWeb
 			TxtINFO = Graphic.MeasureString(Txt, Font)
 			If TxtINFO.Width <= Laenge Then
 				MaxTextP2 = Txt
+				Graphic.Dispose()
+				Font.Dispose()
 				Exit Function
 			Else
 				Txt = Strings.Left(Txt, Len(Txt) - 1)
