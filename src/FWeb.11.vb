@@ -259,9 +259,10 @@ Partial Class FWeb
 
                 '*** Änderungen ***
                 DocName = .ActiveDocument.Name
-                .ActiveDocument.PrintOut(Range:=Word.WdPrintOutRange.wdPrintCurrentPage)
+                .ActiveDocument.PrintOut(Background:=False, Range:=Word.WdPrintOutRange.wdPrintCurrentPage)
 
                 .ActiveDocument.Close()
+                WordBeenden()
                 Tod((HTML_Pfad & DocName))
 
             Else
@@ -272,6 +273,7 @@ Partial Class FWeb
                 DocNameDruck = .ActiveDocument.Name
                 DocName = .ActiveDocument.Name
                 .ActiveDocument.Close()
+                WordBeenden()
 
                 ' The error handler uses Eröffnet to choose between the "version in use" message
                 ' and Wordexists().
@@ -297,6 +299,7 @@ Error_:
         ' Without a file number, FileClose closes every file opened with FileOpen, including SFF
         ' if reading failed.
         FileClose()
+        WordBeenden()
         If Eröffnet = True Then
             erg = MsgBox(res("569"), 16, "Master of Tournaments©") 'Vorhandene Version wird gerade bearbeitet. Versionen können nicht gleichzeitig bearbeitet werden!
         Else
@@ -403,6 +406,14 @@ Step7:
         '1 Millimeter = 2,834645714285714 Points
         '1 Point = 0,3527777142857004 Millimeter
     End Function
+    Private Sub WordBeenden()
+        If objWord Is Nothing Then Exit Sub
+        Try
+            objWord.Quit(SaveChanges:=Word.WdSaveOptions.wdDoNotSaveChanges)
+        Catch ex As Exception
+        End Try
+        objWord = Nothing
+    End Sub
 #End Region
 
     '*****************************
@@ -456,10 +467,11 @@ Step7:
                     '               alle Seiten   :  Alle Seiten werden gedruckt.
                     '                                Befinden sich Daten im Verteilen-Feld, werden nur die Seiten der Datei im Feld gedruckt.
                     '      Copies    Zahl      Anz. der zu druckenden Exemplare
-                    .ActiveDocument.PrintOut(Range:=Word.WdPrintOutRange.wdPrintAllDocument, Copies:=PrintDialog1.PrinterSettings.Copies)
+                    .ActiveDocument.PrintOut(Background:=False, Range:=Word.WdPrintOutRange.wdPrintAllDocument, Copies:=PrintDialog1.PrinterSettings.Copies)
 
                     .ActiveDocument.Close()
                 End With
+                WordBeenden()
                 Command2.Enabled = True
                 System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
             End If
@@ -499,7 +511,7 @@ Step7:
             .FileName = DateiOhneEndung
             .Title = DateiOhneEndung + " speichern unter:"
 
-            .InitialDirectory = Environment.SpecialFolder.MyComputer
+            .InitialDirectory = Environment.GetFolderPath(Environment.SpecialFolder.MyComputer)
 
             'Abfrage ob abgebrochen wurde
             If .ShowDialog <> Windows.Forms.DialogResult.OK Then

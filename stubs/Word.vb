@@ -21,6 +21,10 @@ Namespace Global.Microsoft.Office.Interop.Word
         wdFormatHTML = 8
     End Enum
 
+    Public Enum WdSaveOptions
+        wdDoNotSaveChanges = 0
+    End Enum
+
     Public Enum WdPrintOutRange
         wdPrintAllDocument = 0
         wdPrintCurrentPage = 2
@@ -136,7 +140,7 @@ Namespace Global.Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        Public Sub Quit()
+        Public Sub Quit(Optional SaveChanges As Object = Nothing)
             mDocuments.Liste.Clear()
             mAktiv = Nothing
         End Sub
@@ -267,7 +271,7 @@ Namespace Global.Microsoft.Office.Interop.Word
             End If
         End Sub
 
-        Public Sub PrintOut(Optional Range As Object = Nothing, Optional Copies As Object = Nothing)
+        Public Sub PrintOut(Optional Range As Object = Nothing, Optional Copies As Object = Nothing, Optional Background As Object = Nothing)
             Dim NurErsteSeite As Boolean = Range IsNot Nothing AndAlso CInt(Range) = WdPrintOutRange.wdPrintCurrentPage
             Dim Anzahl As Short = If(Copies Is Nothing, CShort(1), CShort(Copies))
             Dim Druck As New Ausdruck(Me, NurErsteSeite)
