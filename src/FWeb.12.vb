@@ -85,7 +85,7 @@ Partial Friend Class FWeb
         DZeile(ev, schwarz, res(1133), XAkt + Box2Breite / 2, YAkt + 5.0, 11, True, "M")
         ' Nine fields of 14 mm with eight 2 mm gaps give 142 mm, leaving 3 mm on each side of the
         ' 148 mm body. This brush replaces the one set earlier and fills every hole field.
-        Spalt = 2 : Reihenbreite = 9 * FeldBreite + 8 * Spalt : hellgrün = New SolidBrush(Color.DarkSeaGreen)
+        Spalt = 2 : Reihenbreite = 9 * FeldBreite + 8 * Spalt : hellgrün.Dispose() : hellgrün = New SolidBrush(Color.DarkSeaGreen)
 
         Reihenabstand = 8 : Zeilenversatz = 0 : Zeile = heimvor : FeldStift = New Pen(Color.Yellow, 0.1)
         XAkt = XPos + (Breite - Reihenbreite) / 2 : YAkt = YPos + KopfHoehe + Strecke + Luecke1 + Box1Hoehe + Luecke2 + Box2Hoehe + Luecke3 : Spaltennr = 0
@@ -163,6 +163,8 @@ Partial Friend Class FWeb
         Else
             ev.HasMorePages = False
         End If
+        schwarz.Dispose() : blau.Dispose() : weiss.Dispose() : hliga.Dispose() : dunkelHliga.Dispose() : hellgrün.Dispose() : dunkelgrün.Dispose()
+        RahmenStift.Dispose() : FeldStift.Dispose() : TabStift.Dispose()
         Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
@@ -196,7 +198,7 @@ Partial Friend Class FWeb
         Dim gr As SizeF
         Schriftart = New Font("Arial", Fontsize)
         Schriftart2 = New Font("Arial", Fontsize, FontStyle.Bold)
-        If Fett Then Schriftart = Schriftart2
+        If Fett Then Schriftart.Dispose() : Schriftart = Schriftart2
 
         Select Case Ausrichtung
             Case "L"
@@ -214,5 +216,6 @@ Partial Friend Class FWeb
                 ev.Graphics.DrawString(Txt, Schriftart, Brush, Schriftposition)
 
         End Select
+        Schriftart.Dispose() : Schriftart2.Dispose()
     End Sub
 End Class
