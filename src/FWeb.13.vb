@@ -335,6 +335,9 @@ Partial Friend Class FWeb
         Else
             ev.HasMorePages = False
         End If
+        LeereFarbeNeu.Dispose() : Hintergrundfarbe.Dispose() : FarbeWeiß.Dispose() : SchriftfarbeGrün.Dispose()
+        GrauhellFarbe.Dispose() : SchrägeFarbe.Dispose() : ViereckschrägeFarbe.Dispose() : SchrägeFarbeGelb2.Dispose()
+        PenGrauNeu.Dispose() : PenHellGrauNeu.Dispose() : PenViereckschräge.Dispose() : PenViereckschrägeGelb.Dispose() : PenHellGrauArbein.Dispose()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
