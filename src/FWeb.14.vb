@@ -270,6 +270,9 @@ Partial Friend Class FWeb
         DZeile(ev, Brush1, EndeDokument2, PositionX, PositionY + 3, 8, False, "L")
         ' The profile always fits on one page.
         ev.HasMorePages = False
+        Brush1.Dispose() : BrushLG.Dispose() : BrushWeiss.Dispose() : BrushGelbL.Dispose()
+        BrushSB.Dispose() : BrushSalmon.Dispose() : BrushSandy.Dispose() : BrushGrün.Dispose()
+        PenGelb.Dispose() : PenGelbL.Dispose() : PenStarkGelb.Dispose() : PenRot.Dispose()
         ' This restores the wait cursor set before reading the file.
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
