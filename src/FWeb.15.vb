@@ -146,6 +146,7 @@ Partial Friend Class FWeb
         DcZeilenD = 8
         DcRahmenU = 0
         PGW0 = PJahr
+        PenProfil0.Dispose()
         PenProfil0 = New Pen(Color.Yellow, 0.1)
         mink = Xzentrum + (XmaxDoku - DcSpaceZ) / 2
         ' The first grid starts 62 mm below the top of the block: 10 + 13 + 7 + 8 + 5 + 10 + 9.
@@ -180,6 +181,7 @@ Partial Friend Class FWeb
         dw = 78
         DcRahmenH = 5
         ZeileH = 17
+        PenProfil0.Dispose()
         PenProfil0 = New Pen(Color.Aquamarine, 0.2)
         mink = Xzentrum + (XmaxDoku - dw) / 2
         ' The top of the totals table is the second row's top plus one cell height plus the gap.
@@ -249,6 +251,7 @@ Partial Friend Class FWeb
         maxk = maxk + DcPlatzY + DcZeilenE
         mink = Xzentrum + (XmaxDoku - DcSpaceZ) / 2
         DcRahmenU = 0
+        PenProfil0.Dispose()
         PenProfil0 = New Pen(Color.OrangeRed, 0.1)
         maxk2 = 0
         Si = 0
@@ -273,6 +276,8 @@ Partial Friend Class FWeb
         DZeile(ev, schwarz, EndeDokument2, mink, maxk + 3, 8, False, "L")
         ' Everything fits on one sheet, so printing always ends after this page.
         ev.HasMorePages = False
+        schwarz.Dispose() : blau.Dispose() : weiß.Dispose() : gelb.Dispose() : grau.Dispose() : lachs.Dispose() : braun.Dispose() : grün.Dispose()
+        PenProfil0.Dispose() : PenProfil1.Dispose() : penbraun.Dispose()
         Cursor.Current = Cursors.Default
     End Sub
     ''' <summary>
