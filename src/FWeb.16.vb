@@ -281,7 +281,9 @@ Partial Friend Class FWeb
             DocName = .ActiveDocument.Name
             DocNameDruck = .ActiveDocument.Name
             .ActiveDocument.Close()
+            .Quit()
         End With
+        objWord = Nothing
         Eröffnet = False
         Erst = True
         WebBrowser1.Navigate(HTML_Pfad & DocName)
@@ -291,7 +293,12 @@ Partial Friend Class FWeb
         Me.ShowDialog()
         Exit Sub
 L4:     FWarteDruck.Hide()
+        If Not objWord Is Nothing Then
+            objWord.Quit(False)
+            objWord = Nothing
+        End If
         If Eröffnet Then
+            Eröffnet = False
             'Datei vorhanden
             Dim txt32 As String = res("569")
             ' Style 16 shows the critical-stop icon.
