@@ -350,7 +350,7 @@ Partial Friend Class FWeb
                             Else
                                 .Bold = False
                             End If
-                            If Grid.Rows(ZeileRzk - 1).DefaultCellStyle.Font.Strikeout And Artist <> "" Then
+                            If Grid.Rows(ZeileRzk - 1).DefaultCellStyle.Font IsNot Nothing AndAlso Grid.Rows(ZeileRzk - 1).DefaultCellStyle.Font.Strikeout And Artist <> "" Then
                                 .Font.StrikeThrough = True
                             End If
                         End If
@@ -558,6 +558,7 @@ Partial Friend Class FWeb
         DocNameDruck = objWord.ActiveDocument.Name
 
         objWord.ActiveDocument.Close()
+        WordBeenden()
         Eröffnet = False
         Erst = True
 
@@ -570,14 +571,22 @@ Partial Friend Class FWeb
         Exit Sub
 
 HTML_FEHLER:
+        Dim Fehlertext As String = Err.Description
+        Dim Fehlerzeile As Integer = Erl()
 
         FWarteDruck.Hide()
+        WordBeenden()
 
         ' Style 16 shows a critical-error icon.
         If Eröffnet = True Then
+            Eröffnet = False
 
             Dim Message, Style, Title As String, Response As Long
-            Message = res("569")    'Die gewünschte Datei ist bereits geöffnet!
+            If Fehlerzeile = 10 Then
+                Message = res("569")    'Die gewünschte Datei ist bereits geöffnet!
+            Else
+                Message = Fehlertext
+            End If
             Style = 16
             Title = "Master of Tournaments©"
 
