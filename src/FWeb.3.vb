@@ -526,12 +526,15 @@ Partial Class FWeb
         Exit Sub
 ' Style 16 is the critical-stop message box.
 Fehler:
+        FileClose(k)
         Call FWarteDruck.Hide()
         If Eröffnet = True Then
             Titel = res("569")
             Typ = 16
             Titel1 = "Master of Tournaments©"
             lngWert = MsgBox(Titel, Typ, Titel1)
+            objWord.Quit(walb.WdSaveOptions.wdDoNotSaveChanges)
+            Eröffnet = False
         Else
             Wordexists()
         End If
