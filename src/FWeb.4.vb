@@ -426,13 +426,14 @@ Partial Friend Class FWeb
                             vmerge = arr(Z, sp).Teilnehmer
                             LastBox = 3 + diffc
                             If vmerge > 1 Then
-                                ' From here to the end of the routine, errors resume at the next
-                                ' statement instead of jumping to LError. A merge that Word
+                                ' Until the handler is restored after this merge, errors resume at
+                                ' the next statement instead of jumping to LError. A merge that Word
                                 ' refuses is therefore skipped.
                                 On Error Resume Next
                                 With .ActiveDocument.Tables.Item(1)
                                     .Cell(LastBox, sp + 1).Merge(.Cell(LastBox + vmerge - 1, sp + 1))
                                 End With
+                                On Error GoTo LError
                             End If
                             diffc = -1
                         End If
@@ -472,10 +473,10 @@ Partial Friend Class FWeb
 10:
         End With
         objWord.Documents.Item(CurDir() & "\" & "SiegerNeu.docx").SaveAs(HTML_Pfad & DocNameDruck, Word.WdSaveFormat.wdFormatHTML)
-        DocName = objWord.Documents.Item(CurDir() & "\" & "SiegerNeu.docx").Name
-        DocNameDruck = objWord.Documents.Item(CurDir() & "\" & "SiegerNeu.docx").Name
+        DocName = objWord.ActiveDocument.Name
+        DocNameDruck = objWord.ActiveDocument.Name
 
-        objWord.Documents.Item(CurDir() & "\" & "SiegerNeu.docx").Close()
+        objWord.ActiveDocument.Close()
         objWord.Quit()
         Eröffnet = False
         Erst = True
@@ -487,6 +488,7 @@ Partial Friend Class FWeb
 ' Eröffnet is set only once the template is open, so an earlier failure goes to Wordexists. Style
 ' 16 shows the critical icon.
 LError:
+        WordBeenden()
         FWarteDruck.Hide()
         If Eröffnet Then
             Dim emsg As String = res(569)
