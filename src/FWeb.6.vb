@@ -331,10 +331,14 @@ err_Anmeldung:
             LogoWidthPoint = MillimetersToPoints((bild.Size.Width * Logoheigth) / bild.Size.Height)
             Logoheigth = MillimetersToPoints(Logoheigth)
             LogoGesetzt = True
+            rfont.Dispose()
+            bild.Dispose()
 
 
         End If
 
+
+        FontCliff.Dispose()
 
         With objWord
             ' The tab stop sits 2 mm right of the logo, so the owner line starts beside the
