@@ -394,6 +394,7 @@ Partial Friend Class FWeb
         Exit Sub
 
 2:
+        If Datei1 > 0 Then FileClose(Datei1)
         FWarteDruck.Hide()
         ' The message is shown only once the template was opened. Style 16 is a critical-error
         ' box. Earlier failures go to Wordexists instead.
