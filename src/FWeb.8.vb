@@ -251,7 +251,7 @@ fehler:
         ' failed partway.
         FWarteDruck.Hide() : FileClose()
         Cursor.Current = Cursors.Default
-        If Eröffnet Then objWord.ActiveDocument.Close()
+        If Eröffnet Then Eröffnet = False : objWord.ActiveDocument.Close()
         Dim msgtyp, titel, Meldung As String
         Meldung = res("910") : msgtyp = 16 : titel = "Master of Tournaments©"
         Dim rsb As Long = MsgBox(Meldung, msgtyp, titel)
