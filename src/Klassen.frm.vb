@@ -3,6 +3,9 @@ Imports Microsoft.VisualBasic.Compatibility
 Partial Friend Class FKlasse
 	Inherits System.Windows.Forms.Form
 
+	Private ReadOnly KlasseNormalFont As New Font("MS Sans Serif", 8.25)
+	Private ReadOnly KlasseFettFont As New Font("MS Sans Serif", 8.25, FontStyle.Bold)
+
 	Private Sub FKlasse_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Dim k As Short
 		'UPGRADE_WARNING: Lower bound of array m was changed from 1 to 0. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="0F1C9BE1-0FFB-42DC-ABDA-34C6B83CBAA0"'
@@ -637,9 +640,9 @@ Partial Friend Class FKlasse
             Dim ind As System.Windows.Forms.RadioButton = CType(eventSender, System.Windows.Forms.RadioButton)
             Index = ind.Tag
 
-            Dim Normal As New Font("MS Sans Serif", 8.25)
+            Dim Normal As Font = KlasseNormalFont
 
-            Dim Fett As New Font("MS Sans Serif", 8.25, FontStyle.Bold)
+            Dim Fett As Font = KlasseFettFont
 
             If Sperre Then
                 Exit Sub
