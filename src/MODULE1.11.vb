@@ -221,7 +221,7 @@ Partial Module MODULE1
                 End If
             Next
         Next
-        FileClose(FilNr)
+        If FileNr = 0 Then FileClose(FilNr)
     End Sub
     Public Function RechtsHalbOffen(ByVal Wert As Single, ByVal Multi As Short) As Integer
         Dim NäheresMultiplum As Single, addMult As Short
