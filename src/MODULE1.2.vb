@@ -152,6 +152,8 @@ FehlerMeldung:
         ' the client width.
         e.Graphics.DrawLine(Dark, 4, Tope, LineRight, Tope)
         e.Graphics.DrawLine(Light, 4, Tope + 1, LineRight, Tope + 1)
+        Dark.Dispose()
+        Light.Dispose()
         Exit Sub
     End Sub
 
