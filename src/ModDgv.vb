@@ -149,12 +149,13 @@ If arr Is Nothing Then
 Else
 
     ' Header cells carry index -1 and always use default painting.
-    If e.RowIndex < 0 Or e.ColumnIndex < 0 Then Exit Sub
+    If e.RowIndex < 0 Or e.ColumnIndex < 0 Then DGV_CellBorderColor.Dispose() : Exit Sub
 
     ' A grid with one row or none falls back to default painting for every cell without a column
     ' merge, even if RowBounded is set.
     If arr(e.RowIndex, e.ColumnIndex).ColBounded = 0 And grid.RowCount <= 1 Then
         'alle Zellen, die kein mergeobjekt haben
+        DGV_CellBorderColor.Dispose()
         Exit Sub
     End If
 
@@ -223,6 +224,7 @@ Else
         '/////rowheight ist datarowheight(Weil zB höhe durch Einstellung manuell verkleinert oder vergrößert)
         '/////pixelheight ist celllens und dimensionen. sind nämlich die höhen versch da multipliziert
         e.Graphics.DrawString(text, e.CellStyle.Font, br, e.CellBounds.X + AnzGrend, (e.CellBounds.Y - PixelOffset) + AnzHeight)
+        br.Dispose()
     Else
 
 
@@ -280,6 +282,7 @@ Else
             Else
                 e.Graphics.DrawString(text, e.CellStyle.Font, br, (e.CellBounds.X - PixelOffset) + AnzGrend, e.CellBounds.Y + AnzHeight)
             End If
+            br.Dispose()
 
         End If
     End If
@@ -291,6 +294,7 @@ Else
     End If
     sUBitem = Nothing
 End If
+DGV_CellBorderColor.Dispose()
 
 End Sub
 ''' <summary>
@@ -481,10 +485,11 @@ DGV_CellBorderColor = New Pen(grid.GridColor)
 e.Handled = False
 
 ' Unlike CellPainting, arr must not be Nothing, and every element it is indexed with must be a C1.
-If e.RowIndex < 0 Or e.ColumnIndex < 0 Then Exit Sub
+If e.RowIndex < 0 Or e.ColumnIndex < 0 Then DGV_CellBorderColor.Dispose() : Exit Sub
 
 If arr(e.RowIndex, e.ColumnIndex).ColBounded = 0 And grid.RowCount <= 1 Then
     'alle Zellen, die kein mergeobjekt haben
+    DGV_CellBorderColor.Dispose()
     Exit Sub
 End If
 
@@ -541,6 +546,7 @@ If sUBitem.RowBounded > 0 Then
     '/////rowheight ist datarowheight(Weil zB höhe durch Einstellung manuell verkleinert oder vergrößert)
     '/////pixelheight ist celllens und dimensionen. sind nämlich die höhen versch da multipliziert
     e.Graphics.DrawString(text, e.CellStyle.Font, br, e.CellBounds.X + AnzGrend, (e.CellBounds.Y - PixelOffset) + AnzHeight)
+    br.Dispose()
 Else
 
 
@@ -602,6 +608,7 @@ Else
             End Select
             e.Graphics.DrawString(text, e.CellStyle.Font, br, (e.CellBounds.X - PixelOffset) + AnzGrend, e.CellBounds.Y + AnzHeight)
         End If
+        br.Dispose()
 
     End If
 End If
@@ -610,6 +617,7 @@ If sUBitem.RowBounded <> 0 Or sUBitem.ColBounded <> 0 Then
     e.Handled = True
 End If
 sUBitem = Nothing
+DGV_CellBorderColor.Dispose()
 
 End Sub
 
