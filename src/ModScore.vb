@@ -122,7 +122,7 @@ Module ModScore
         Else
             If Not Start Then
                 ' On 9-hole tournaments 18 is added to the net point total.
-                If Dr._9Lochturnier And FScore.label5(6).Tag <> "p" Then Zusatz = 18
+                If Dr._9Lochturnier And FScore.label5(6).Tag <> "P" Then Zusatz = 18
                 FScore.L_PB1N.Text = PBr.ToString
                 FScore.L_PB2N.Text = Brutto2.ToString
                 FScore.L_PN1N.Text = PNe.ToString
