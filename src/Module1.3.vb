@@ -465,9 +465,9 @@ Partial Module MODULE1
     End Function
 
     Public Sub berechneTHcpRest(ByRef THcp() As Single, ByRef SpNr() As Short, Einstellung_low As Integer, Einstellung_high As Integer, Tage_HandiViererMax As Single)
-        ' Hcp refers to the same array as THcp, not a copy, so everything done to Hcp also changes
-        ' THcp.
-        Dim Hcp() As Single = THcp
+        ' Hcp is a copy of THcp, so sorting and scaling Hcp leave THcp untouched until the
+        ' write-back.
+        Dim Hcp() As Single = CType(THcp.Clone(), Single())
         Dim I As Short
         Dim A(1) As Short
 
