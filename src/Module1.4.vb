@@ -25,6 +25,7 @@ Partial Module MODULE1
         If FürStableford Then
             If Not berechneTHcp(THcp(0), Stamm(NR), Alter(NR), Geschlecht(NR), PNr, NK, AK, SpA, Normal, DatumT) Then Exit Function
             TeamHcp = THcp(0)
+            Erfolg = True
         Else
             TStamm = Stamm(0) : TAlter = Alter(0) : TGeschlecht = Geschlecht(0)
             Select Case DatumT.Turnierart
@@ -413,7 +414,7 @@ Partial Module MODULE1
     Public Function HcpVonName(ByRef SpName As String, Optional ByRef AusTurnier As Boolean = Nothing) As Single
         Dim HcpX As Single
         commandC.Parameters.Clear()
-        If IsNothing(AusTurnier) Then
+        If Not AusTurnier Then
             commandC.CommandText = "Select Stamm from Poolfile where FileNr = " & Val(File) & " and Name = ?"
         Else
             commandC.CommandText = "Select Stamm from Namelist where FileNr = " & Val(File) & " and Name = ? and TurnierNr = " & TurnAktuellNr
