@@ -161,7 +161,7 @@ Partial Module MODULE1
             For i = 0 To ZahlXWerte - 1
                 ' When y1min is zero or negative, the divisor equals y1max - y1min. Example: range
                 ' -1..4 with YAchse 200 draws a value of 2 as 80 units high.
-                YWert = YAchse * yWerte(i + 1) / (y1max + y1min * CShort(IIf(y1min <= 0, -1, 1)))
+                YWert = YAchse * (yWerte(i + 1) - Math.Max(y1min, 0.0F)) / (y1max - y1min)
                 'Röhrendiagramm
                 If MFlag = 130 Then
                     If YWert >= 0 Then
@@ -214,6 +214,17 @@ Partial Module MODULE1
             Achsentitel = e.Graphics.MeasureString(SU, schrift)
             e.Graphics.DrawString(SU, schrift, Brushes.Black, New PointF(GPoint.X + ((XAchse - Achsentitel.Width) / 2), CType(GPoint.Y - YAchse - 3.5 * Achsentitel.Height, Single)))
         End If
+        schrift.Dispose()
+        schriftT.Dispose()
+        dashed.Dispose()
+        trenn.Dispose()
+        bsp1.Dispose()
+        bsp3.Dispose()
+        bsp4.Dispose()
+        bsp6.Dispose()
+        bsp7.Dispose()
+        bsp10.Dispose()
+        Titformat.Dispose()
     End Sub
 
     Public Function MannschaftNr(ByVal TeamNr As Short) As Short
@@ -265,8 +276,8 @@ Partial Module MODULE1
 
     Function EinerWert(ByVal Wert As Single) As Short
         'Liefert die erste Nachkommastelle
-        Wert = (Wert - Fix(Wert)) * 10
-        EinerWert = CShort(Wert)
+        Wert = (CDec(Wert) - Fix(CDec(Wert))) * 10
+        EinerWert = CShort(Fix(Wert))
     End Function
 
     Function AnalysiereWertung(ByVal Wertung As String) As String
