@@ -111,15 +111,15 @@ Gefunden1:
                     Else
                         If Spielr.SpArt = "Z" Then
                             If a = "N" Then
-                                K += Spielr.GesNettostamm
+                                K += VierR.GesNettostamm
                             Else
-                                K += Spielr.GesBrutto
+                                K += VierR.GesBrutto
                             End If
                         Else
                             If a = "N" Then
-                                K += Spielr.GesPktNetto
+                                K += VierR.GesPktNetto
                             Else
-                                K += Spielr.GesPktBrutto
+                                K += VierR.GesPktBrutto
                             End If
                         End If
                     End If
