@@ -36,7 +36,7 @@ Partial Friend Class Stechen
 					' advances by one only.
 					RangPkt(Laufalt(q4)) = Rangpunkte(pR - 1)
 				Next q4
-				If q1 - 1 = Anzahl And pR = Anzahl Then Exit Do
+				If q1 - 1 = Anzahl Then Exit Do
 				q = q1
 				If q1 = Anzahl Then
 					pR = pR + 1
@@ -344,9 +344,9 @@ next_Runde:
                     For Start = 1 To x
                         BesterV = BesterV + TeamBrutto(Start - 1) * Sparren
                     Next Start
-                    ' A running total above 1000, as produced by 1000-stroke holes, ends the
-                    ' evaluation with -1000.
-                    If BesterV > Math.Abs(1000) Then BesterV = -1000 : Exit Function
+                    ' A running total beyond 1000 in either direction, as produced by 1000-stroke
+                    ' holes, ends the evaluation with -1000.
+                    If Math.Abs(BesterV) > 1000 Then BesterV = -1000 : Exit Function
                 Next Runde
             End If
         End If
