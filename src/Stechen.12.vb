@@ -22,6 +22,7 @@ Partial Friend Class Stechen
     Dim PlatzZeiger As Short
     Dim TestPNr(Teilnehmerzahl) As Short
     Dim HP(17) As Short
+    Dim HPAnz(17) As Short
     Dim RP(18) As Short
     Dim Datum1(FileLen("Datum." & File) / Len(da)) As Short
 
@@ -109,6 +110,7 @@ Partial Friend Class Stechen
                     ' gross and net sums.
                     If EinzBrut(i) > 0 And da.ShortHoles(i) = 0 Then
                       HP(i) += EinzBrut(i)
+                      HPAnz(i) += 1
 
                       NetSuP += EinzNetto(i)
                       BruSuP += EinzBrut(i)
@@ -202,9 +204,9 @@ Partial Friend Class Stechen
       ' by zero.
       If EinzahlSp > 0 Then
         For i = 0 To 17
-          ' The per-hole average is taken over the counted rounds. Its deviation is measured
-          ' against the par of the last matched course entry.
-          Schnitt = HP(i) / EinzahlSp
+          ' The per-hole average is taken over the counted rounds that included this hole. Its
+          ' deviation is measured against the par of the last matched course entry.
+          Schnitt = If(HPAnz(i) > 0, HP(i) / HPAnz(i), 0)
           Abweichung = Schnitt - pzt.Par(i)
           WriteLine(1, Schnitt, Abweichung)
         Next i
