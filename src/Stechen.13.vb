@@ -155,7 +155,6 @@ Partial Friend Class Stechen
 
                     For T = 0 To 3
                         SpI.TeamNr(T) = dataReader("TeamNr_" & T.ToString)
-                        SpI.Netto(T) = SpIII(T)
                     Next
 
                     Rdn += 1
