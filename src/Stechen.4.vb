@@ -171,6 +171,7 @@ Steiend:
         ' AnzGespiel is the number of tied players; the local Laufalt and spunkt use positions 1
         ' to AnzGespiel.
         Dim AnzGespiel As Short = j1 - i1
+        Dim ParSp(Lauf, 8) As Short
         Dim si1, j2 As Short
         Dim crGespiel As Boolean
         ReDim Sp(Lauf, 8)
@@ -228,6 +229,9 @@ Steiend:
                 Hole_crAusgleich(Datum._9Lochturnier, Platz.CrDelta, Platz.Vor, vor)
             End If
             HoleLöcher(Datum.ShortCourse, Datum.ShortHoles, w, TStechen, SpArt, Laufalt(j), Spo, Spiel, Sp, Datum._9Lochturnier, vor, 0)
+            For k = 0 To Par(0)
+                ParSp(Laufalt(j), k) = Platz.Par(Sp(Laufalt(j), k))
+            Next k
         Next i
         FileClose(Nr)
         Do
@@ -267,7 +271,7 @@ Neustart:
                                     Case "S"
                                         ' Per hole, q = par + 2 - strokes, not below 0, and 0 when
                                         ' no strokes are entered. Par 4 in 3 strokes gives 3.
-                                        q = Platz.Par(Sp(Laufalt(i), k)) + 2 - Spo(Laufalt(i), k)
+                                        q = ParSp(Laufalt(i), k) + 2 - Spo(Laufalt(i), k)
                                         If q < 0 Or Spo(Laufalt(i), k) = 0 Then q = 0
                                     Case "P"
                                         If Spo(Laufalt(i), k) = 0 Then
@@ -275,7 +279,7 @@ Neustart:
                                         Else
                                             ' +1 under par, 0 at par, -1 over par. A hole with no
                                             ' strokes, or a negative entry, also counts -1.
-                                            Si1 = Platz.Par(Sp(Laufalt(i), k)) - Spo(Laufalt(i), k)
+                                            Si1 = ParSp(Laufalt(i), k) - Spo(Laufalt(i), k)
                                             If Si1 > 0 Then
                                                 q = 1
                                             ElseIf Si1 = 0 Then
@@ -377,6 +381,7 @@ Ausspielende:
         Dim crStamm() As Single
         Dim crz() As Single
         Dim AnzGespiel As Short = j1 - i1
+        Dim ParSp(Lauf, 8) As Short
         Dim si1, j2 As Short
         Dim crGespiel As Boolean
         ReDim Sp(Lauf, 8)
@@ -419,6 +424,9 @@ Ausspielende:
                 w = a
             End If
             Call HoleLöcher(Datum.ShortCourse, Datum.ShortHoles, w, TStechen, SpArt, Laufalt(j), Spo, Spiel, Sp, Datum._9Lochturnier, vor, Neun)
+            For k = 0 To Par(0)
+                ParSp(Laufalt(j), k) = Platz.Par(Sp(Laufalt(j), k))
+            Next k
         Next i
         FileClose(Nr)
         Do
@@ -449,13 +457,13 @@ Neustart:
                                     Case "Z"
                                         q = Spo(Laufalt(i), k) * -1
                                     Case "S"
-                                        q = Platz.Par(Sp(Laufalt(i), k)) + 2 - Spo(Laufalt(i), k)
+                                        q = ParSp(Laufalt(i), k) + 2 - Spo(Laufalt(i), k)
                                         If q < 0 Or Spo(Laufalt(i), k) = 0 Then q = 0
                                     Case "P"
                                         If Spo(Laufalt(i), k) = 0 Then
                                             q = -1
                                         Else
-                                            Si1 = Platz.Par(Sp(Laufalt(i), k)) - Spo(Laufalt(i), k)
+                                            Si1 = ParSp(Laufalt(i), k) - Spo(Laufalt(i), k)
                                             If Si1 > 0 Then
                                                 q = 1
                                             ElseIf Si1 = 0 Then
