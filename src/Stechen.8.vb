@@ -70,11 +70,11 @@ Partial Friend Class Stechen
         ' of the method reads from DatTyp.
         If DatTyp.ScrHcpTeiler1(0) = 0 Then
             DatTyp.ScrHcpTeiler1(0) = 1
-            FilePut(1, DatTyp, 1)
+            FilePut(DatumDatei, DatTyp, 1)
         End If
         If DatTyp.ScrHcpTeiler2(0) = 0 Then
             DatTyp.ScrHcpTeiler2(0) = 1
-            FilePut(1, DatTyp, 1)
+            FilePut(DatumDatei, DatTyp, 1)
         End If
         FileClose(DatumDatei)
         FZahl = 0
@@ -131,7 +131,7 @@ Partial Friend Class Stechen
                     ab = TeamHcp2001(ProT, PfG + 1, TeamName, HP, Handi, 0, Brutto, Netto, SpName, PKlasse, KlasseNetto, GzHcp0, False, False, False)
                     ab = Handi(0)
                 End If
-                FStart.Grid1.Rows.Add(New Object() {SpNr.ToString, ab.ToString})
+                FStart.Grid1.Rows.Add(New Object() {SpNr.ToString, ab})
             Next BSNr
             ' When Turnierart is 6, the players are processed in the order of the second column.
             If DatTyp.Turnierart = 6 Then FStart.Grid1.Sort(FStart.Grid1.Columns(1), System.ComponentModel.ListSortDirection.Ascending)
@@ -347,7 +347,7 @@ SkipTeam:
 
                 If MannTyp.TurnierNr = TurnAktuellNr Then
                     ReDim Nr(0), NrNeu(0)
-                    ZählM = 0
+                    ZählM = 0 : Mulzahl = 1
 
                     For SpZähl = 1 To LOF(Datei2) / Len(SpielTyp)
                         FileGet(Datei2, SpielTyp, SpZähl)
