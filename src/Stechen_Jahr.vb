@@ -61,7 +61,7 @@ Partial Friend Class Stechen
 								If Nummer(i) = dataReader.Item("NR") Then Exit For
 							Next i
 							HolePlatzFile(Dates.TurnierNr, dataReader.Item("PNr"), Vor)
-							If SpeziPlatz2(Dates.TurnierNr, dataReader.Item("PNr"), List, Platz) Then Sp(i) = Sp(i) + 1
+							If SpeziPlatz2(Dates.TurnierNr, dataReader.Item("PNr"), List, Platz) And i <= Teilnehmerzahl Then Sp(i) = Sp(i) + 1
 						End If
 					Case 4
 						If dataReader.Item("NR") > 0 And dataReader.Item("NR") < 5000 And dataReader.Item("TurnierNr") = Dates.TurnierNr Then
@@ -214,6 +214,7 @@ Partial Friend Class Stechen
 									If Handis Then
 										Handis = False
 										HolePlatzFile(Dates.TurnierNr, dataReader.Item("PNr"), Vor)
+										If dataReader.Item("NR") >= 5000 Then Handi = Bereinige_ProStamm(dataReader.Item("Stamm")) Else Handi = Bereinige_ProStamm(dataReader.Item("TeamHandi_0"))
 										Handicap(Handi, Vor.Vor, HandiLoch)
 									End If
 									Brutto(i) = Vor.Par(i) + HandiLoch(i) + 2
@@ -297,6 +298,7 @@ Partial Friend Class Stechen
 						Differenz = direktpar - PlatzPP.Par(i)
 					Else
 						direktpar = 0
+						Differenz = 0
 					End If
 					WriteLine(1, direktpar, Differenz)
 				Next i
