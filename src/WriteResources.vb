@@ -36,6 +36,7 @@ Public Class WriteResources
                     Dim FundPosition As Integer = InStr(AnfPos, LesePuffer, " res(", CompareMethod.Binary)
                     If FundPosition = 0 Then Exit Do
                     Dim EndPos = InStr(FundPosition, LesePuffer, ")", CompareMethod.Binary)
+                    If EndPos = 0 Then Exit Do
                     ' Digits start five past the space; e.g. "a res(42)" gives FundPosition 2,
                     ' EndPos 9, Mid(…, 7, 2) = "42".
                     Nummer = CInt(Val(Mid(LesePuffer, FundPosition + 5, EndPos - 1 - (FundPosition + 4)))) 'End- begin -1
