@@ -209,7 +209,7 @@ Partial Class fplatzNeu
 
                             If Val(TVor2(i).Text) = Val(TVor2(z).Text) Then
                                 Kopfzeile = res(214) & " " & (z + 1).ToString & res(285) & (i + 1).ToString & _
-                                            res(284) & " (" & TVor1(z).Text.ToString & ") !"
+                                            res(284) & " (" & TVor2(z).Text.ToString & ") !"
                                 Text = 64
                                 Antwort = MsgBox(Kopfzeile, Text, res(115))
                                 TVor2(i).Focus()
