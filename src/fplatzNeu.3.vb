@@ -302,6 +302,8 @@ Partial Friend Class fplatzNeu
             ' the top.
             .Clear(Color.ForestGreen)
             .FillRectangle(myBrush, New Rectangle(0, 0, LabelP1.Width - 1, 15))
+            myBrush.Dispose()
+            myPen.Dispose()
         End With
     End Sub
     Private Sub LabelP2_Paint(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.PaintEventArgs) Handles LabelP2.Paint
@@ -311,6 +313,8 @@ Partial Friend Class fplatzNeu
 
             .Clear(Color.ForestGreen)
             .FillRectangle(myBrush, New Rectangle(0, 0, LabelP2.Width - 1, 15))
+            myBrush.Dispose()
+            myPen.Dispose()
         End With
     End Sub
 
@@ -322,6 +326,8 @@ Partial Friend Class fplatzNeu
 
             .Clear(Color.ForestGreen)
             .FillRectangle(myBrush, New Rectangle(0, 0, LabelP3.Width - 1, 15))
+            myBrush.Dispose()
+            myPen.Dispose()
         End With
     End Sub
 
