@@ -352,7 +352,7 @@ Partial Friend Class fplatzNeu
                     If Index > 0 Then
                         TVor1(Index - 1).Focus()
                     Else
-                        Laenge(ZIndex).Focus()
+                        TPar(ZIndex).Focus()
                     End If
                 Case System.Windows.Forms.Keys.Right
                     If ZIndex = 26 Then
