@@ -228,6 +228,7 @@ Partial Module MODULE1
 			' measurements.
 			MaxString = VB.Left(MaxString, Len(MaxString) - 1)
 		Loop 
+		objGraphic.Dispose()
 		MaxLabel = MaxString
 	End Function
 	Public Structure EinzelTyp
