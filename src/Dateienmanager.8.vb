@@ -157,9 +157,9 @@ Partial Friend Class Dateienmanager
             SpielRecord.TurnierNr = dataReader("TurnierNr")
             SpielRecord.Geschlecht = dataReader("Geschlecht")
             SpielRecord.CrErgebnis = dataReader("crErgebnis")
-            ' Null Neun values keep the previous row's value.
-            If DBNull.Value.Equals(dataReader("Neun_1")) = False Then SpielRecord.Neun_1 = dataReader("Neun_1")
-            If DBNull.Value.Equals(dataReader("Neun_2")) = False Then SpielRecord.Neun_2 = dataReader("Neun_2")
+            ' Null Neun values give 0, as the record is reused.
+            If DBNull.Value.Equals(dataReader("Neun_1")) = False Then SpielRecord.Neun_1 = dataReader("Neun_1") Else SpielRecord.Neun_1 = 0
+            If DBNull.Value.Equals(dataReader("Neun_2")) = False Then SpielRecord.Neun_2 = dataReader("Neun_2") Else SpielRecord.Neun_2 = 0
             CurrentRecNumber += 1
             FilePut(1, SpielRecord, CurrentRecNumber)
         End While
