@@ -123,6 +123,7 @@ Fehler:
                 Dim bbreit As Single = Bild.Size.Width * Y1 / Bild.Size.Height
                 Dim brect As New RectangleF(ev.MarginBounds.Left + 0.5 * TxtL, Y2 - X1 - 1, bbreit, Y1)
                 ev.Graphics.DrawImage(Bild, brect)
+                Bild.Dispose()
                 ' Y1 is reused here as the 2-unit gap between logo and name.
                 Y1 = 2
                 DruckText(ev.Graphics, Eigner, FontF, Brushes.Black, New PointF(ev.MarginBounds.Left + bbreit + Y1, Y2))
@@ -223,6 +224,7 @@ Fehler:
             bbreit = Bild.Size.Width * Y1 / Bild.Size.Height
             Dim brect As New RectangleF(ev.MarginBounds.Left + 0.5 * TxtL, Y2 - X1 - 1, bbreit, Y1)
             ev.Graphics.DrawImage(Bild, brect)
+            Bild.Dispose()
             LogoAbstand = 2
         End If
         Dim Bildda As Boolean = False
@@ -318,6 +320,7 @@ Fehler:
             bbreit = Bild.Size.Width * Y1 / Bild.Size.Height
             Dim brect As New RectangleF(ev.MarginBounds.Left + 0.5 * TxtL, Y2 - X1 - 1, bbreit, Y1)
             ev.Graphics.DrawImage(Bild, brect)
+            Bild.Dispose()
             LogoAbstand = 2
         End If
 
