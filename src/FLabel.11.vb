@@ -144,6 +144,9 @@ Partial Class FLabel
         ' The end position is passed in text-line units, i.e. mm divided by the Arial 10 line
         ' height.
         zx.EndeDokument(ev, L_Sc * 2, TxtB, (o_Sc + ZS + 6.5) / TxtB, 0, 0, False, True)
+        farbfeldLi.Dispose()
+        rahmen.Dispose()
+        schatt.Dispose()
 
     End Sub
 
@@ -244,6 +247,9 @@ Partial Class FLabel
         DZeile(ev, 11, o_Sc + ZS + 1.5, "Gesamt#", "12,", "M", False, -1)
 
         zx.EndeDokument(ev, L_Sc * 2, TxtB, (o_Sc + ZS + 6.5) / TxtB, 0, 0, False, True)
+        farbfeldLi.Dispose()
+        rahmen.Dispose()
+        schatt.Dispose()
 
     End Sub
 
