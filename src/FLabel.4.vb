@@ -140,6 +140,9 @@ Partial Friend Class FLabel
 
 		' The end position below the total row is passed as a multiple of TxtB.
 		pn.EndeDokument(ev, L_Sc * 2, TxtB, (o_Sc + y + 6.5) / TxtB, 0, 0, False, True)
+		penS.Dispose()
+		penD.Dispose()
+		breite_n.Dispose()
 
 	End Sub
 
@@ -241,6 +244,9 @@ Partial Friend Class FLabel
 		DZeile(ev, 12, o_Sc + y + 1.5, "Gesamt#", "12,", "M", False, -1)
 
 		pn.EndeDokument(ev, L_Sc * 2, TxtB, (o_Sc + y + 6.5) / TxtB, 0, 0, False, True)
+		penS.Dispose()
+		penD.Dispose()
+		breite_n.Dispose()
 
 	End Sub
 
