@@ -54,6 +54,8 @@ Partial Friend Class FLabel
 						DruckText(ev.Graphics, Txt, Printfont2, Brushes.Black, New PointF(X - TextWidth.Width, Y))
 				End Select
 		End Select
+		PrintFont.Dispose()
+		Printfont2.Dispose()
 		
 	End Sub
 	''' <summary>
