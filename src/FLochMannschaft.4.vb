@@ -162,6 +162,7 @@ Partial Friend Class FLochMannschaft
                     ev.HasMorePages = True
                     AltZähler = 0
                     LetzterEintrag = j + 1
+                    font.Dispose()
                     Exit Sub
                 End If
             End If
@@ -172,6 +173,7 @@ Partial Friend Class FLochMannschaft
 
         Cursor.Current = Cursors.Default
         g = Nothing
+        font.Dispose()
 
     End Sub
 
@@ -317,18 +319,18 @@ Partial Friend Class FLochMannschaft
                 Grid = GridStartB
 
                 If hti.RowIndex = -1 Or X1 < 0 Or X1 >= GridStartB.Width Then
-                    Exit Sub
+                    GoTo Zuruecksetzen
                 End If
 
             End If
 
             ' Dropping a row back onto its own position does nothing.
             If SDragA And hti.RowIndex = AlteReihe Then
-                Exit Sub
+                GoTo Zuruecksetzen
             End If
 
             If SDragB And hti.RowIndex = AlteReihe Then
-                Exit Sub
+                GoTo Zuruecksetzen
             End If
             If SDragA Then
                 ' Red rows cannot be moved; the user is warned and the drag flags are cleared.
