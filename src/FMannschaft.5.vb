@@ -256,8 +256,8 @@ Naechste:
             Dim PosTrefferX As Short = GridNamen.Left - GridStart.Left + e.X
             Dim PosTrefferY As Short = GridNamen.Top - GridStart.Top + e.Y
             Dim hti As DataGridView.HitTestInfo = GridStart.HitTest(PosTrefferX, PosTrefferY)
-            If hti.RowIndex = -1 Then Exit Sub
-            If SDrag And hti.RowIndex = AlteReihe Then Exit Sub
+            If hti.RowIndex = -1 Then GoTo Ende
+            If SDrag And hti.RowIndex = AlteReihe Then GoTo Ende
             If SDrag Then Transfer_StartStart(AlteReihe, hti.RowIndex)
             Dim RowSelected As Short = MODULE1.RowSelected(GridNamen)
             If NDrag Then
@@ -320,7 +320,7 @@ Ende:
             Else
                 If hti.RowIndex = -1 Then GoTo Ende
                 ' A drop onto a row of the same team does nothing.
-                If AltesTeam = Val(GridStart.Rows(hti.RowIndex).Cells(9).Value) And SDrag Then Exit Sub
+                If AltesTeam = Val(GridStart.Rows(hti.RowIndex).Cells(9).Value) And SDrag Then GoTo Ende
                 If SDrag Then
                     If Val(GridStart.Rows(RowSelectedS).Cells(10).Value) = 1 Or Val(GridStart.Rows(hti.RowIndex).Cells(10).Value) = 1 Then GoTo Ende
                     Transfer_StartStart(AlteReihe, hti.RowIndex)
