@@ -32,13 +32,13 @@ Partial Friend Class FScore
         Me.Height = 573
         Me.Width = 775
         With Command4
-            .Top = Me.Height - .Height - 20
+            .Top = Me.ClientSize.Height - .Height - 20
             ' Centres Command4 in the right half of the form. With Width 775 and a 100 px button,
             ' 387.5 + 143.75 gives Left 531 after conversion to a whole pixel.
             .Left = Me.Width / 2 + (Me.Width / 2 - Command4.Width) / 2
         End With
         With Command1
-            .Top = Me.Height - .Height - 20
+            .Top = Me.ClientSize.Height - .Height - 20
             ' Centres Command1 in the left half of the form.
             .Left = (Me.Width / 2 - Command1.Width) / 2
         End With
