@@ -90,7 +90,7 @@ Partial Friend Class FMannschaft
 			Else
 				j = j + 1
 				For Lez = 0 To 7
-					GridNamen.Rows(CInt(i)).Cells(Lez).Value = ""
+					GridNamen.Rows(CInt(j - 1)).Cells(Lez).Value = ""
 				Next Lez
 			End If
 		Next i
