@@ -265,7 +265,7 @@ Partial Friend Class FStartliste
 				TStartzeit_H.Text = VB.Left(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 2)
 				TStartzeit_M.Text = VB.Mid(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 4, 2)
                 If AMPM Then
-                    UpDowmAMPM.SelectedItem = VB.Left(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 2)
+                    UpDowmAMPM.SelectedItem = VB.Right(FStartlisteLoch.holeStartzeit(gFlight.Startzeit), 2)
                 End If
 				TTee.Text = gFlight.Tee.ToString
 				TTee2.Text = gFlight.Tee2.ToString
