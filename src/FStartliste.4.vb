@@ -211,7 +211,7 @@ Partial Friend Class FStartliste
             Else
                 Zrunter = Zrunter + 1
                 For Loesch = 0 To 7
-                    GridNamen.Rows(ZGridR).Cells(Loesch).Value = ""
+                    GridNamen.Rows(Zrunter - 1).Cells(Loesch).Value = ""
                 Next Loesch
             End If
         Next ZGridR
