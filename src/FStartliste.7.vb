@@ -293,7 +293,7 @@ Partial Friend Class FStartliste
     Private Sub GridStart_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles GridStart.MouseMove
         If (e.Button = MouseButtons.Left) Then
             If dragBoxFromMouseDown <> Rectangle.Empty And Not dragBoxFromMouseDown.Contains(e.X, e.Y) Then
-                If ((e.X > 0 And e.X < (GridStart.Width - 6) And e.Y > 0 And e.Y < GridStart.Height) Or (e.X > (GridNamen.Left - 6) And e.X < (GridNamen.Left + GridNamen.Width - 12) And e.Y > (GridNamen.Top - GridStart.Top) And e.Y < (GridNamen.Height))) Then
+                If ((e.X > 0 And e.X < (GridStart.Width - 6) And e.Y > 0 And e.Y < GridStart.Height) Or (e.X > (GridNamen.Left - 6) And e.X < (GridNamen.Left + GridNamen.Width - 12) And e.Y > (GridNamen.Top - GridStart.Top) And e.Y < (GridNamen.Top + GridNamen.Height - GridStart.Top))) Then
                     Cursor.Current = MyDropCursor
                     SDrag = True
                 Else
@@ -322,7 +322,7 @@ Partial Friend Class FStartliste
         If Cursor.Current.Equals(MyDropCursor) Then
             ' Dropping over the name list returns the selected start entry to the names, which are
             ' then re-sorted.
-            If e.X > (GridNamen.Left - 6) And e.X < (GridNamen.Left + GridNamen.Width - 12) And e.Y >= 0 And e.Y < GridNamen.Height Then
+            If e.X > (GridNamen.Left - 6) And e.X < (GridNamen.Left + GridNamen.Width - 12) And e.Y >= 0 And e.Y < (GridNamen.Top + GridNamen.Height - GridStart.Top) Then
                 NDrag = True
                 Transfer_StartName(Tle)
                 SortiereNamen()
