@@ -221,7 +221,7 @@ Partial Friend Class FStartliste
 
                 KeyCode = 0
                 'Nichtnumfelder trennen
-            Case Is > 58
+            Case Else
                 KeyCode = 0
 
         End Select
