@@ -393,7 +393,7 @@ nextDR:
 					ZTee = RTee
 				Else
 					ZTee = ZT2Tees
-					RTT = FlightStartzeit(GridStart.Rows(GridStart.RowCount - 1).Cells(2).Value, False)
+					RTT = GridStart.Rows(GridStart.RowCount - 1).Cells(2).Value
 				End If
 			End If
 		End If
