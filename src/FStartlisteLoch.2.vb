@@ -278,8 +278,8 @@ Partial Friend Class FStartlisteLoch
         Dim WoMarkieren As Short
         Dim hh As String
 
-        Von = GridStart.Rows(FAnfang).Cells(0).Value
-        bis = GridStart.Rows(FEnde).Cells(0).Value
+        Von = FAnfang
+        bis = FEnde
 
         ' Before any row is deleted, the user is asked whether named players beyond the new flight
         ' size may be moved out. No stops the resize, and Yes skips the check of the other
