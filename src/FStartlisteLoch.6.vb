@@ -5,6 +5,7 @@ Partial Friend Class FStartlisteLoch
 	Inherits System.Windows.Forms.Form
 	Dim SOHTML As String 'Startliste() für Startliste_HTML
 	Dim NrGrid As Short 'Gridaktualisierung: Index der Gridtabellen-Einträge
+	Dim StartzeitFormat As Boolean 'Stundenfeld wird formatiert
 
 	Public WithEvents Command10 As System.Windows.Forms.Button
 	Friend WithEvents PD_Druck As System.Drawing.Printing.PrintDocument
@@ -215,7 +216,9 @@ Partial Friend Class FStartlisteLoch
 				Else
 					If H >= 24 Then H = 0
 				End If
+				StartzeitFormat = True
 				.Text = String.Format("{0:00}", H)
+				StartzeitFormat = False
 			End If
 		End With
 
@@ -230,7 +233,7 @@ Partial Friend Class FStartlisteLoch
 	End Sub
 	Private Sub TStartzeit_H_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TStartzeit_H.TextChanged
 		' Typing a second hour digit moves the focus to the minutes.
-		If Len(TStartzeit_H.Text) = 2 Then
+		If Len(TStartzeit_H.Text) = 2 AndAlso Not StartzeitFormat Then
 			'Focus in die richtige Reihenfolge setzen
 			TStartzeit_M.Focus()
 		End If
