@@ -56,7 +56,7 @@ Partial Class FJahreswertung
         'ClubAbfrage
         If ComboClub.SelectedIndex > 0 Then
             If Tage.Mannschaft And TageMannschaft = False Then
-                Z = LV_List2.FindItemWithText(ComboClub.Items(ComboClub.SelectedIndex).ToString)
+                Z = LV_List2.FindItemWithText(ComboClub.Items(ComboClub.SelectedIndex).ToString, False, 0, False)
                 If Z Is Nothing = False Then
                     ' In team mode the team number is stored as the list entry's ImageKey. A club
                     ' missing from LV_List2 excludes the result.
