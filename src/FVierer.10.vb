@@ -102,7 +102,7 @@ Partial Friend Class FVierer
                     Dim kk As ListViewItem
                     ' The selected gender text must be in LV_Geschlecht and its ImageKey must be a
                     ' number, otherwise the next line fails.
-                    kk = LV_Geschlecht.FindItemWithText(Me.ComboGeschlecht.Items(Me.ComboGeschlecht.SelectedIndex).ToString)
+                    kk = LV_Geschlecht.FindItemWithText(Me.ComboGeschlecht.Items(Me.ComboGeschlecht.SelectedIndex).ToString, False, 0, False)
 
                     .Nr = CInt(kk.ImageKey)
                     .Rang = CShort(i.ToString)
