@@ -393,7 +393,7 @@ Fehler:
 			M_Mannschaften(z).Wertung = "E"
 			' A selected gender and a matching ListView item with a numeric ImageKey are required
 			' here. Otherwise the lookup or CInt fails.
-			Lvi = LV_Geschlecht.FindItemWithText(CStr(ComboGeschlecht.Items.Item(ComboGeschlecht.SelectedIndex).ToString))
+			Lvi = LV_Geschlecht.FindItemWithText(CStr(ComboGeschlecht.Items.Item(ComboGeschlecht.SelectedIndex).ToString), False, 0, False)
 			M_Mannschaften(z).Nr = CInt(Lvi.ImageKey)
 			M_Mannschaften(z).Rang = Platz.ToString()
 			M_Mannschaften(z).Z1 = SBrutto
