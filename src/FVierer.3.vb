@@ -65,8 +65,9 @@ Partial Friend Class FVierer
         ZKor = (Zeile.Teilnehmer - 1) * 0.75
 
         Datei = FreeFile()
-        ' Sorting reorders Laufalt, so from here on Laufalt(i) is the i-th ranked team and all
-        ' per-team arrays must be read through it.
+        ' Sorting reorders RangPkt and Laufalt together, so from here on RangPkt(i) holds the
+        ' points of the i-th ranked team, Laufalt(i) is that team, and all other per-team arrays
+        ' must be read through it.
         Sortiere_Integer(Anzahl, RangPkt, Laufalt)
 
         Select Case FlagP
@@ -118,7 +119,7 @@ Partial Friend Class FVierer
 
             ' A team with the same points as the one above gets "*" instead of a place number,
             ' while RangNr keeps the last numeric place.
-            If i > 1 And RangPkt(Laufalt(i)) = RangPkt(Laufalt(i - 1)) Then
+            If i > 1 And RangPkt(i) = RangPkt(i - 1) Then
                 RangS = "*"
             Else
                 RangS = CStr(i)
