@@ -139,11 +139,13 @@ Partial Friend Class FVierer
                 T = 0
                 ' Saved so the next PrintPage call continues here.
                 LetzterEintrag = i + 1
+                SchriftartR.Dispose()
                 Exit Sub
             End If
         Next
         ev.HasMorePages = False
         Bagger = Nothing
+        SchriftartR.Dispose()
     End Sub
     Public Sub UmbruchText(ByVal ev As System.Drawing.Printing.PrintPageEventArgs, ByVal TxtL As Single, _
             ByVal ZeilenLänge As Short, ByVal SpBreite As String, ByRef ZahlUmbruch As Short, ByRef AKL() As String)
