@@ -491,6 +491,7 @@ LError:
         WordBeenden()
         FWarteDruck.Hide()
         If Eröffnet Then
+            Eröffnet = False
             Dim emsg As String = res(569)
             Dim stil As String = 16
             Dim titel As String = res(8)
