@@ -472,6 +472,7 @@ Step7:
                     .ActiveDocument.Close()
                 End With
                 WordBeenden()
+                Eröffnet = False
                 Command2.Enabled = True
                 System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.Default
             End If
