@@ -327,6 +327,7 @@ Partial Friend Class FWeb
 
 
         objWord.ActiveDocument.Close()
+        WordBeenden()
 
 
         Eröffnet = False
@@ -343,7 +344,9 @@ Partial Friend Class FWeb
 ' shown. Otherwise Wordexists handles it.
 Err_FZeiten_DruckZeitplan:
         FWarteDruck.Hide()
+        WordBeenden()
         If Eröffnet Then
+            Eröffnet = False
             Dim msg As String = res("569")
             Dim style As String
             Dim title As String
