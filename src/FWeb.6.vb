@@ -256,6 +256,7 @@ Partial Friend Class FWeb
             DocName = .ActiveDocument.Name
             DocNameDruck = .ActiveDocument.Name
             .ActiveDocument.Close()
+            WordBeenden()
             Eröffnet = False
             Erst = True
 
@@ -272,10 +273,12 @@ Partial Friend Class FWeb
 err_Anmeldung:
         '------------------------------------
         FWarteDruck.Hide()
+        WordBeenden()
 
         ' Errors after the document was opened report a processing failure. Earlier errors,
         ' including a failed CreateObject, are shown as Word not being installed.
         If Eröffnet = True Then
+            Eröffnet = False
             Msg = res("569")
             Style = 16
             Title = "Master of Tournaments©"
