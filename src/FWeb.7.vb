@@ -396,9 +396,11 @@ Partial Friend Class FWeb
 2:
         If Datei1 > 0 Then FileClose(Datei1)
         FWarteDruck.Hide()
+        WordBeenden()
         ' The message is shown only once the template was opened. Style 16 is a critical-error
         ' box. Earlier failures go to Wordexists instead.
         If Eröffnet Then
+            Eröffnet = False
             TAbbruch = res("569")
             TText = CStr(16)
             TextYSO = "Master of Tournaments©"
