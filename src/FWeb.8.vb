@@ -233,6 +233,7 @@ Partial Friend Class FWeb
             ' copy and not the template.
             DocName = objWord.ActiveDocument.Name : DocNameDruck = DocName
             With objWord.ActiveDocument : .Close() : End With
+            WordBeenden()
 
             ' Reset after Close so a later error does not try to close the document a second time.
             Eröffnet = False
@@ -252,6 +253,7 @@ fehler:
         FWarteDruck.Hide() : FileClose()
         Cursor.Current = Cursors.Default
         If Eröffnet Then Eröffnet = False : objWord.ActiveDocument.Close()
+        WordBeenden()
         Dim msgtyp, titel, Meldung As String
         Meldung = res("910") : msgtyp = 16 : titel = "Master of Tournaments©"
         Dim rsb As Long = MsgBox(Meldung, msgtyp, titel)
