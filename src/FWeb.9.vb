@@ -860,9 +860,11 @@ Partial Friend Class FWeb
             objWord.ActiveDocument.PrintOut(Range:=Word.WdPrintOutRange.wdPrintAllDocument)
 
             objWord.ActiveDocument.Close()
+            WordBeenden()
             Tod(HTML_Pfad & DocName)
         Else
             objWord.ActiveDocument.Close()
+            WordBeenden()
             Eröffnet = False
             WebBrowser1.Navigate(HTML_Pfad & DocName)
             ' FStart.TopMost is cleared before the modal dialog opens; otherwise a topmost FStart
@@ -872,7 +874,7 @@ Partial Friend Class FWeb
             Me.ShowDialog()
         End If
 
-        objWord = Nothing
+        Eröffnet = False
         FWarteDruck.Hide()
         Exit Sub
 
@@ -881,11 +883,11 @@ Partial Friend Class FWeb
 Ausgang:
         FWarteDruck.Hide()
         FileClose()
+        WordBeenden()
         System.Windows.Forms.Cursor.Current = Cursors.Default
-        ' Eröffnet is set once Word has opened the template and is cleared only in the browser
-        ' branch. Style 16 shows the critical icon.
+        ' Eröffnet is set once Word has opened the template. Style 16 shows the critical icon.
         If Eröffnet Then
-            objWord = Nothing
+            Eröffnet = False
             Z = res("569")
             ZZ = 16
             ZSieg = "Master of Tournaments©"
