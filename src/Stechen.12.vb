@@ -59,7 +59,7 @@ Partial Friend Class Stechen
                 If Nummer(i) = dataReader.Item("NR") Then Exit For
               Next i
               HolePlatzFile(da.TurnierNr, dataReader.Item("PNr"), PY550)
-              If SpeziPlatz1(da.TurnierNr, dataReader.Item("PNr"), PName, pzt) Then Sp(i) += 1
+              If SpeziPlatz1(da.TurnierNr, dataReader.Item("PNr"), PName, pzt) And i <= Teilnehmerzahl Then Sp(i) += 1
 
             End If
 
