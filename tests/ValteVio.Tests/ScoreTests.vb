@@ -273,6 +273,65 @@ Public Class ScoreTests
         Assert.Equal("Netto" & New String(" "c, 18) & " " & Karte(0) & " 0", Karte(2))
     End Sub
 
+    ' Zweier-Aggregat (Turnierart 2): die Vorgaben eines Paares, wie die Rangliste sie holt
+    ' (STECHEN.6: der Spieler und sein Partner), auch wenn der erste die höhere hat.
+    <Fact>
+    Public Sub Zweier_Aggregat_Vorgaben_des_Paares()
+        LegeTagAn(2, False, 1, False, "Anton", 20.0!, "Bernd", 5.0!)
+        Dim A As Short = Werte("SELECT NR FROM Namelist WHERE Name = 'Anton'", "NR").Single()
+        Dim B As Short = Werte("SELECT NR FROM Namelist WHERE Name = 'Bernd'", "NR").Single()
+        Dim Erfolg As Boolean, PNr, NK, AK As Short
+        Dim THcp(3) As Single
+        Dim V As Single = TeamHcp2001(Erfolg, 2, {A, B, 0S, 0S}, {20.0!, 5.0!, 0!, 0!}, THcp, 0, {0S, 0S, 0S, 0S}, {40S, 40S, 0S, 0S}, "", PNr, NK, AK, False, False, False)
+        Assert.True(Erfolg)
+        Assert.Equal({20.0!, 5.0!}, {THcp(0), THcp(1)})
+        Assert.Equal(25.0!, V)
+    End Sub
+
+    ' Eine Vierer-Karte korrigiert: die Karte des Paares bleibt gemischt (Geschlecht 2).
+    <Fact>
+    Public Sub Vierer_Karte_korrigiert_bleibt_gemischt()
+        LegeTagAn(3, False, 1, False, "Anton", 18.0!, "Bernd", 11.0!)
+        Dim T As TeamNeutyp
+        T.Initialize()
+        T.FileNr = Val(MODULE1.File) : T.TurnierNr = TurnAktuellNr : T.TeamNr = 5001 : T.LaufId = 1
+        T.SpNr(0) = Werte("SELECT NR FROM Namelist WHERE Name = 'Anton'", "NR").Single()
+        T.SpNr(1) = Werte("SELECT NR FROM Namelist WHERE Name = 'Bernd'", "NR").Single()
+        FileOpen(1, "TeamFile.dat", OpenMode.Random, , , Len(T))
+        FilePut(1, T, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Team()
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "5001", .Schläge = Bernd})
+        Eingabe(Programm.MnuScoreKorr, New Karte With {.Name = "5001", .Schläge = Anton})
+        Dim R = Karten().Single()
+        Assert.Equal(90S, R.GesBrutto)
+        Assert.Equal(2S, R.Geschlecht)
+    End Sub
+
+    ' Aggregat, nur Ergebnisse: das Team zählt die Ergebnisse beider Spieler, jedes einmal.
+    <Fact>
+    Public Sub Aggregat_nur_Ergebnisse_zählt_beide_Spieler()
+        LegeTagAn(2, False, 1, True, "Anton", 18.0!, "Bernd", 11.0!)
+        Dim T As TeamNeutyp
+        T.Initialize()
+        T.FileNr = Val(MODULE1.File)
+        T.TurnierNr = TurnAktuellNr
+        T.TeamNr = 5001
+        T.SpNr(0) = Werte("SELECT NR FROM Namelist WHERE Name = 'Anton'", "NR").Single()
+        T.SpNr(1) = Werte("SELECT NR FROM Namelist WHERE Name = 'Bernd'", "NR").Single()
+        T.LaufId = 1
+        FileOpen(1, "TeamFile.dat", OpenMode.Random, , , Len(T))
+        FilePut(1, T, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Team()
+        Eingabe(Programm.MnuScoreNeu,
+                New Karte With {.Name = "Anton", .Ergebnis = {90, 72, 36}},
+                New Karte With {.Name = "Bernd", .Ergebnis = {80, 69, 38}})
+        Dim R = Karten().Single(Function(K) K.NR = 5001)
+        Assert.Equal(170S, R.GesBrutto)
+        Assert.Equal(141.0!, R.GesNettostamm)
+    End Sub
+
     ' Ein 9-Loch-Tag: die Karte hat neun Löcher.
     <Fact>
     Public Sub Neun_Loch_Karte()
@@ -355,6 +414,36 @@ Public Class ScoreTests
             Call New Stechen().ErstelleRangdat(MODULE1.File)
             Assert.Equal({Erwartet(Regel, 0), Erwartet(Regel, 1)}, {KarteVon("Anton").RangNettoSpArt, KarteVon("Bernd").RangNettoSpArt})
         Next
+    End Sub
+
+    ' Stableford, Berta auf dem Damenplatz (Par 3 an der 1, Par 5 an der 18), Anton auf dem
+    ' Herrenplatz, beide überall 5: je 36 Punkte. Das Stechen über die letzten neun Löcher rechnet
+    ' jeden mit dem Par seines Platzes: Berta 19, Anton 18 Punkte.
+    <Fact>
+    Public Sub Stechen_mit_dem_Par_des_eigenen_Platzes()
+        LegeTagAn(0, False, 1, False, "Anton", 18.0!, "Berta", 18.0!)
+        command.CommandText = "UPDATE Namelist SET Geschlecht = 1 WHERE Name = 'Berta'"
+        command.ExecuteNonQuery()
+        Dim P As PlatzZuordnungsTyp
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
+        FileGet(1, P, 1)
+        P.Geschlecht = 0
+        FilePut(1, P, 1)
+        P.PNr = 2 : P.Geschlecht = 1 : P.Par(0) = 3 : P.Par(17) = 5
+        FilePut(1, P, 2)
+        FileClose(1)
+        Dim D As DatumTyp
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(D))
+        FileGet(1, D, 1)
+        D.SpArtE_0 = "S" : D.SpArtE_1 = "S" : D.SpArtE_2 = "S"
+        FilePut(1, D, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Datum()
+        Dim Fünf As Integer() = Enumerable.Repeat(5, 18).ToArray()
+        Eingabe(Programm.MnuScoreNeu, New Karte With {.Name = "Anton", .Schläge = Fünf}, New Karte With {.Name = "Berta", .Schläge = Fünf})
+        Dim A = KarteVon("Anton"), B = KarteVon("Berta")
+        Assert.Equal({36S, 36S, 1S, 2S}, {A.GesPktNetto, B.GesPktNetto, A.PNr, B.PNr})
+        Assert.Equal({2S, 1S}, {A.RangNettoSpArt, B.RangNettoSpArt})
     End Sub
 
     ' Pufferzone (Vorgabenklasse bis 4.4: 35 bis 36 Punkte): darin bleibt die Vorgabe, darunter
