@@ -300,6 +300,33 @@ Public Class LabelTests
         Assert.All(Seiten, Sub(S) Assert.Equal(2, S.Split({"Waldplatz · Tee: Gelb · CR 72.0 · Slope 113"}, StringSplitOptions.None).Length - 1))
     End Sub
 
+    ' Herren spielen den Waldplatz mit Bahnlängen, Damen den Seeplatz ohne; Bernd spielt als Dame.
+    ' Seine Karte, die zweite auf Seite 1, hat dann keine Spalte Länge.
+    <Fact>
+    Public Sub Zweite_Scorekarte_ohne_Längen()
+        MacheTag(False)
+        Dim P As PlatzZuordnungsTyp
+        P.Initialize()
+        FileOpen(1, "PlatzOrd.dat", OpenMode.Random, , , Len(P))
+        FileGet(1, P, 1)
+        P.Geschlecht = 0
+        FilePut(1, P, 1)
+        P.Name = "Seeplatz" : P.PNr = 2 : P.Geschlecht = 1 : P.Laenge = New Short(17) {}
+        FilePut(1, P, 2)
+        FileClose(1)
+        command.CommandText = "UPDATE Namelist SET Geschlecht = 1 WHERE Name = 'Berger, Bernd'"
+        command.ExecuteNonQuery()
+        DemoVers = False : PrinterTrue = True
+        Dim Beginn As DateTime = Now.AddSeconds(-1)
+        InFLabel(Sub()
+                     Fl.Tabstrip1.SelectedTab = Fl.TabPage2
+                     Fl.Command6.PerformClick()
+                 End Sub)
+        Dim Seite1 As String = NeuesPdf(Beginn, "Seeplatz").Split(ChrW(12))(0)
+        Assert.Contains("Seeplatz", Seite1)
+        Assert.Equal(1, Seite1.Split({"Länge"}, StringSplitOptions.None).Length - 1)
+    End Sub
+
     <Fact>
     Public Sub Scorekarten_Lochspiel_werden_gedruckt()
         MacheTag(True)
@@ -323,8 +350,8 @@ Public Class LabelTests
                  End Sub, Menü:=Programm.MnuErfassung)
         ' vier Bögen, zwei je A4-Seite quer: auch auf Seite 2 beide ganz (bis zur Spalte Putts rechts,
         ' zweimal je Bogen)
-        Dim Seiten() As String = NeuesPdf(Beginn, "Musterclub Lindenau").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
-        Assert.Equal({2, 2}, Seiten.Select(Function(S) S.Split({"Musterclub Lindenau"}, StringSplitOptions.None).Length - 1).ToArray())
+        Dim Seiten() As String = NeuesPdf(Beginn, "Putts").Split(ChrW(12)).Where(Function(S) S.Trim() <> "").ToArray()
+        Assert.Equal({2, 2}, Seiten.Select(Function(S) S.Split({"Waldplatz"}, StringSplitOptions.None).Length - 1).ToArray())
         Assert.Equal({4, 4}, Seiten.Select(Function(S) S.Split({"Putts"}, StringSplitOptions.None).Length - 1).ToArray())
     End Sub
 End Class
