@@ -237,6 +237,22 @@ Public Class MannschaftTests
         Assert.Equal(New Object() {1, 3}, Werte("Select Lauf from Mannflights where FileNr = " & Val(File) & " order by Lauf", "Lauf").Select(Function(x) CObj(CInt(x))).ToArray())
     End Sub
 
+    ' ">" ohne gewählte Reihe der Aufstellung tut nichts.
+    <Fact>
+    Public Sub Zurück_in_die_Namensliste_ohne_gewählte_Reihe()
+        TagMitSpielern(2, 2, 0)
+        NenneMannschaften("Alpha")
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Teile("Spieler A", 0)
+                    Mann.GridStart.ClearSelection()
+                    Mann.Command2.PerformClick()
+                    Assert.Equal("Spieler A,", Aufstellung())
+                    Mann.Command10.PerformClick()
+                End Sub)
+    End Sub
+
     ' Eine Karte über 18 Löcher Par 4 mit Brutto Schlägen.
     Private Shared Function Karte(ByVal Spieler As String, ByVal Brutto As Integer) As ScoreTests.Karte
         Dim Über As Integer = Brutto - 72
