@@ -335,6 +335,38 @@ Public Class StartlisteTests
         Assert.Equal(8, Vorher.Where(Function(s) s <> "").Distinct().Count())
     End Sub
 
+    ' Mannschaftstag, Vierer mit vier Paaren; das zweite Paar gehört zu keiner Mannschaft (fehlt in Mannflight.dat):
+    ' nur dieses fehlt in der Namensliste, die Paare danach stehen darin.
+    <Fact>
+    Public Sub Paar_ohne_Mannschaft_fehlt_die_Paare_danach_bleiben()
+        TagMitAcht(Art:=3)
+        Dim Tage As DatumTyp
+        FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
+        FileGet(1, Tage, 1)
+        Tage.Mannschaft = True
+        FilePut(1, Tage, 1)
+        FileClose(1)
+        Dim T As TeamNeutyp
+        T.Initialize()
+        Dim M As MannFlightTyp
+        FileOpen(1, "TeamFile.dat", OpenMode.Random, , , Len(T))
+        FileOpen(2, "Mannflight.dat", OpenMode.Random, , , Len(M))
+        For i As Short = 1 To 4
+            T.FileNr = Val(File) : T.TurnierNr = TurnAktuellNr : T.TeamNr = 5000 + i : T.LaufId = i
+            T.SpNr(0) = 2 * i - 1 : T.SpNr(1) = 2 * i
+            FilePut(1, T, i)
+            M.TurnierNr = TurnAktuellNr : M.MannNR = 1 : M.TeamNr = T.TeamNr : M.Lauf = i
+            If i <> 2 Then FilePut(2, M)
+        Next
+        FileClose(1, 2)
+        InDerStartliste(New Nutzer, Sub(F)
+                                        Dim Na = F.GridNamen.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                                        Assert.DoesNotContain("Spieler C", Na)
+                                        Assert.Contains("Spieler H", Na)
+                                        F.Command10.PerformClick()
+                                    End Sub)
+    End Sub
+
     ' Sieben Spieler ohne Club in Vierern, alle schon in der Startliste: "Zufall" fragt erst, ob alle entfernt
     ' werden sollen (Nein), dann, ob trotzdem neu ausgelost wird (Ja): jeder steht danach genau einmal darin.
     <Fact>
@@ -632,6 +664,24 @@ Public Class StartlisteTests
         N2.Starte()
         Programm.MnuStartlisteLoch.PerformClick()
         N2.Fertig()
+    End Sub
+
+    ' Lochspiel Einzel (zwei Spieler je Paarung): die Flightgröße (2 oder 4) ist wählbar.
+    <Fact>
+    Public Sub Lochspiel_Einzel_Flightgröße_wählbar()
+        TagMitAcht(True)
+        VierPaarungen()
+        Dim N As New Nutzer
+        N.Wenn(Function() Vor, Sub() Vor.CommandOK.PerformClick())
+        N.Wenn(Function() Offen(Of FStartlisteLoch)(), Sub()
+                                                         Dim F = Offen(Of FStartlisteLoch)()
+                                                         Assert.True(F.Option3.Enabled)
+                                                         Assert.True(F.UpDown1.Enabled)
+                                                         F.Command10.PerformClick()
+                                                     End Sub, Function() Offen(Of FStartlisteLoch)().GridStart.RowCount > 0)
+        N.Starte()
+        Programm.MnuStartlisteLoch.PerformClick()
+        N.Fertig()
     End Sub
 
     ' Die Lochspiel-Startliste, alle Paarungen in zwei Flights, gedruckt (PDF-Warteschlange) und als HTML geschrieben.
