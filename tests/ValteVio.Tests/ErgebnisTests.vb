@@ -316,6 +316,25 @@ Public Class ErgebnisTests
         Assert.Equal({"1|1|Anton Adler"}, Sieger.Where(Function(z) z Like "#|#|*").ToArray())
     End Sub
 
+    ' Fünf Bruttopreise für vier Spieler, brutto vor netto: alle vier gewinnen brutto.
+    <Fact>
+    Public Sub Siegerehrung_mit_mehr_Preisen_als_Spielern()
+        LegeTagAn()
+        SchreibePreise({res("188"), "Alle", "", "", 2, 0, True, False}, {res("187"), "Alle", "", "", 5, 0, False, False})
+        Dim Sieger As New List(Of String)
+        ÖffneListe(Sub(F)
+                       Dim S As FSiegNeu = ValteVio.My.MyProject.Forms.FSiegNeu
+                       Antworte(Function() S.Visible, Sub()
+                                                          For Each Z As System.Windows.Forms.DataGridViewRow In S.Grid1.Rows
+                                                              Sieger.Add(String.Join("|", Z.Cells.Cast(Of System.Windows.Forms.DataGridViewCell).Take(3).Select(Function(c) Convert.ToString(c.Value).Trim())))
+                                                          Next
+                                                          S.Command2.PerformClick()
+                                                      End Sub)
+                       F.Mnu_Sieger.PerformClick()
+                   End Sub)
+        Assert.Equal({"1|1|Clara Christ", "2|2|Bernd Berg", "3|3|Anton Adler", "4|4|Dora Dorn"}, Sieger.Where(Function(z) z Like "#|#|*").ToArray())
+    End Sub
+
     ' Die Liste als HTML (FHTMFrage "HTML") in FWeb und dort gedruckt (Drucken, Druckdialog OK): Word
     ' druckt das gespeicherte Dokument in den Spaltenbreiten, die FWeb setzt. Mit sechzig weiteren
     ' Spielern geht die Liste auf eine zweite Seite; Namen und Clubs stehen ganz da.
