@@ -3,7 +3,7 @@ Partial Class FLochwertung
 
 	' Points for a won, halved and lost match of the file's match play (table Lochspielwertung,
 	' one row per FileNr). Each value is kept as whole points (_T1) and tenths (_T2): the
-	' default row 1/0, 0/0, 0/5 (FTag.2.vb) means 1, 0 and 0.5 points.
+	' default row 1/0, 0/0, 0/5 (FTag.Command1.vb) means 1, 0 and 0.5 points.
 
 	Private Sub FLochwertung_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.VisibleChanged
 		If Not Me.Visible Then Exit Sub
