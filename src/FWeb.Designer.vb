@@ -1,7 +1,7 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class FWeb
     Inherits System.Windows.Forms.Form
 #Region "Vom Windows Form-Designer generierter Code"
-    ' The controls themselves are declared in FWeb.vb and FWeb.11.vb to FWeb.15.vb.
+    ' The controls themselves are declared in FWeb.vb and FWeb.PProfil_Html.vb to FWeb.DruckPlatzprofilSW.vb.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container
