@@ -246,7 +246,7 @@ Partial Friend Class FLochMannschaft
         FileClose(FNummer)
     End Sub
 	
-	Private Sub FStartliste_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+	Private Sub FLochMannschaft_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
 		If eventArgs.KeyCode = System.Windows.Forms.Keys.F1 Then
 			WinHelp(Me, HelpContextID)
 		End If

@@ -208,7 +208,7 @@ ende:
     ''' When ITErfolg is set and the close did not come from a command, closing is routed through
     ''' Command10.
     ''' </summary>
-    Private Sub FMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub FLochMannschaft_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         Dim Cancel As Short = e.Cancel
         If UnloadperCommand = False Then
             If ITErfolg Then

@@ -166,7 +166,7 @@ Partial Friend Class FLochMannschaft
         Me.Focus()
     End Sub
 
-	Private Sub FStartliste_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+	Private Sub FLochMannschaft_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		If Erst Then Erst = False
 		
 	End Sub

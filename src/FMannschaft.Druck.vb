@@ -205,7 +205,7 @@ Naechste:
         FilePut(FNr, s0, 1)
         FileClose(FNr)
     End Sub
-    Private Sub FStartliste_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+    Private Sub FMannschaft_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
         If e.KeyCode = Keys.F1 Then
             WinHelp(Me, HelpContextID)
         End If
