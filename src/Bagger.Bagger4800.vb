@@ -595,8 +595,8 @@ Partial Class Bagger
 		
 		
 		' The version is written only after every step has finished, so an earlier error leaves
-		' the old version in place.
-		command.CommandText = "UPDATE AnzeigeDat set Version = 4800 WHERE Version > 0"
+		' the old version in place. 4801 marks this step as done, below the 4900 of the next one.
+		command.CommandText = "UPDATE AnzeigeDat set Version = 4801 WHERE Version > 0"
 		command.ExecuteNonQuery()
 		
 		Erfolg = True

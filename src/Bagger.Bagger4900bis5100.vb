@@ -29,9 +29,8 @@ Partial Friend Class Bagger
 
             varVersion = dataReader.Item("Version")
 
-            ' Only the first row with Version > 0 is examined. Exit While stops after it, and the
-            ' version is written before any schema change below. With no rows, the version is not
-            ' written but the columns are still added.
+            ' Only the first row with Version > 0 is examined. Exit While stops after it. With no
+            ' rows, the columns are still added.
             If varVersion >= 4900 Then
                 Erfolg = True
                 dataReader.Close()
@@ -39,9 +38,6 @@ Partial Friend Class Bagger
             End If
 
 
-            'Versionsnummer entsprechend setzen
-            commandC.CommandText = ("UPDATE AnzeigeDat set Version = 4900 WHERE Version > 0")
-            commandC.ExecuteNonQuery()
             Exit While
         End While
 
@@ -65,6 +61,10 @@ Partial Friend Class Bagger
         ' Both team names and both results share one row, with fields 1 and 2 per side.
         command.CommandText = "CREATE TABLE Lochmannschaft (FileNr int, TurnierNr int, LaufNr int, MannNr1 int, MannNr2 int, Mannschaftsname1 char(30), Mannschaftsname2 char(30), Ergebnis1 char(10), Ergebnis2 char(10))"
         command.ExecuteNonQuery()
+
+        'Versionsnummer entsprechend setzen
+        commandC.CommandText = ("UPDATE AnzeigeDat set Version = 4900 WHERE Version > 0")
+        commandC.ExecuteNonQuery()
 
         Erfolg = True
 

@@ -50,32 +50,6 @@ Partial Friend Class Bagger
         dataReader.Close()
         ErneuereDB()
 
-        ' Labeldat-Werte oben, rechts und zwischen x 100
-        command.CommandText = "SELECT * FROM Labeldat"
-        dataReader = command.ExecuteReader
-        l = -1
-        Do While dataReader.Read
-            l = l + 1
-            ' If Labeldat is empty, l stays -1 and the update loop does not run.
-            ReDim Preserve Labelname(l), Zwischen(l), Rechts(l), Oben(l)
-            Labelname(l) = dataReader("Labelname")
-            Zwischen(l) = dataReader("Zwischen")
-            Rechts(l) = dataReader("Rechts")
-            Oben(l) = dataReader("Oben")
-        Loop
-        dataReader.Close()
-        For i = 0 To l
-            ' Each stored value is multiplied by 100, so Oben 3 becomes 300.
-            command.CommandText = "UPDATE Labeldat set Oben = " & Oben(i) * 100 & ", " _
-                & "Rechts = " & Rechts(i) * 100 & ", " _
-                & "Zwischen = " & Zwischen(i) * 100 _
-                & " WHERE Labelname = ?"
-            command.Parameters.Clear()
-            command.Parameters.AddWithValue("@Labelname", Labelname(i))
-            command.ExecuteNonQuery()
-            command.Parameters.Clear()
-        Next i
-
         command.CommandText = "Create TABLE TeamFile (FileNr int, TurnierNr int, " _
             & "TeamNr int, SpNr_1 int, SpNr_2 int, SpNr_3 int, " _
             & "SpNr_4 int, LaufId int)"
@@ -325,6 +299,32 @@ Partial Friend Class Bagger
         command.CommandText = "Update Divers set Kultur = 'de-DE'"
         command.ExecuteNonQuery()
 
+
+        ' Labeldat-Werte oben, rechts und zwischen x 100
+        command.CommandText = "SELECT * FROM Labeldat"
+        dataReader = command.ExecuteReader
+        l = -1
+        Do While dataReader.Read
+            l = l + 1
+            ' If Labeldat is empty, l stays -1 and the update loop does not run.
+            ReDim Preserve Labelname(l), Zwischen(l), Rechts(l), Oben(l)
+            Labelname(l) = dataReader("Labelname")
+            Zwischen(l) = dataReader("Zwischen")
+            Rechts(l) = dataReader("Rechts")
+            Oben(l) = dataReader("Oben")
+        Loop
+        dataReader.Close()
+        For i = 0 To l
+            ' Each stored value is multiplied by 100, so Oben 3 becomes 300.
+            command.CommandText = "UPDATE Labeldat set Oben = " & Oben(i) * 100 & ", " _
+                & "Rechts = " & Rechts(i) * 100 & ", " _
+                & "Zwischen = " & Zwischen(i) * 100 _
+                & " WHERE Labelname = ?"
+            command.Parameters.Clear()
+            command.Parameters.AddWithValue("@Labelname", Labelname(i))
+            command.ExecuteNonQuery()
+            command.Parameters.Clear()
+        Next i
 
         ' The new version is written last. If the run stops earlier, the version stays below 5210.
         command.CommandText = "UPDATE AnzeigeDat set Version = 5210 WHERE Version > 0"

@@ -132,4 +132,24 @@ Public Class DatenbankTests
         Assert.Empty(Werte("SELECT GiR FROM Analyse", "GiR"))
         Assert.Equal(1, CInt(Werte("SELECT Klasse FROM StAlter WHERE FileNr = -1 and TurnierNr = 0 ORDER BY Klasse", "Klasse")(0)))
     End Sub
+
+    <Fact>
+    Public Sub Abgebrochene_Schritte_bleiben_für_den_nächsten_Start_offen()
+        ' The layout before Bagger4800: its step goes through, and 4900 then fails on the Lochspiel
+        ' column that the fresh database already has. The version says 4800 is done, 4900 is not.
+        Sql("ALTER TABLE PlatzOrd DROP COLUMN crDelta")
+        Sql("ALTER TABLE Jahr DROP COLUMN crErgebnis")
+        Sql("ALTER TABLE Datum DROP COLUMN crAusgleich")
+        For i As Integer = 0 To 53
+            Sql("ALTER TABLE PlatzDat ADD Distanz_" & i \ 27 & i Mod 27 & " int")
+        Next
+        Sql("UPDATE AnzeigeDat set Version = 4800 WHERE Version > 0")
+        Assert.False(Initialisiere())
+        Assert.Equal(4801, CInt(Werte("SELECT Version FROM AnzeigeDat WHERE Version > 0", "Version").Single()))
+        ' Step 5210 fails on the TeamFile table that already exists: the labels keep their values.
+        Sql("INSERT INTO Labeldat (LabelName, Zwischen, Rechts, Oben) VALUES ('Etikett', 1, 2, 3)")
+        Sql("UPDATE AnzeigeDat set Version = 5200 WHERE Version > 0")
+        Assert.False(Initialisiere())
+        Assert.Equal(3, CInt(Werte("SELECT Oben FROM Labeldat", "Oben").Single()))
+    End Sub
 End Class
