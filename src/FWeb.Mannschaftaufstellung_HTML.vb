@@ -250,7 +250,9 @@ Partial Friend Class FWeb
                 For k = 1 To Grid.RowCount
                     If Grid.Rows(k - 1).DividerHeight = 1 Then
                         For j = 1 To spalten
-                            If arr(k - 1, j - 1).RowBounded = 1 Then .ActiveDocument.Tables(1).Cell(k + w(Anz_Sp), j).Merge(.ActiveDocument.Tables(1).Cell(k + w(Anz_Sp) + RowBoundCount - 1, j))
+                            ' Row k ends its group, so the merge reaches up to the group's first row.
+                            RowBoundCount = arr(k - 1, j - 1).Teilnehmer
+                            If arr(k - 1, j - 1).RowBounded = 1 Then .ActiveDocument.Tables(1).Cell(k + w(Anz_Sp), j).Merge(.ActiveDocument.Tables(1).Cell(k + w(Anz_Sp) - RowBoundCount + 1, j))
                         Next
                     End If
                 Next

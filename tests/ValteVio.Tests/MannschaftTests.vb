@@ -7,8 +7,8 @@ Public Class MannschaftTests
     Inherits ProgrammTest
 
     ' Ein Tag mit Spielern; Mannschaftswertung mit Flights je Mannschaft und Streichergebnissen.
-    Private Shared Sub TagMitSpielern(ByVal Spieler As Integer, ByVal Flights As Short, ByVal Streich As Short, Optional ByVal Lochspiel As Boolean = False)
-        TeilnehmerTests.NeuerTurniertag(T_Einzel, 1)
+    Private Shared Sub TagMitSpielern(ByVal Spieler As Integer, ByVal Flights As Short, ByVal Streich As Short, Optional ByVal Lochspiel As Boolean = False, Optional ByVal Art As Short = T_Einzel, Optional ByVal Teilnehmer As Short = 1)
+        TeilnehmerTests.NeuerTurniertag(Art, Teilnehmer)
         Dim Tage As DatumTyp = Nothing
         FileOpen(1, "Datum.dat", OpenMode.Random, , , Len(Tage))
         FileGet(1, Tage, 1)
@@ -423,5 +423,33 @@ Public Class MannschaftTests
         Assert.Contains("Einzel", Pdf)
         Assert.Contains("11.0", Pdf)
         Assert.Contains("12.0", Pdf)
+    End Sub
+    ' Ein Scramble zu viert: in der HTML-Aufstellung steht die Flightnummer einmal über alle vier Reihen.
+    <Fact>
+    Public Sub Aufstellung_als_HTML_fasst_den_Flight_über_alle_Reihen()
+        TagMitSpielern(4, 1, 0, Art:=T_Scramble, Teilnehmer:=4)
+        ' Das Team, wie FTeam es in TeamFile.dat anlegt
+        Dim T As TeamNeutyp
+        T.Initialize()
+        T.FileNr = Val(File) : T.TurnierNr = TurnAktuellNr : T.TeamNr = 5001 : T.LaufId = 1
+        For i As Integer = 0 To 3
+            T.SpNr(i) = Werte("SELECT NR FROM Namelist WHERE Name = 'Spieler " & Chr(65 + i) & "'", "NR").Single()
+        Next
+        FileOpen(1, "TeamFile.dat", OpenMode.Random, , , Len(T))
+        FilePut(1, T, 1)
+        FileClose(1)
+        Call New Dateienmanager().Speicher_Team()
+        DemoVers = False
+        NenneMannschaften("Alpha")
+        Dim Html As String = ""
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    AntworteAusgabe(True)
+                    Mann.Command9.PerformClick()
+                    Html = Gezeigt
+                    Mann.Command10.PerformClick()
+                End Sub)
+        Assert.Contains("rowspan=""4""", Html)
     End Sub
 End Class
