@@ -321,12 +321,21 @@ Partial Friend Class FJahreswertung
 				Gitter.Rows(0).Cells(1).Value = res("365")
 			End If
 			With Gitter
-				dgvMergeCol(Gitter, 0, arrG1)
-				dgvMergeCol(Gitter, 1, arrG1)
-				dgvMergeCol(Gitter, 2, arrG1)
-				dgvMergeCol(Gitter, 3, arrG1)
-				dgvMergeCol(Gitter, 4, arrG1)
-				dgvMergeCol(Gitter, 5, arrG1)
+				If FlagP = 3 Then
+					dgvMergeCol(Gitter, 0, arrG2)
+					dgvMergeCol(Gitter, 1, arrG2)
+					dgvMergeCol(Gitter, 2, arrG2)
+					dgvMergeCol(Gitter, 3, arrG2)
+					dgvMergeCol(Gitter, 4, arrG2)
+					dgvMergeCol(Gitter, 5, arrG2)
+				Else
+					dgvMergeCol(Gitter, 0, arrG1)
+					dgvMergeCol(Gitter, 1, arrG1)
+					dgvMergeCol(Gitter, 2, arrG1)
+					dgvMergeCol(Gitter, 3, arrG1)
+					dgvMergeCol(Gitter, 4, arrG1)
+					dgvMergeCol(Gitter, 5, arrG1)
+				End If
 			End With
 		Else
 			ZNeu = ZNeu + 1
