@@ -277,7 +277,7 @@ Partial Friend Class FKlasse
                 If Handiwert(i - 1) >= Grenzwert Then q = 1.0# Else q = 0.1#
                 If GanzeZahl Then q = 1.0#
                 'Wenn Ganze Zahl, dann rechnet er auch Knapp unten um und bringt Minuszahlen
-                SummeHandis(i) = Format((IO(i - 1)) + q, "0.0")
+                SummeHandis(i) = Format((Handiwert(i - 1)) + q, "0.0")
             Next i
             For i = 0 To 6
                 IO(i) = Handiwert(i)
@@ -343,8 +343,8 @@ Partial Friend Class FKlasse
                             ' unused.
                             ReDim Preserve TurnierStamm(Turnierspielerzahl)
                             ReDim Preserve Sex(Turnierspielerzahl)
-                            ' Stop breaks into the debugger on -100. The next line maps it to 0.
-                            If dataReader.Item("Stamm") = -100 Then Stop 'Kann bei Umstellung mal passieren
+                            ' Stop breaks into an attached debugger on -100. The next line maps it to 0.
+                            If dataReader.Item("Stamm") = -100 AndAlso System.Diagnostics.Debugger.IsAttached Then Stop 'Kann bei Umstellung mal passieren
                             TurnierStamm(Turnierspielerzahl) = IIf(dataReader.Item("Stamm") = -100, 0, dataReader.Item("Stamm"))
                             Sex(Turnierspielerzahl) = dataReader.Item("Geschlecht")
                         End While
