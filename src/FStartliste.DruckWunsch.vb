@@ -193,7 +193,7 @@ Schluss:
             End Select
         End With
         If PrinterName <> "" Then
-            PD_Druck.PrinterSettings.PrinterName = PrinterName
+            PD_DruckWunsch.PrinterSettings.PrinterName = PrinterName
         End If
         PD_DruckWunsch.DocumentName = res("951")                         'Dokument
 
