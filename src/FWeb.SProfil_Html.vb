@@ -110,11 +110,12 @@ Partial Friend Class FWeb
 			End If
 		End If
 		
-		' Only range set 2 feeds the labels. Classes beyond SpBereichAnz(2) keep just the list
-		' text in brackets. List3Items needs at least 6 entries and is overwritten in place.
+		' Only range set 2 feeds the labels, and only when the classes are shared by both
+		' genders. Other classes keep just the list text in brackets. List3Items needs at least
+		' 6 entries and is overwritten in place.
 		For J = 1 To 6
 			Waffenkl = List3Items(J - 1)
-			If J <= SpBereichAnz(2) Then
+			If J <= SpBereichAnz(2) And ((HandiKlas And DTyp.KlasseE = 3) Or (Not HandiKlas And DTyp.Klasse = 3)) Then
 				v1 = SpGew(2, SpBereichAnz(2) - 1, J - 1)
 				v2 = SpSpez(2, SpBereichAnz(2) - 1, J - 1)
 				Waffenkl = Waffenkl & " "
