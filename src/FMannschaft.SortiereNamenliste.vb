@@ -14,7 +14,7 @@ Partial Friend Class FMannschaft
 		Dim l As Short
 		Dim k As Short
 		Dim ZuvorZahl As Boolean
-		If GridNamen.Rows(0).Cells(0).Value = "" Then Exit Sub
+		If GridNamen.RowCount = 0 OrElse GridNamen.Rows(0).Cells(0).Value = "" Then Exit Sub
 		GridStartEnde.RowCount = 0
 		GridN.RowCount = 0
 		' Takes only the first row of each team, so every team must occupy exactly Teilnehmer

@@ -424,9 +424,11 @@ Public Class MannschaftTests
         Assert.Contains("11.0", Pdf)
         Assert.Contains("12.0", Pdf)
     End Sub
-    ' Ein Scramble zu viert: in der HTML-Aufstellung steht die Flightnummer einmal über alle vier Reihen.
+
+    ' Ein Scramble zu viert: in der HTML-Aufstellung steht die Flightnummer einmal über alle vier
+    ' Reihen; mit dem Team in der Aufstellung öffnet das Fenster wieder.
     <Fact>
-    Public Sub Aufstellung_als_HTML_fasst_den_Flight_über_alle_Reihen()
+    Public Sub Team_Aufstellung_als_HTML_und_wieder_geöffnet()
         TagMitSpielern(4, 1, 0, Art:=T_Scramble, Teilnehmer:=4)
         ' Das Team, wie FTeam es in TeamFile.dat anlegt
         Dim T As TeamNeutyp
@@ -445,11 +447,22 @@ Public Class MannschaftTests
         TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
                 Sub()
                     If Mann.ComboBox1.Items.Count = 0 Then NeueMannschaft()
+                    Mann.GridNamen.Rows(0).Selected = True
+                    Mann.GridStart.Rows(0).Selected = True
+                    Mann.Command1.PerformClick()
                     AntworteAusgabe(True)
                     Mann.Command9.PerformClick()
                     Html = Gezeigt
                     Mann.Command10.PerformClick()
                 End Sub)
         Assert.Contains("rowspan=""4""", Html)
+        ' Das Team steht in der Aufstellung, die Namensliste ist leer: das Fenster öffnet wieder.
+        Dim Gezeigt4 As String = ""
+        TeilnehmerTests.Bediene(Sub() Programm.MnuMannschaft.PerformClick(), Function() Mann,
+                Sub()
+                    Gezeigt4 = Aufstellung()
+                    Mann.Command10.PerformClick()
+                End Sub)
+        Assert.Equal("Spieler A,Spieler B,Spieler C,Spieler D", Gezeigt4)
     End Sub
 End Class
